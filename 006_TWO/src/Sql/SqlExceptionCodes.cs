@@ -1,0 +1,5 @@
+namespace TWO.Sql {
+    public enum SqlExceptionCodes {
+        UserLoginNotExist = 15198,
+    }
+}

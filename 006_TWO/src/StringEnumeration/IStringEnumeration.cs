@@ -1,0 +1,5 @@
+namespace TWO.StringEnumeration {
+	public interface IStringEnumeration {
+		string ToString();
+	}
+}

@@ -1,0 +1,7 @@
+namespace TWO.EzBankRec.BAL
+{
+    public class AutomatchSettings
+    {
+        public bool UseGenericAutomatch { get; set; }
+    }
+}

@@ -1,0 +1,7 @@
+namespace TWO.EzBankRec.BAL
+{
+    public class CheckBookSettings
+    {
+        public bool UseGenericAutomatch { get; set; }
+    }
+}
