@@ -1,0 +1,46 @@
+#!/usr/bin/env bash
+# Builds the root solution, then runs every test assembly (tests/*/bin/Debug/net48/*.Tests.dll)
+# with xunit.runner.console under Mono, inside Xvfb so that window tests have a display.
+# The last line is "N passed, N failed"; the exit code is non-zero if the build or any test failed.
+set -u
+cd "$(dirname "$0")/.."
+export MONO_IOMAP=all
+
+if ! dotnet build EnterpriseApplications.slnx -nologo -v q; then
+    echo "build failed"
+    echo "0 passed, 1 failed"
+    exit 1
+fi
+
+runner="${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
+if [ ! -f "$runner" ]; then
+    echo "xunit.runner.console 2.9.3 not restored: $runner"
+    echo "0 passed, 1 failed"
+    exit 1
+fi
+
+results=$(mktemp -d)
+trap 'rm -rf "$results"' EXIT
+passed=0
+failed=0
+for dll in tests/*/bin/Debug/net48/*.Tests.dll; do
+    [ -f "$dll" ] || continue
+    name=$(basename "$dll" .dll)
+    # Only a project's own assembly: a test project that references another copies its dll too.
+    [ "$name" = "$(basename "$(dirname "$(dirname "$(dirname "$(dirname "$dll")")")")")" ] || continue
+    echo "== $name"
+    xml="$results/$name.xml"
+    (cd "$(dirname "$dll")" && timeout 1800 xvfb-run -a mono "$runner" "$name.dll" -noappdomain -nologo -xml "$xml")
+    head=$(grep -o '<assembly [^>]*>' "$xml" 2>/dev/null | head -1)
+    if [ -z "$head" ]; then
+        echo "$name: the runner gave no results"
+        failed=$((failed + 1))
+        continue
+    fi
+    attr() { echo "$head" | grep -o " $1=\"[0-9]*\"" | grep -o '[0-9]*'; }
+    passed=$((passed + $(attr passed)))
+    failed=$((failed + $(attr failed) + $(attr errors)))
+done
+
+echo "$passed passed, $failed failed"
+[ "$failed" -eq 0 ]

@@ -1,0 +1,74 @@
+using System;
+using System.IO;
+using System.Xml.Linq;
+using TWO.Logging;
+using TWO.Shared;
+using TWO.Xml;
+using Xunit;
+
+namespace TWO.Tests
+{
+    public class ConfigAndLogTests : IDisposable
+    {
+        private readonly string _dir = Path.Combine(Path.GetTempPath(), "TWO.Tests." + Guid.NewGuid().ToString("N"));
+
+        public ConfigAndLogTests() { Directory.CreateDirectory(_dir); }
+        public void Dispose() { Directory.Delete(_dir, true); }
+
+        private ConfigFileInfo Config()
+        {
+            var file = Path.Combine(_dir, "config.xml");
+            File.WriteAllText(file, "<Config Client=\"ezBankRec\" Version=\"12.0.1\"><Login><User/></Login></Config>");
+            return new ConfigFileInfo { ConfigFile = file, Client = "ezBankRec", Version = "12.0.1" };
+        }
+
+        [Fact]
+        public void ConfigNode_WrittenPlainAndEncrypted_ReadsBack()
+        {
+            var cfg = Config();
+            ConfigHelper.WriteConfigInfoNew(cfg, "Login", "User", "sa", false);
+            ConfigHelper.WriteConfigInfoNew(cfg, "Login", "Password", "Secr3t!", true);
+
+            Assert.Equal("sa", ConfigHelper.GetConfigInfo(cfg, "Login", "User", false));
+            Assert.Equal("Secr3t!", ConfigHelper.GetConfigInfo(cfg, "Login", "Password", true));
+            Assert.NotEqual("Secr3t!", XDocument.Load(cfg.ConfigFile).Root.Element("Login").Element("Password").Value);
+        }
+
+        [Fact]
+        public void Config_OfAnotherClient_IsRefused()
+        {
+            var cfg = Config();
+            cfg.Version = "11.0";
+            Assert.Throws<ApplicationException>(() => ConfigHelper.GetConfigInfo(cfg, "Login", "User", false));
+        }
+
+        [Fact]
+        public void Logger_AppendsLinesToItsFile_CreatingTheFolder()
+        {
+            Logger.LogFile = Path.Combine(_dir, "logs", "app.log");
+            Logger.WriteLine("starting {0}", "Load");
+            Logger.WriteLineException(new InvalidOperationException("boom"));
+
+            var lines = File.ReadAllLines(Logger.LogFile);
+            Assert.StartsWith("===> ", lines[0]);
+            Assert.EndsWith("starting Load", lines[0]);
+            Assert.Contains("InvalidOperationException: boom", lines[1]);
+        }
+
+        [Fact]
+        public void Common_ConvertsConfigAndFileText()
+        {
+            Assert.Equal(1250.00m, Common.ToNumeric("$1,250.00"));
+            Assert.Equal(-5m, Common.ToNumeric("(5.00)"));
+            Assert.Equal(0m, Common.ToNumeric(null));
+            Assert.True("1".ToBool());
+            Assert.False("0".ToBool());
+            Assert.Equal(12, "12".ToInt());
+            Assert.Equal(new DateTime(2024, 1, 5), Common.ToDate("1/5/2024", "MM/dd/yyyy"));
+            Assert.Throws<FormatException>(() => Common.ToDate("31/31/2024", "MM/dd/yyyy"));
+            Assert.Equal("INV010", Common.IncrementDecrementStringValue("INV009", true));
+            Assert.True(Common.IsNullableType(typeof(int?)));
+            Assert.Equal("x", Common.IsNull<string>(null, "x"));
+        }
+    }
+}

@@ -1,0 +1,76 @@
+using System;
+using Microsoft.Win32;
+using TWO.Authentication;
+using TWO.Data;
+using Xunit;
+using Conn = TWO.Connection.Connection;
+
+namespace TWO.Tests
+{
+    public class ConnectionTests
+    {
+        [Fact]
+        public void Init_BuildsConnectionStringsFromServerAndCredentials()
+        {
+            var conn = new Conn { Server = "127.0.0.1,14330", User = "sa", Password = "pw1".ConvertToSecureString(), Database = "TWO05" };
+            conn.Init("ezBankRec");
+
+            Assert.True(conn.IsInitialized);
+            Assert.Equal("Data Source=127.0.0.1,14330;Initial Catalog=TWO05;Integrated Security=False;User ID=sa;Password=pw1;Application Name=ezBankRec",
+                         conn.SecuredConnectionString.ConvertToUnsecureString());
+            Assert.DoesNotContain("pw1", conn.ConnStr);
+            Assert.Equal("sa", conn.TrustedUserID());
+        }
+
+        [Fact]
+        public void Dsn_IsResolvedToItsServerThroughTheOdbcRegistry()
+        {
+            const string key = @"Software\ODBC\ODBC.INI\TESTDSN";
+            using (var dsn = Registry.CurrentUser.CreateSubKey(key)) dsn.SetValue("Server", "127.0.0.1,14331");
+            try
+            {
+                var conn = new Conn { Server = "testdsn", User = "sa", Password = "pw".ConvertToSecureString(), Database = "DYNAMICS" };
+                Assert.StartsWith("Data Source=127.0.0.1,14331;Initial Catalog=DYNAMICS", conn.SecuredConnectionString.ConvertToUnsecureString());
+                Assert.Equal(new[] { "NODSN" }, Connectivity.GetDSNs("NODSN"));
+            }
+            finally { Registry.CurrentUser.DeleteSubKeyTree(key); }
+        }
+
+        [Fact]
+        public void NoPassword_MeansWindowsAuthentication()
+        {
+            var conn = new Conn { Server = "srv", Database = "TWO05" };
+            Assert.Contains("Integrated Security=True", conn.SecuredConnectionString.ConvertToUnsecureString());
+
+            var cls = Connectivity.LoadConnStr("Data Source=srv;Initial Catalog=master", null, "TWO05");
+            Assert.Contains("Integrated Security=SSPI", cls.SecuredConnectionString.ConvertToUnsecureString());
+            Assert.Equal("TWO05", cls.Database);
+        }
+
+        [Fact]
+        public void ConnectionStringHelpers_SwitchDatabaseAndRefuseAnEmptyPassword()
+        {
+            var cs = "Data Source=srv;Initial Catalog=TWO05;User ID=sa".ConvertToSecureString();
+            Assert.Equal("TWO06", cs.ConnectionStringDBSwitch("TWO06").GetDatabaseFromConnStr());
+            Assert.Throws<ArgumentException>(() => cs.ConnectionStringAddPassword("".ConvertToSecureString()));
+        }
+
+        [Fact]
+        public void Clone_IsIndependentOfTheOriginal()
+        {
+            var conn = new Conn { Server = "srv", User = "sa", Password = "pw".ConvertToSecureString(), Database = "TWO05" };
+            var clone = (Conn)conn.Clone();
+            clone.Database = "TWO06";
+            clone.Dispose();
+            Assert.Equal("pw", conn.Password.ConvertToUnsecureString());
+            Assert.Equal("TWO05", conn.Database);
+        }
+
+        [Fact]
+        public void DbConnect_WithoutDatabase_Throws()
+        {
+            var conn = new Conn { Server = "srv", User = "sa" };
+            Assert.Throws<ArgumentException>(() => conn.dbConnect(new System.Data.Linq.DataContext("")));
+        }
+    }
+}
