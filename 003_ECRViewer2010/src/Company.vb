@@ -7,7 +7,6 @@ Partial Public Class CRViewer
     ''' to equal a property name here. For example, CompanyName maps to Name and CompanyID to ID.
     ''' Renaming a property stops its formula being filled, without any error.
     ''' </summary>
-    <ClassInterface(ClassInterfaceType.None)> _
     <Microsoft.VisualBasic.ComClass()> Public Class Company
 
         ''' <summary>

@@ -2,10 +2,9 @@ Imports cmlCrystal
 Imports System.Data.SqlClient
 Imports System.Runtime.InteropServices
 ''' <summary>
-''' ComClass exposes the public members to COM clients. ClassInterfaceType.None leaves only the
-''' generated interface visible to them.
+''' ComClass exposes the public members to COM clients and itself applies ClassInterfaceType.None,
+''' so only the generated interface is visible to them.
 ''' </summary>
-<ClassInterface(ClassInterfaceType.None)>
 <ComClass()> Public Class MessageHelper
     ''' <summary>
     ''' This is the name of the system database that holds the placeholder field definitions.
@@ -268,7 +267,7 @@ Imports System.Runtime.InteropServices
             ' Field definitions are read from the DYNAMICS system database through sysdc. Values
             ' are read from the company database through cn, which uses the same credentials
             ' switched to ConnCls.Database.
-            conStr = TWO.Data.Connectivity.CreateConnectionString(ConnCls.Server, ConnCls.User, ConnCls.Password, DYNAMICS)
+            conStr = TWO.Data.Connectivity.CreateConnectionString(ConnCls.Server, ConnCls.User, ConnCls.Password, DYNAMICS, False)
             conStr = TWO.Authentication.Security.ConvertToUnsecureString(TWO.Data.Connectivity.ConnectionStringAddPassword(TWO.Authentication.Security.ConvertToSecureString(conStr), ConnCls.Password))
 
             If String.IsNullOrEmpty(conStr) Then
@@ -431,7 +430,7 @@ Imports System.Runtime.InteropServices
         Try
             Dim sysdc As New SystemDataDataContext
             Dim conStr As String
-            conStr = TWO.Data.Connectivity.CreateConnectionString(ConnCls.Server, ConnCls.User, ConnCls.Password, DYNAMICS)
+            conStr = TWO.Data.Connectivity.CreateConnectionString(ConnCls.Server, ConnCls.User, ConnCls.Password, DYNAMICS, False)
             conStr = TWO.Authentication.Security.ConvertToUnsecureString(TWO.Data.Connectivity.ConnectionStringAddPassword(TWO.Authentication.Security.ConvertToSecureString(conStr), ConnCls.Password))
 
             If String.IsNullOrEmpty(conStr) Then

@@ -5,7 +5,6 @@ Partial Public Class CRViewer
     ''' COM-visible map from each report parameter name to its prompt text, filled by loadReport.
     ''' SetParmValue pushes one value into the loaded report.
     ''' </summary>
-    <ClassInterface(ClassInterfaceType.None)> _
     <Microsoft.VisualBasic.ComClass()> Public Class ParameterPrompts
         Inherits DictionaryBase
         Enum ParmTypes

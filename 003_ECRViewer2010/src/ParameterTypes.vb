@@ -6,7 +6,6 @@ Partial Public Class CRViewer
     ''' live in the private dictionary, so only the members declared here see them, not
     ''' DictionaryBase's own storage.
     ''' </summary>
-    <ClassInterface(ClassInterfaceType.None)> _
     <Microsoft.VisualBasic.ComClass()> Public Class ParameterTypes
         Inherits DictionaryBase
 

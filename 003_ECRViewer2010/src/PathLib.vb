@@ -5,7 +5,6 @@ Partial Public Class CRViewer
     ''' <summary>
     ''' Thin COM wrappers over System.IO.Path, giving COM clients the .NET path rules.
     ''' </summary>
-    <ClassInterface(ClassInterfaceType.None)> _
     <Microsoft.VisualBasic.ComClass()> Public Class PathLib
         Function PathCombine(ByVal nPath1 As String, ByVal nPath2 As String) As String
             ' If nPath2 is rooted, the result is nPath2 alone.

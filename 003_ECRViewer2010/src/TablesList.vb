@@ -5,7 +5,6 @@ Partial Public Class CRViewer
     ''' Names of the main report's tables followed by the subreports' tables. Subreport names are
     ''' added only when not already present, while main-report names are added without that check.
     ''' </summary>
-    <ClassInterface(ClassInterfaceType.None)> _
     <Microsoft.VisualBasic.ComClass()> Public Class TablesList
         Private _objList As List(Of Object)
         ReadOnly Property Item(ByVal index As Integer) As Object

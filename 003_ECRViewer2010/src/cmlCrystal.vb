@@ -81,6 +81,15 @@ Public Class cmlCrystal
     End Enum
 
     ''' <summary>
+    ''' The viewer window's names for the client values in SendMailOptions.EmailClient: with no
+    ''' active mail client (Outlook) the mail goes by SMTP, so both are TypeEmailClient.SMTP.
+    ''' </summary>
+    Enum eEmailClientType
+        eNoActiveClient = TypeEmailClient.SMTP
+        eSMTP = TypeEmailClient.SMTP
+    End Enum
+
+    ''' <summary>
     ''' Values run from Crystal at 1 to Comma at 10, the range Init's message names.
     ''' </summary>
     Enum TypeOutput
@@ -1498,7 +1507,6 @@ Public Sub Init()
 	''' </summary>
 	Public Shared Sub SendMailOutSMTP(ByVal nSendMailOpts As SendMailOptions, ByRef nSmtp As Smtp, Optional ByVal nSilentMode As Boolean = True)
 		Try
-			Dim mySec As New Security()
 			Dim message As New System.Net.Mail.MailMessage
 
 			message.Subject = nSendMailOpts.Subject
