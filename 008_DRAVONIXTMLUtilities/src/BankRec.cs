@@ -23,7 +23,7 @@ namespace DRAVONIX.TMLUtilities
 
         public static short ToTrxType(this string trxType)
         {
-            return (short) System.Enum.Parse(typeof (trxTypes), trxType);
+            return (short) (trxTypes) System.Enum.Parse(typeof (trxTypes), trxType);
         }
 
         /// <summary>
