@@ -390,7 +390,8 @@ Public Class frmViewerEmail
                     If vDetailForm.Canceled = False Then
                         Me.SendMailOpts.Recipients = vDetailForm.txtSendTo.Text
                         Me.SendMailOpts.CarbonCopy = vDetailForm.txtCarbonCopy.Text
-                        Me.SendMailOpts.MailBodyMessage = vDetailForm.txtMessageBody.DocumentText
+                        ' A browser without an HTML engine (Mono) has no document: the body given stays.
+                        If vDetailForm.txtMessageBody.Document IsNot Nothing Then Me.SendMailOpts.MailBodyMessage = vDetailForm.txtMessageBody.DocumentText
                         Me.SendMailOpts.Subject = vDetailForm.txtSubject.Text
                     End If
                     vDetailForm.Close()
@@ -634,7 +635,7 @@ Public Class frmViewerEmail
             If vDetailForm.Canceled = False Then
                 Me.SendMailOpts.Recipients = vDetailForm.txtSendTo.Text
                 Me.SendMailOpts.CarbonCopy = vDetailForm.txtCarbonCopy.Text
-                Me.SendMailOpts.MailBodyMessage = vDetailForm.txtMessageBody.DocumentText
+                If vDetailForm.txtMessageBody.Document IsNot Nothing Then Me.SendMailOpts.MailBodyMessage = vDetailForm.txtMessageBody.DocumentText
                 Me.SendMailOpts.Subject = vDetailForm.txtSubject.Text
             End If
             vDetailForm.Dispose()

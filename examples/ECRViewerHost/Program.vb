@@ -21,6 +21,8 @@ Module Program
         For Each a In args
             If a.StartsWith("--unattended") Then pause = If(a.Contains("="), CInt(a.Split("="c)(1)), 3) * 1000
         Next
+        ' As the ERP does, errors in its windows' events are reported and the window stays.
+        AddHandler Application.ThreadException, Sub(o, e) Console.WriteLine("(window error: {0})", e.Exception.Message)
         Dim outDir = Path.GetFullPath(S("OutputFolder"))
         Directory.CreateDirectory(outDir)
 

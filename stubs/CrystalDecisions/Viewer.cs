@@ -7,7 +7,7 @@ namespace CrystalDecisions.Windows.Forms
 {
     public class CrystalReportViewer : UserControl
     {
-        private readonly TextBox _page = new TextBox { Multiline = true, ReadOnly = true, Dock = DockStyle.Fill, ScrollBars = ScrollBars.Both, WordWrap = false };
+        private readonly TextBox _page = new TextBox { Multiline = true, ReadOnly = true, Dock = DockStyle.Fill, ScrollBars = ScrollBars.Both, WordWrap = false, TabStop = false };
         private object _reportSource;
 
         public CrystalReportViewer() { Controls.Add(_page); }
