@@ -241,3 +241,14 @@ Public Enum AdjustmentEntryWindowHandletypes
     AccountLookup
 
 End Enum
+
+''' <summary>
+''' Columns of the AccountLookup grid and of CompanyData.AccountLookupTable.
+''' </summary>
+Friend Enum ALColumnNames
+
+    ACTNUMST
+    ACTDESCR
+    ACTINDX
+
+End Enum
