@@ -1,6 +1,6 @@
 Public Class LoginEventArgs
     Inherits EventArgs
-    Private _connection As Connection
+    Private _connection As TWO.Connection.Connection
     Private _connected As Boolean
     Public Property Connected() As Boolean
         Set(ByVal value As Boolean)
@@ -10,8 +10,8 @@ Public Class LoginEventArgs
             Return _connected
         End Get
     End Property
-    Public Property Connection() As Connection
-        Set(ByVal value As Connection)
+    Public Property Connection() As TWO.Connection.Connection
+        Set(ByVal value As TWO.Connection.Connection)
             _connection = value
         End Set
         Get
@@ -23,7 +23,7 @@ Public Class LoginEventArgs
     ''' the raiser sets it.
     ''' </summary>
     Public Sub New()
-        _connection = New Connection
+        _connection = New TWO.Connection.Connection
 
     End Sub
 
