@@ -103,7 +103,7 @@ namespace DevComponents.DotNetBar
         }
         internal override int Measure(Graphics g, Font font, int height)
         {
-            return height + 4 + (string.IsNullOrEmpty(Text) ? 0 : (int)Math.Ceiling(g.MeasureString(Text, font).Width));
+            return height + 4 + (string.IsNullOrEmpty(Text) ? 0 : TextRenderer.MeasureText(g, Text, font).Width + 4);
         }
         internal override void Paint(Graphics g, Font font, Rectangle bounds)
         {
@@ -122,7 +122,7 @@ namespace DevComponents.DotNetBar
             }
             if (!string.IsNullOrEmpty(Text))
                 TextRenderer.DrawText(g, Text, font, new Rectangle(bounds.X + d + 4, bounds.Y, bounds.Width - d - 4, bounds.Height),
-                                      SystemColors.ControlText, TextFormatFlags.VerticalCenter | TextFormatFlags.Left);
+                                      SystemColors.ControlText, TextFormatFlags.VerticalCenter | TextFormatFlags.Left | TextFormatFlags.SingleLine);
         }
     }
 }
