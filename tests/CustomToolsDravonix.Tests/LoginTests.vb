@@ -28,9 +28,8 @@ Public Class LoginTests
                 login.UserID = "sa" : login.Password = "wrong" : login.DefaultDatabase = "DYNAMICS"
                 Dim raised As LoginEventArgs = Nothing
                 AddHandler login.LoginButton_Clicked, Sub(s, e) raised = e
-                Dim sw = Stopwatch.StartNew()
                 login.pbLogin.PerformClick()
-                Console.WriteLine(sw.Elapsed.ToString & " " & login.Controls.Find("lblStatus", True)(0).Text)
+                Assert.StartsWith("Login failed", login.Controls.Find("lblStatus", True)(0).Text)
                 Assert.NotNull(raised)
                 Assert.False(raised.Connected)
                 Assert.False(login.Connected)
