@@ -437,7 +437,7 @@ namespace SqlServerStandIn
         {
             if (TranCount == 0)
             {
-                try { Exec("BEGIN IMMEDIATE"); }
+                try { Exec("BEGIN"); }
                 catch (SqliteException ex) { throw Map(ex); }
                 TranId = ++tranSeq;
                 Sink?.EnvTransaction(8, TranId, 0);
@@ -485,7 +485,7 @@ namespace SqlServerStandIn
                     return new SqlError(515, $"Cannot insert the value NULL into column '{col}', table '{Db}.dbo.{table}'; column does not allow nulls. INSERT fails.");
                 }
                 if (m.Contains("UNIQUE") || m.Contains("PRIMARY KEY"))
-                    return new SqlError(2627, $"Violation of PRIMARY KEY constraint 'PK{table}'. Cannot insert duplicate key in object 'dbo.{table}'.", 14);
+                    return new SqlError(2627, $"Violation of PRIMARY KEY constraint 'PK_{table}'. Cannot insert duplicate key in object 'dbo.{table}'.", 14);
                 return new SqlError(547, "The statement conflicted with a constraint: " + what);
             }
             if (ex.SqliteErrorCode == 5 || ex.SqliteErrorCode == 6) return new SqlError(1222, "Lock request time out period exceeded.");

@@ -641,6 +641,8 @@ namespace SqlServerStandIn
             if (col.Type.IsDate && !t.IsDate && t.Kind != TypeKind.Null) return e is Lit l && l.Value is string str ? LitSql(SqlType.DateTime.ToStorage(str)) : "tsql_dt(" + s + ")";
             if (col.Type.IsInteger && t.Kind == TypeKind.Decimal) return "CAST(" + s + " AS INTEGER)";
             if (col.Type.IsString && !t.IsString && t.Kind != TypeKind.Null) return "CAST(" + s + " AS TEXT)";
+            if (col.Type.Kind == TypeKind.Decimal || col.Type.Kind == TypeKind.Money || col.Type.Kind == TypeKind.SmallMoney)
+                return "round(" + s + ", " + (col.Type.Kind == TypeKind.Decimal ? col.Type.Scale : 4) + ")";   // stored as SQLite REAL: keep the declared scale
             return s;
         }
 
