@@ -140,13 +140,12 @@ Public Class DravonixLogin
 #End Region
 
     Private Sub pbLogin_Click(ByVal sender As Object, ByVal e As EventArgs) Handles pbLogin.Click
-        Dim conn As TWO.Connection.Connection = If(ConnClass, New TWO.Connection.Connection)
+        Dim conn As New TWO.Connection.Connection
         conn.Server = ddlDSN.Text.Trim
         conn.User = UserID.Trim
         conn.Password = Security.ConvertToSecureString(Password)
         conn.SysDatabase = DefaultDatabase.Trim
         conn.Database = If(String.IsNullOrEmpty(SelectedCompany), conn.SysDatabase, SelectedCompany.Trim)
-        conn.SecuredConnectionString = Nothing
         Try
             Using db As New DynamicsDataContext(Security.ConvertToUnsecureString(conn.SecuredConnectionString))
                 conn.dbConnect(db)
