@@ -166,7 +166,7 @@ Imports System.Runtime.InteropServices
             End If
 
             'create connection string
-            strConStr = TWO.Data.Connectivity.GetConnectStrFromDsn(ConnCls.Server, ConnCls.User, ConnCls.Password)
+            strConStr = TWO.Data.Connectivity.GetConnectStrFromDsn(ConnCls.Server, ConnCls.User, ConnCls.Password, ConnCls.Database, False)
 
             strConStr = TWO.Authentication.Security.ConvertToUnsecureString(TWO.Data.Connectivity.ConnectionStringAddPassword(TWO.Authentication.Security.ConvertToSecureString(strConStr), ConnCls.Password))
             Dim dc As New CompanyDataDataContext()

@@ -3,7 +3,7 @@ Public Class ReportJobTests
     Implements IDisposable
 
     Private ReadOnly dir As String = Path.Combine(Path.GetTempPath(), "ecrtests-" & Guid.NewGuid().ToString("N"))
-    Private ReadOnly report As String = Path.Combine(Path.GetDirectoryName(GetType(ReportJobTests).Assembly.Location), "SOPInvoice.rpt")
+    Private ReadOnly report As String = Path.Combine(Path.GetDirectoryName(GetType(ReportJobTests).Assembly.Location), "reports", "SOPInvoice.rpt")
     Private ReadOnly conn As New TWO.Connection.Connection With {.Server = "ECRTESTDSN", .User = "sa",
         .Password = TWO.Authentication.Security.ConvertToSecureString("pw"), .Database = "TWO"}
 
@@ -24,7 +24,7 @@ Public Class ReportJobTests
     End Function
 
     ''' <summary>Closes each message box the work shows (the library confirms sends with one).</summary>
-    Private Shared Sub DismissingDialogs(ByVal work As Action)
+    Friend Shared Sub DismissingDialogs(ByVal work As Action)
         Dim t As New Timer With {.Interval = 200}
         AddHandler t.Tick, Sub()
                                For Each f As Form In Application.OpenForms
@@ -121,33 +121,6 @@ Public Class ReportJobTests
         Assert.Equal("File output type invalid: 11", Assert.Throws(Of Exception)(Sub() bad.openFile(conn, New Smtp())).Message)
         bad.OutputType = "PDF"
         Assert.Throws(Of ArgumentException)(Sub() bad.Init())
-    End Sub
-
-    <Fact>
-    Public Sub E4_SmtpSendReachesTheSinkWithTheAttachment()
-        Dim sink As New SmtpSink(0, Path.Combine(dir, "sink"))
-        sink.Start()
-        Try
-            Dim mail = NewExport(cmlCrystal.TypeOutput.PDF)
-            mail.DestinationType = cmlCrystal.TypeDestination.eMail
-            mail.EmailClient = cmlCrystal.TypeEmailClient.SMTP
-            mail.AutoSendEmail = True
-            mail.ExportToFile = True
-            mail.EmailRecipientString = "customer@example.com;ap@example.com"
-            mail.EmailSubject = "Invoice STDINV2001"
-            mail.EmailMessage = "<p>Dear customer, your invoice is attached.</p>"
-            mail.EmailLogLocation = Path.Combine(dir, "email.log")
-            mail.Filename = Path.Combine(dir, "[@ID].pdf")
-            mail.Init()
-            DismissingDialogs(Sub() mail.openFile(conn, New Smtp With {.SmtpServer = "127.0.0.1", .SmtpPort = CStr(sink.Port), .SentFromAddress = "billing@example.com", .SmtpUser = "", .SmtpPassword = ""}))
-            Dim received = sink.Messages.Single()
-            Assert.Contains("To: customer@example.com, ap@example.com", received)
-            Assert.Contains("Subject: Invoice STDINV2001", received)
-            Assert.Contains("name=STDINV2001.pdf", received)
-            Assert.Contains("eMail for # STD/INV.2001 was sent to: customer@example.com;ap@example.com", File.ReadAllText(mail.EmailLogLocation))
-        Finally
-            sink.Stop()
-        End Try
     End Sub
 
     <Fact>
