@@ -19,7 +19,7 @@ Friend Class BankTrxImportsHistHandler
     Private _errmessage As String
 
     Private _record As New TWO_BankTrxImports_HIST 'table record when working with Linq and ADO objects
-    Private _connection As New EvtaNex.Connection
+    Private _connection As New TWO.Connection.Connection
 #End Region
 #Region "Class Types"
     ''' <summary>
@@ -61,11 +61,11 @@ Friend Class BankTrxImportsHistHandler
 #End Region
 
 #Region " Public Class Properties "
-    Property ConnCls As EvtaNex.Connection
+    Property ConnCls As TWO.Connection.Connection
         Get
             Return _connection
         End Get
-        Set(ByVal value As EvtaNex.Connection)
+        Set(ByVal value As TWO.Connection.Connection)
             _connection = value
         End Set
     End Property

@@ -17,18 +17,18 @@ Class BankTrxRecWorkHandler
     Private _action As Actions
     Private _errmessage As String
     Private _record As New TWO_BankTrxRec_WORK
-    Private _connection As New EvtaNex.Connection
+    Private _connection As New TWO.Connection.Connection
 #End Region
 #Region "Properties"
     ''' <summary>
     ''' Operations clone this connection and leave it unchanged. Setting it affects only later
     ''' calls.
     ''' </summary>
-    Property ConnCls() As EvtaNex.Connection
+    Property ConnCls() As TWO.Connection.Connection
         Get
             Return Me._connection
         End Get
-        Set(ByVal value As EvtaNex.Connection)
+        Set(ByVal value As TWO.Connection.Connection)
             Me._connection = value
         End Set
     End Property
@@ -97,7 +97,7 @@ Class BankTrxRecWorkHandler
         Try
             If Me.Action <> Actions.ReadRecord Then Throw New ApplicationException("The Action State and ReadRecord conflict in nature.")
 
-            Using cn = CType(Me.ConnCls.Clone, EvtaNex.Connection)
+            Using cn = CType(Me.ConnCls.Clone, TWO.Connection.Connection)
                 Using db = New CompanyDataDataContext(EvtaNex.Authentication.Security.ConvertToUnsecureString(cn.SecuredConnectionString))
                     cn.dbConnect(db)
                     If db.existsBankTrxRecords(Me.BankTrxRecsWorkFieldBuffer.CHEKBKID.Trim, Me.BankTrxRecsWorkFieldBuffer.CMRECNUM, True) Then
@@ -131,7 +131,7 @@ Class BankTrxRecWorkHandler
         Try
             If Me.Action <> Actions.ReadRecord Then Throw New ApplicationException("The Action State and ReadRecord conflict in nature.")
 
-            Using cn = CType(Me.ConnCls.Clone, EvtaNex.Connection)
+            Using cn = CType(Me.ConnCls.Clone, TWO.Connection.Connection)
                 Using db = New CompanyDataDataContext(EvtaNex.Authentication.Security.ConvertToUnsecureString(cn.SecuredConnectionString))
                     cn.dbConnect(db)
                     If db.existsBankTrxRecords(nCheckBookID.Trim, nCMRecnum, True) Then
@@ -164,7 +164,7 @@ Class BankTrxRecWorkHandler
 
             If Me.copyFromTableBufferToTableRecord <> 0 Then Throw New BankTrxRecWorkHandler.myException(Me.ErrorMessage)
 
-            Using cn = CType(Me.ConnCls.Clone, EvtaNex.Connection)
+            Using cn = CType(Me.ConnCls.Clone, TWO.Connection.Connection)
                 Using db = New CompanyDataDataContext(EvtaNex.Authentication.Security.ConvertToUnsecureString(cn.SecuredConnectionString))
                     cn.dbConnect(db)
                     ' Deletes every row matching the buffer's checkbook and CMRECNUM.
@@ -195,7 +195,7 @@ Class BankTrxRecWorkHandler
 
             If Me.copyFromTableBufferToTableRecord <> 0 Then Throw New BankTrxRecWorkHandler.myException(Me.ErrorMessage)
 
-            Using cn = CType(Me.ConnCls.Clone, EvtaNex.Connection)
+            Using cn = CType(Me.ConnCls.Clone, TWO.Connection.Connection)
                 Using db = New CompanyDataDataContext(EvtaNex.Authentication.Security.ConvertToUnsecureString(cn.SecuredConnectionString))
                     cn.dbConnect(db)
 
@@ -230,7 +230,7 @@ Class BankTrxRecWorkHandler
         Try
             If Me.Action <> Actions.DeleteRecord Then Throw New ApplicationException("The Action State and DeleteRecords conflict in nature.")
 
-            Using cn = CType(Me.ConnCls.Clone, EvtaNex.Connection)
+            Using cn = CType(Me.ConnCls.Clone, TWO.Connection.Connection)
                 Using sqlcn = New SqlConnection With {.ConnectionString = cn.ConnStr}
                     sqlcn.Open()
                     sqlcn.ChangeDatabase(cn.Database)
@@ -257,7 +257,7 @@ Class BankTrxRecWorkHandler
             If Me.Action <> Actions.DeleteRecord Then Throw New ApplicationException("The Action State and DeleteRecords conflict in nature.")
 
             Me.BankTrxRecsWorkFieldBuffer.CHEKBKID = nCheckBookID
-            Using cn = CType(Me.ConnCls.Clone, EvtaNex.Connection)
+            Using cn = CType(Me.ConnCls.Clone, TWO.Connection.Connection)
                 Using sqlcn = New SqlConnection With {.ConnectionString = cn.ConnStr}
                     sqlcn.Open()
                     sqlcn.ChangeDatabase(cn.Database)
@@ -295,7 +295,7 @@ Class BankTrxRecWorkHandler
                         End If
 
                         'Delete the imports work bank records related to this reconciliation
-                        Using ithandler = New BankTrxImportsHandler With {.ConnCls = CType(Me.ConnCls.Clone, EvtaNex.Connection)}
+                        Using ithandler = New BankTrxImportsHandler With {.ConnCls = CType(Me.ConnCls.Clone, TWO.Connection.Connection)}
                             ithandler.Action = BankTrxImportsHandler.Actions.DeleteRecord
                             If ithandler.DeleteAllRecords(nCheckBookID.trim) <> BankTrxImportsHandler.Results.Success Then
                                 Throw New DataException("Error when attempting to remove the related work bank records to the reconciliation.")
@@ -325,7 +325,7 @@ Class BankTrxRecWorkHandler
         Try
             If Me.Action <> Actions.DeleteRecord Then Throw New ApplicationException("The Action State and DeleteRecords conflict in nature.")
 
-            Using cn = CType(Me.ConnCls.Clone, EvtaNex.Connection)
+            Using cn = CType(Me.ConnCls.Clone, TWO.Connection.Connection)
                 Using sqlcn = New SqlConnection With {.ConnectionString = cn.ConnStr}
                     sqlcn.Open()
                     sqlcn.ChangeDatabase(cn.Database)
@@ -351,7 +351,7 @@ Class BankTrxRecWorkHandler
             ' buffer again into each tracked row.
             If Me.copyFromTableBufferToTableRecord <> 0 Then Throw New BankTrxRecWorkHandler.myException(Me.ErrorMessage)
 
-            Using cn = CType(Me.ConnCls.Clone, EvtaNex.Connection)
+            Using cn = CType(Me.ConnCls.Clone, TWO.Connection.Connection)
                 Using db = New CompanyDataDataContext(EvtaNex.Authentication.Security.ConvertToUnsecureString(cn.SecuredConnectionString))
                     cn.dbConnect(db)
                     ' Every row matching the checkbook and CMRECNUM receives the same non-key
@@ -388,7 +388,7 @@ Class BankTrxRecWorkHandler
 
             If Me.copyFromTableBufferToTableRecord <> 0 Then Throw New BankTrxRecWorkHandler.myException(Me.ErrorMessage)
 
-            Using cn = CType(Me.ConnCls.Clone, EvtaNex.Connection)
+            Using cn = CType(Me.ConnCls.Clone, TWO.Connection.Connection)
                 Using db = New CompanyDataDataContext(EvtaNex.Authentication.Security.ConvertToUnsecureString(cn.SecuredConnectionString))
                     cn.dbConnect(db)
                     ' Inserts the single Record instance that the preceding copy filled from
@@ -428,7 +428,7 @@ Class BankTrxRecWorkHandler
                 Dim trxs As New List(Of CMTrxType) From {CMTrxType.Check, CMTrxType.DecAdjustment, CMTrxType.ReconOtherDecAdjustment, CMTrxType.Withdrawal, CMTrxType.ReconServiceAdjustment, CMTrxType.Transfer}
                 Dim deps As New List(Of CMTrxType) From {CMTrxType.Deposit, CMTrxType.IncAdjustment, CMTrxType.Reciept, CMTrxType.ReconInterestAdjustment, CMTrxType.ReconOtherIncAdjustment, CMTrxType.Transfer}
 
-                Using cn = CType(Me.ConnCls.Clone, EvtaNex.Connection)
+                Using cn = CType(Me.ConnCls.Clone, TWO.Connection.Connection)
                     Using db = New CompanyDataDataContext(EvtaNex.Authentication.Security.ConvertToUnsecureString(cn.SecuredConnectionString))
                         cn.dbConnect(db)
                         If db.existsActiveReconciliation(nCheckbookID, ReconciledState.Active) Then
@@ -529,7 +529,7 @@ Class BankTrxRecWorkHandler
             thread.Start()
 
             Try
-                Using cn = CType(Me.ConnCls.Clone, EvtaNex.Connection)
+                Using cn = CType(Me.ConnCls.Clone, TWO.Connection.Connection)
                     Using db = New CompanyDataDataContext(EvtaNex.Authentication.Security.ConvertToUnsecureString(cn.SecuredConnectionString))
                         cn.dbConnect(db)
 

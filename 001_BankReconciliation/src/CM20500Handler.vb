@@ -14,13 +14,13 @@ Friend Class CM20500Handler
     Private _action As Actions
     Private _errmessage As String
     Private _record As New CM20500
-    Private _connection As New EvtaNex.Connection
+    Private _connection As New TWO.Connection.Connection
 #End Region
-    Public Shadows Property ConnCls() As EvtaNex.Connection
+    Public Shadows Property ConnCls() As TWO.Connection.Connection
         Get
             Return _connection
         End Get
-        Set(ByVal Value As EvtaNex.Connection)
+        Set(ByVal Value As TWO.Connection.Connection)
             _connection = Value
         End Set
     End Property
@@ -98,7 +98,7 @@ Friend Class CM20500Handler
             ' turns into ErrorOccured.
             If Not Action = Actions.ReadRecord Then Throw New ApplicationException("The Action State and ReadRecord conflict in nature.")
 
-            Using cn As EvtaNex.Connection = CType(ConnCls.Clone(), EvtaNex.Connection)
+            Using cn As TWO.Connection.Connection = CType(ConnCls.Clone(), TWO.Connection.Connection)
                 Using dbCmpny As New CompanyDataDataContext(EvtaNex.Authentication.Security.ConvertToUnsecureString(cn.SecuredConnectionString))
                     cn.dbConnect(dbCmpny)
                     If dbCmpny.existsActiveReconciliation(CM20500FieldBuffer.CHEKBKID.Trim(), CType(CM20500FieldBuffer.Recond, ReconciledState)) Then
@@ -135,7 +135,7 @@ Friend Class CM20500Handler
             ' Results converts to Boolean here. Success is 0 and reads as False, and any other
             ' result reads as True and aborts.
             If copyFromTableBufferToTableRecord() Then Throw New myException(ErrorMessage)
-            Using cn As EvtaNex.Connection = CType(ConnCls.Clone(), EvtaNex.Connection)
+            Using cn As TWO.Connection.Connection = CType(ConnCls.Clone(), TWO.Connection.Connection)
                 Using dbCmpny As New CompanyDataDataContext(EvtaNex.Authentication.Security.ConvertToUnsecureString(cn.SecuredConnectionString))
                     cn.dbConnect(dbCmpny)
                     ' Every not-reconciled reconciliation of the checkbook is deleted, with one
@@ -164,7 +164,7 @@ Friend Class CM20500Handler
     Public Function DeleteRecords() As Results
         Try
             If Not Action = Actions.DeleteRecord Then Throw New ApplicationException("The Action State and DeleteRecords conflict in nature.")
-            Using c As EvtaNex.Connection = CType(ConnCls.Clone(), EvtaNex.Connection)
+            Using c As TWO.Connection.Connection = CType(ConnCls.Clone(), TWO.Connection.Connection)
                 Using cn As New SqlConnection With {.ConnectionString = c.ConnStr}
                     cn.Open()
                     cn.ChangeDatabase(c.Database)
@@ -188,7 +188,7 @@ Friend Class CM20500Handler
                 Throw New myException("The Reconum cannot be null or zero")
             End If
 
-            Using cn As EvtaNex.Connection = CType(ConnCls.Clone(), EvtaNex.Connection)
+            Using cn As TWO.Connection.Connection = CType(ConnCls.Clone(), TWO.Connection.Connection)
                 Using dbCmpny As New CompanyDataDataContext(EvtaNex.Authentication.Security.ConvertToUnsecureString(cn.SecuredConnectionString))
                     cn.dbConnect(dbCmpny)
                     ' A blank currency takes the company functional currency when one is defined.
@@ -224,7 +224,7 @@ Friend Class CM20500Handler
                 Throw New myException("The Reconum cannot be null or zero")
             End If
 
-            Using cn As EvtaNex.Connection = CType(ConnCls.Clone(), EvtaNex.Connection)
+            Using cn As TWO.Connection.Connection = CType(ConnCls.Clone(), TWO.Connection.Connection)
                 Using dbCmpny As New CompanyDataDataContext(EvtaNex.Authentication.Security.ConvertToUnsecureString(cn.SecuredConnectionString))
                     cn.dbConnect(dbCmpny)
                     If String.IsNullOrEmpty(CM20500FieldBuffer.CURNCYID) AndAlso dbCmpny.existsCompanyFunctionalCurr Then CM20500FieldBuffer.CURNCYID = dbCmpny.getCompanyFunctionalCurr
@@ -254,7 +254,7 @@ Friend Class CM20500Handler
     Public Function getNextReconID(ByRef NextSeqNumber As Integer) As Results
         Try
             If Not Action = Actions.ReadRecord Then Throw New ApplicationException("The Action State and ReadRecord conflict in nature.")
-            Using cn As EvtaNex.Connection = CType(ConnCls.Clone(), EvtaNex.Connection)
+            Using cn As TWO.Connection.Connection = CType(ConnCls.Clone(), TWO.Connection.Connection)
                 Using dbCmpny As New CompanyDataDataContext(EvtaNex.Authentication.Security.ConvertToUnsecureString(cn.SecuredConnectionString))
                     cn.dbConnect(dbCmpny)
                     Dim q = From r In dbCmpny.CM20500s Select r.RECONUM
@@ -363,7 +363,7 @@ Friend Class CM20500Handler
     ''' </summary>
     Public Function calculateCutoffBalance(ByVal nCutOffDate As Date) As Decimal
         Try
-            Using cn As EvtaNex.Connection = CType(ConnCls.Clone(), EvtaNex.Connection)
+            Using cn As TWO.Connection.Connection = CType(ConnCls.Clone(), TWO.Connection.Connection)
                 Using dbCmpny As New CompanyDataDataContext(EvtaNex.Authentication.Security.ConvertToUnsecureString(cn.SecuredConnectionString))
                     cn.dbConnect(dbCmpny)
                     Dim CkBkTrxTypesSubtract As New List(Of CMTrxType)
@@ -438,7 +438,7 @@ Friend Class CM20500Handler
     Public Function getGPLastBankRecInfo(ByVal nCheckbookID As String) As CheckbookInfo
         Try
             Dim cm As New CheckbookInfo
-            Using cn As EvtaNex.Connection = CType(ConnCls.Clone(), EvtaNex.Connection)
+            Using cn As TWO.Connection.Connection = CType(ConnCls.Clone(), TWO.Connection.Connection)
                 Using dbCmpny As New CompanyDataDataContext(EvtaNex.Authentication.Security.ConvertToUnsecureString(cn.SecuredConnectionString))
                     cn.dbConnect(dbCmpny)
                     If dbCmpny.existsCheckbookIDs(nCheckbookID) Then

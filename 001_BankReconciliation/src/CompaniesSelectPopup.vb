@@ -5,7 +5,7 @@ Imports EvtaNex
 ''' Company, is replaced on each drop-down change, and Cancel sets it to Nothing.
 ''' </summary>
 Public Class CompaniesSelectPopup
-    Private _connection As New EvtaNex.Connection
+    Private _connection As New TWO.Connection.Connection
     Private _companydatabase As New Company
     Private _companies As New List(Of Company)
     Private _connected As Boolean = False

@@ -11,7 +11,7 @@ Partial Public Class CompanyDataDataContext
     ''' </summary>
     ''' <param name="importid">Import ID </param>
     ''' <returns></returns>
-    Public Function initToleranceSetup(importid As String, nListOfImportIDs As List(Of String), myConnCls As EvtaNex.Connection) As Integer
+    Public Function initToleranceSetup(importid As String, nListOfImportIDs As List(Of String), myConnCls As TWO.Connection.Connection) As Integer
         Try
             Using _cdb = New CompanyDataDataContext(EvtaNex.Authentication.Security.ConvertToUnsecureString(myConnCls.SecuredConnectionString))
                 myConnCls.dbConnect(_cdb)

@@ -22,7 +22,7 @@ Partial Class Login
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Dim Connection1 As EvtaNex.Connection = New EvtaNex.Connection
+        Dim Connection1 As TWO.Connection.Connection = New TWO.Connection.Connection
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(Login))
         Me.DravonixLogin2 = New EvtaNex.CustomControls.DravonixLogin
         Me.SuspendLayout()

@@ -36,7 +36,7 @@ Partial Class MainWindow
             Dim recNum As Decimal
             Dim trxSeqNum As Integer
 
-            Using tmpConn As EvtaNex.Connection = DirectCast(ConnCls.Clone, EvtaNex.Connection),
+            Using tmpConn As TWO.Connection.Connection = DirectCast(ConnCls.Clone, TWO.Connection.Connection),
         dbConn As New CompanyDataDataContext(EvtaNex.Authentication.Security.ConvertToUnsecureString( _
                                         tmpConn.SecuredConnectionString))
 
@@ -221,7 +221,7 @@ Partial Class MainWindow
             ' both lists plain.
             If LinkID = 0 Then Exit Sub
 
-            Using tmpConn As EvtaNex.Connection = DirectCast(ConnCls.Clone, EvtaNex.Connection),
+            Using tmpConn As TWO.Connection.Connection = DirectCast(ConnCls.Clone, TWO.Connection.Connection),
            dbConn As CompanyDataDataContext = New CompanyDataDataContext( _
            EvtaNex.Authentication.Security.ConvertToUnsecureString( _
                 tmpConn.SecuredConnectionString))

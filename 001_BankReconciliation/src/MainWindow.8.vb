@@ -80,7 +80,7 @@ Partial Friend Class MainWindow
 
             Try
 
-                Using CurrentConnection = CType(ConnCls.Clone, EvtaNex.Connection)
+                Using CurrentConnection = CType(ConnCls.Clone, TWO.Connection.Connection)
 
                     Using db As New CompanyDataDataContext(EvtaNex.Authentication.Security.ConvertToUnsecureString(CurrentConnection.SecuredConnectionString))
 

@@ -8,7 +8,7 @@ Partial Friend Class MainWindow
 #Region "Window Fields"
     Private _statusBar As StatusBar
     Private _accountFormat As String
-    Private _connection As New EvtaNex.Connection()
+    Private _connection As New TWO.Connection.Connection()
     Private _BankImportWorkWindowBuffer As New TWO_BankTrxImports_WORK
     Private _cm20500 As New CM20500
     Private _handlinggroup As Boolean = False
@@ -57,11 +57,11 @@ Partial Friend Class MainWindow
 
 #Region "Public Fields"
 
-    Public Property ConnCls As EvtaNex.Connection
+    Public Property ConnCls As TWO.Connection.Connection
         Get
             Return _connection
         End Get
-        Set(ByVal value As EvtaNex.Connection)
+        Set(ByVal value As TWO.Connection.Connection)
             _connection = value
         End Set
     End Property

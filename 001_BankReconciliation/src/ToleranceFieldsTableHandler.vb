@@ -11,12 +11,12 @@ Friend Class ToleranceFieldsTableHandler
     Private _action As Actions
     Private _errmessage As String
     Private _record As New TWO_Tolerance_Field
-    Private _connection As New EvtaNex.Connection
-    Public Property ConnCls() As EvtaNex.Connection
+    Private _connection As New TWO.Connection.Connection
+    Public Property ConnCls() As TWO.Connection.Connection
         Get
             Return _connection
         End Get
-        Set(ByVal value As EvtaNex.Connection)
+        Set(ByVal value As TWO.Connection.Connection)
             _connection = value
         End Set
     End Property
@@ -88,7 +88,7 @@ Friend Class ToleranceFieldsTableHandler
         Try
             If Action <> Actions.ReadRecord Then Throw New ApplicationException("The Action State and ReadRecord conflict in nature.")
 
-            Using metaDB As EvtaNex.Connection = ConnCls.Clone
+            Using metaDB As TWO.Connection.Connection = ConnCls.Clone
                 Using _CompanyDataContext = New CompanyDataDataContext(EvtaNex.Authentication.Security.ConvertToUnsecureString(metaDB.SecuredConnectionString))
                     metaDB.dbConnect(_CompanyDataContext)
 
@@ -123,7 +123,7 @@ Friend Class ToleranceFieldsTableHandler
     Public Function ReadRecord(ByVal nImportID As String, ByVal nTrxType As String, ByVal nRecordType As BankToleranceRecordTypes, ByVal nBankFieldNumber As Integer, ByVal nGPFieldName As String) As Results
         Try
             If Action <> Actions.ReadRecord Then Throw New ApplicationException("The Action State and ReadRecord conflict in nature.")
-            Using metaDB As EvtaNex.Connection = ConnCls.Clone
+            Using metaDB As TWO.Connection.Connection = ConnCls.Clone
                 Using _CompanyDataContext = New CompanyDataDataContext(EvtaNex.Authentication.Security.ConvertToUnsecureString(metaDB.SecuredConnectionString))
                     metaDB.dbConnect(_CompanyDataContext)
 
@@ -169,7 +169,7 @@ Friend Class ToleranceFieldsTableHandler
             ' Success is 0 and ErrorOccured is 1, so this condition is true only when the copy
             ' failed.
             If copyFromTableBufferToTableRecord() Then Throw New myException(ErrorMessage)
-            Using metaDB As EvtaNex.Connection = ConnCls.Clone
+            Using metaDB As TWO.Connection.Connection = ConnCls.Clone
                 Using _CompanyDataContext = New CompanyDataDataContext(EvtaNex.Authentication.Security.ConvertToUnsecureString(metaDB.SecuredConnectionString))
                     metaDB.dbConnect(_CompanyDataContext)
                     ' The stored lookup filters on three keys, and SEQNUMBR is filtered here in
@@ -202,7 +202,7 @@ Friend Class ToleranceFieldsTableHandler
         Try
             If Action <> Actions.UpdateRecord Then Throw New ApplicationException("The Action State and UpdateRecord conflict in nature.")
             If copyFromTableBufferToTableRecord() Then Throw New myException(ErrorMessage)
-            Using metaDB As EvtaNex.Connection = ConnCls.Clone
+            Using metaDB As TWO.Connection.Connection = ConnCls.Clone
                 Using _CompanyDataContext = New CompanyDataDataContext(EvtaNex.Authentication.Security.ConvertToUnsecureString(metaDB.SecuredConnectionString))
                     metaDB.dbConnect(_CompanyDataContext)
                     For Each row In From ele In _CompanyDataContext.getToleranceSetupRecordFields(ToleranceFieldBuffer.Import_ID.Trim, ToleranceFieldBuffer.TRXTYPESTRING.Trim, ToleranceFieldBuffer.RCRDTYPE) Where ele.SEQNUMBR = ToleranceFieldBuffer.SEQNUMBR Select ele
@@ -232,7 +232,7 @@ Friend Class ToleranceFieldsTableHandler
         Try
             If Action <> Actions.InsertRecord Then Throw New ApplicationException("The Action State and InsertRecord conflict in nature.")
             If copyFromTableBufferToTableRecord() Then Throw New myException(ErrorMessage)
-            Using metaDB As EvtaNex.Connection = ConnCls.Clone
+            Using metaDB As TWO.Connection.Connection = ConnCls.Clone
                 Using _CompanyDataContext = New CompanyDataDataContext(EvtaNex.Authentication.Security.ConvertToUnsecureString(metaDB.SecuredConnectionString))
                     metaDB.dbConnect(_CompanyDataContext)
                     ' A zero SEQNUMBR counts as unset and gets this fixed value. Any non-zero

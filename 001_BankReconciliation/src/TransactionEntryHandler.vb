@@ -18,7 +18,7 @@ Friend Class TransactionEntryHandler
             Try
                 Dim nDefault As Integer = 500
                 Dim NextSeqNumber As Integer = nDefault
-                Dim metaDB As EvtaNex.Connection = ConnCls.Clone
+                Dim metaDB As TWO.Connection.Connection = ConnCls.Clone
                 ' Only the cloned connection is switched to ezBankRec with a trusted user. ConnCls
                 ' keeps its own settings.
                 metaDB.Init("ezBankRec") : metaDB.TrustedUserID()
@@ -43,7 +43,7 @@ Friend Class TransactionEntryHandler
     ''' <summary>
     ''' ConnCls must be set here because getNextSequencNumber clones it.
     ''' </summary>
-    Public Sub New(ByVal nConnClass As EvtaNex.Connection)
+    Public Sub New(ByVal nConnClass As TWO.Connection.Connection)
         ConnCls = nConnClass
     End Sub
 
