@@ -22,7 +22,7 @@ Partial Public Class CompanyDataDataContext
         End If
     End Function
 
-    Public Function existsToleranceMasterField(ByVal importid As String, ByVal nTrxType As String, ByVal nRecordType As BankToleranceRecordTypes, ByVal nBankFieldNumber As Short) As Boolean
+    Public Function existsToleranceMasterFieldByBankField(ByVal importid As String, ByVal nTrxType As String, ByVal nRecordType As BankToleranceRecordTypes, ByVal nBankFieldNumber As Short) As Boolean
         Dim ds = From ele In TWO_Tolerance_Fields Where ele.Import_ID = importid.Trim And ele.TRXTYPESTRING = nTrxType.Trim And ele.RCRDTYPE = nRecordType And ele.Bank_Bank_Field_Number = nBankFieldNumber
         If ds.Take(1).Count > 0 Then
             Return True

@@ -205,6 +205,25 @@ Public Enum ReconciledState As Int16
 
     Reconciled
 
+    ''' <summary>
+    ''' The other names the code gives an open (not yet reconciled or posted) reconciliation or
+    ''' transaction; Recond is 0 for each.
+    ''' </summary>
+    Active = NotReconciled
+    OpenRec = NotReconciled
+    Ongoing = NotReconciled
+    Unreconciled = NotReconciled
+    Unposted = NotReconciled
+    inProgress = NotReconciled
+
+End Enum
+
+''' <summary>
+''' ReconStat of an imported bank line: Unknown (not cleared) or Cleared.
+''' </summary>
+Public Enum RowState As Byte
+    Unknown = 0
+    Cleared = 1
 End Enum
 
 Public Enum ListviewItemsState

@@ -150,7 +150,7 @@ Friend Class GPListView
     ''' </summary>
     ''' <param name="sender"></param>
     ''' <remarks></remarks>
-    Friend Sub SetColumnWidths(ByVal sender As DragNDrop.DragAndDropListView, columnSettings As EzBankRec.DataModel.Models.ColumnSettings)
+    Friend Sub SetColumnWidths(ByVal sender As DragNDrop.DragAndDropListView, columnSettings As EzBankRec.BAL.ColumnSettings)
         ' colSizes is read 1-based (colSizes(1) is the first column), so it needs an entry at
         ' index Columns.Count.
         Dim colSizes = columnSettings.GPColumnSizes
@@ -223,7 +223,7 @@ Friend Class GPListView
                                   , sender As DragNDrop.DragAndDropListView _
                                   , ByVal filter As FilterTypes _
                                   , ByVal restriction As String _
-                                  , processSettings As EzBankRec.BankReconciliation.Configuration.ProcessSettings)
+                                  , processSettings As EzBankRec.BAL.ProcessSettings)
 
 
         Try
@@ -278,7 +278,7 @@ Friend Class GPListView
                                 If restriction = RestrictionTypesGP.None.ToString.Trim Then
                                     '  Do Nothing as we just want all of them.
                                     tblTrxRec = From z In ctxCompData.getBankTrxRecords(nCheckBookID)
-                                ElseIf restriction = EvtaNex.[Shared].Common.GetEnumDescription(EzBankRec.Common.Descriptor.RestrictionGPTypes.Unlinked) Then
+                                ElseIf restriction = EvtaNex.[Shared].Common.GetEnumDescription(EzBankRec.Descriptor.RestrictionGPTypes.Unlinked) Then
                                     ' The Unlinked restriction returns every row with LinkID 0
                                     ' in all three filter branches, without applying the
                                     ' marked or unmarked condition.
@@ -297,7 +297,7 @@ Friend Class GPListView
                                                 Where z.ClrdAmt = z.TRXAMNT + z.DepAmt
 
 
-                                ElseIf restriction = EvtaNex.[Shared].Common.GetEnumDescription(EzBankRec.Common.Descriptor.RestrictionGPTypes.Unlinked) Then
+                                ElseIf restriction = EvtaNex.[Shared].Common.GetEnumDescription(EzBankRec.Descriptor.RestrictionGPTypes.Unlinked) Then
                                     tblTrxRec = From z In ctxCompData.getBankTrxRecords(nCheckBookID) Where z.LinkID = 0
                                 Else
                                     tblTrxRec = From z In ctxCompData.getBankTrxRecords(nCheckBookID)
@@ -311,7 +311,7 @@ Friend Class GPListView
                                     tblTrxRec = From z In ctxCompData.getBankTrxRecords(nCheckBookID)
                                                 Where z.ClrdAmt <> z.TRXAMNT + z.DepAmt
 
-                                ElseIf restriction = EvtaNex.[Shared].Common.GetEnumDescription(EzBankRec.Common.Descriptor.RestrictionGPTypes.Unlinked) Then
+                                ElseIf restriction = EvtaNex.[Shared].Common.GetEnumDescription(EzBankRec.Descriptor.RestrictionGPTypes.Unlinked) Then
                                     tblTrxRec = From z In ctxCompData.getBankTrxRecords(nCheckBookID) Where z.LinkID = 0
                                 Else
                                     tblTrxRec = From z In ctxCompData.getBankTrxRecords(nCheckBookID)

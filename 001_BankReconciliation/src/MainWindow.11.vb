@@ -41,7 +41,7 @@ Partial Friend Class MainWindow
     ''' callers can still catch it as the base type.
     ''' </summary>
     Public Class MatchingException
-        Inherits Global.EvtaNex.EzBankRec.Common.Exceptions.MatchingException
+        Inherits EzBankRec.Common.Exceptions.MatchingException
 
         Public Sub New()
         End Sub

@@ -33,7 +33,7 @@ Partial Friend Class MainWindow
         ' values play no part here.
         Dim _lnkitms As List(Of Integer) = (From sel In _values Join col In nItemsToBeColored On sel Equals col.Key Select key = col.Key).ToList
 
-        For Each itm As ListViewItem In (From _itm As ListViewItem In nListview.SelectedItems Where _lnkitms.Contains(_itm.Index))
+        For Each itm As ListViewItem In (From _itm As ListViewItem In nListview.SelectedItems.Cast(Of ListViewItem)() Where _lnkitms.Contains(_itm.Index))
             'linked records
             For Each col As ListViewItem.ListViewSubItem In itm.SubItems
                 Dim explink_siz As Single = 8.0
@@ -87,7 +87,7 @@ Partial Friend Class MainWindow
 
                     Dim _Value As Integer = Convert.ToInt32(_Key)
 
-                    Dim _list As Dictionary(Of Integer, Integer) = (From i As ListViewItem In nListview.Items.Cast(Of Object)() Where i.Index = _Value Select Index = i.Index, Seqnumber = CInt(i.SubItems(ColumnHeaderNames.TrxSeqNumber.ToString).Text)).ToDictionary(Function(k) k.Index, Function(k) k.Seqnumber)
+                    Dim _list As Dictionary(Of Integer, Integer) = (From i As ListViewItem In nListview.Items.Cast(Of ListViewItem)() Where i.Index = _Value Select Index = i.Index, Seqnumber = CInt(i.SubItems(ColumnHeaderNames.TrxSeqNumber.ToString).Text)).ToDictionary(Function(k) k.Index, Function(k) k.Seqnumber)
 
                     If _list.Count > 0 Then
                         _linkedTrx.Add(_list.Keys(0), _list.Values(0))
@@ -132,7 +132,7 @@ Partial Friend Class MainWindow
 
         Try
             Using _cnn As Connection = CType(ConnCls.Clone, Connection)
-                Using _context As EvtaNex.EzBankRec.DataModel.CompanyDataDataContext = New EvtaNex.EzBankRec.DataModel.CompanyDataDataContext(Security.ConvertToUnsecureString(_cnn.SecuredConnectionString))
+                Using _context As CompanyDataDataContext = New CompanyDataDataContext(Security.ConvertToUnsecureString(_cnn.SecuredConnectionString))
                     _context.CommandTimeout = CInt(_cnn.TimeOut)
                     _cnn.dbConnect(_context)
 

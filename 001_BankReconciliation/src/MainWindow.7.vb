@@ -19,7 +19,6 @@ Imports EvtaNex.GPAddIn.Controls
 Partial Friend Class MainWindow
 
     Inherits RibbonForm
-    Implements IMessageFilter
 
     ''' <summary>
     ''' For one checkbook and reconciliation number, drops temporary match rows whose bank line and
@@ -101,7 +100,7 @@ Partial Friend Class MainWindow
                             For Each bk In _db.getBankTrxImportsWork(nCheckbookID.Trim) _
                                               .Where(Function(r) r.LinkID <> 0) _
                                               .Select(Function(r) r) _
-                                              .Where(AddressOf _db.existsBankTrxImportsWork) _
+                                              .Where(Function(r) _db.existsBankTrxImportsWork(nCheckbookID.Trim, r.SEQNUMBR)) _
                                               .Select(Function(b) New With {b.SEQNUMBR}).Distinct
 
                                 For Each i In _db.getBankTrxImportsWork(nCheckbookID.Trim, bk.SEQNUMBR)
@@ -123,10 +122,10 @@ Partial Friend Class MainWindow
                             For Each g In _db.getBankTrxRecords(nCheckbookID, nReconNum) _
                                              .Where(Function(r) r.TRXTYPE < 101 And r.LinkID <> 0) _
                                              .Select(Function(r) r) _
-                                             .Where(AddressOf _db.existsBankTrxRecords) _
+                                             .Where(Function(r) _db.existsBankTrxRecords(nCheckbookID.Trim, r.CMRECNUM, True)) _
                                              .Select(Function(l) New With {l.CMRECNUM}).Distinct
 
-                                For Each k In _db.getBankTrxRecords(nCheckbookID.Trim, g.CMRECNUM)
+                                For Each k In _db.getBankTrxRecords(nCheckbookID.Trim, g.CMRECNUM, True)
 
                                     k.LinkID = 0
                                     k.RANKINGVALUE = 0

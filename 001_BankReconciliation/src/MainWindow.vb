@@ -12,7 +12,7 @@ Partial Friend Class MainWindow
     Private _BankImportWorkWindowBuffer As New TWO_BankTrxImports_WORK
     Private _cm20500 As New CM20500
     Private _handlinggroup As Boolean = False
-    Private _processSettings As EzBankRec.BankReconciliation.Configuration.ProcessSettings
+    Private _processSettings As EzBankRec.BAL.ProcessSettings
 
 #End Region
 
@@ -66,11 +66,11 @@ Partial Friend Class MainWindow
         End Set
     End Property
 
-    Public Property ProcessSettings As EzBankRec.BankReconciliation.Configuration.ProcessSettings
+    Public Property ProcessSettings As EzBankRec.BAL.ProcessSettings
         Get
             Return _processSettings
         End Get
-        Set(ByVal value As EzBankRec.BankReconciliation.Configuration.ProcessSettings)
+        Set(ByVal value As EzBankRec.BAL.ProcessSettings)
             _processSettings = value
         End Set
     End Property
@@ -79,7 +79,7 @@ Partial Friend Class MainWindow
 
 #Region "Constructors and Destructors"
 
-    Public Sub New(ByVal processSettings As EzBankRec.BankReconciliation.Configuration.ProcessSettings, ByVal accountFormat As String)
+    Public Sub New(ByVal processSettings As EzBankRec.BAL.ProcessSettings, ByVal accountFormat As String)
         MyBase.New()
         _accountFormat = accountFormat
         ' Field initializers run after MyBase.New, so both buffers already exist here and get

@@ -10,7 +10,7 @@ Imports System.Linq.Expressions
 
 
 <Global.System.Data.Linq.Mapping.DatabaseAttribute(Name:="TWO")> _
-Partial Friend Class CompanyDataDataContext
+Partial Public Class CompanyDataDataContext
     Inherits System.Data.Linq.DataContext
 
     Private Shared mappingSource As MappingSource = New AttributeMappingSource

@@ -4,7 +4,7 @@ Imports System.ComponentModel
 ''' events let a DataContext track edits without keeping a copy of every loaded row.
 ''' </summary>
 <Global.System.Data.Linq.Mapping.TableAttribute(Name:="dbo.SY00300")> _
-Class SY00300
+Public Class SY00300
     Implements INotifyPropertyChanging, INotifyPropertyChanged
 
     Private _SGMTNUMB As Short

@@ -11,7 +11,7 @@ Imports System.Data
 ''' therefore never seen as a change and is not sent on SubmitChanges.
 ''' </summary>
 <Global.System.Data.Linq.Mapping.TableAttribute(Name:="dbo.SY01500")>  _
-Friend Class SY01500
+Public Class SY01500
     Implements System.ComponentModel.INotifyPropertyChanging, System.ComponentModel.INotifyPropertyChanged
     
     ''' <summary>

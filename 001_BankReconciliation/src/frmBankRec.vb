@@ -1,0 +1,175 @@
+Imports TWO.EzBankRec.BAL
+
+''' <summary>
+''' The main window: the checkbook and statement header, the ERP (GP) list and the bank list with
+''' their totals, and the reconciliation panel. Its logic is MainWindow, whose methods take this
+''' form. While loading it has the user log in (Login) and choose a company
+''' (CompaniesSelectPopup); a cancel at either closes the program.
+''' </summary>
+Public Class frmBankRec
+
+    ''' <summary>Thrown by a LoginHandled handler to refuse a login.</summary>
+    Public Class myHandlerException
+        Inherits Exception
+
+        Public Sub New(message As String)
+            MyBase.New(message)
+        End Sub
+    End Class
+
+    ''' <summary>Import templates; GENERIC is the one without a template of its own.</summary>
+    Public Enum ImportType
+        GENERIC
+    End Enum
+
+    Private _connection As TWO.Connection.Connection
+    Private _loginCancelled As Boolean
+    Private _company As Company
+    Private _mainWindow As MainWindow
+    Private _reconciliation As New Reconciliation
+
+    ''' <summary>The reconciliation being worked: checkbook account, number, ending balance, cutoff dates.</summary>
+    Public Property ReconciliationInfo As Reconciliation
+        Get
+            Return _reconciliation
+        End Get
+        Set(value As Reconciliation)
+            _reconciliation = value
+        End Set
+    End Property
+
+    ''' <summary>The logged-in connection; after the company choice its Database is the company's.</summary>
+    Public ReadOnly Property ConnCls As TWO.Connection.Connection
+        Get
+            Return _connection
+        End Get
+    End Property
+
+    Public ReadOnly Property CompanyInfo As Company
+        Get
+            Return _company
+        End Get
+    End Property
+
+    Friend ReadOnly Property Window As MainWindow
+        Get
+            Return _mainWindow
+        End Get
+    End Property
+
+    Private Sub frmBankRec_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        If Not LogIn() OrElse Not ChooseCompany() Then
+            Me.Close()
+            Return
+        End If
+        OpenWindow(New ProcessSettings(), GetAccountFormat())
+    End Sub
+
+#Region "Start"
+    ''' <summary>
+    ''' Shows Login until the user is connected or cancels. A refused login closes Login with its
+    ''' reason on it; it is shown again so the user can correct the entry.
+    ''' </summary>
+    Friend Function LogIn() As Boolean
+        Using dlg As New Login
+            AddHandler dlg.LoginHandled, AddressOf Login_LoginHandled
+            AddHandler dlg.DravonixLogin2.CancelButton_Clicked, Sub(s, a) _loginCancelled = True
+            _loginCancelled = False
+            Do While _connection Is Nothing AndAlso Not _loginCancelled
+                dlg.ShowDialog()
+            Loop
+        End Using
+        Return _connection IsNot Nothing
+    End Function
+
+    Private Sub Login_LoginHandled(sender As Login, e As LoginEventArgs)
+        If Not e.Connected Then
+            Throw New myHandlerException("The login was refused.")
+        End If
+        _connection = sender.ConnClass
+    End Sub
+
+    ''' <summary>
+    ''' Lists the companies of the system database and lets the user pick one; its InterID becomes
+    ''' the connection's Database. Returns False when the user cancels.
+    ''' </summary>
+    Friend Function ChooseCompany() As Boolean
+        Using popup As New CompaniesSelectPopup With {.ConnClass = _connection, .Text = "Select a company"}
+            For Each c In popup.FillCompanyList()
+                popup.ddlCompanies.Items.Add(c.CompanyName)
+            Next
+            If popup.ddlCompanies.Items.Count > 0 Then popup.ddlCompanies.SelectedIndex = 0
+            popup.ShowDialog()
+            If popup.CompanyDatabase Is Nothing OrElse String.IsNullOrEmpty(popup.CompanyDatabase.InterID) Then Return False
+            _company = popup.CompanyDatabase
+        End Using
+        _connection.Database = _company.InterID
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' The company's GL account format from its segment setup (SY00300): one group of X per
+    ''' segment, as long as the segment, joined by dashes (e.g. XXX-XXXX-XX).
+    ''' </summary>
+    Friend Function GetAccountFormat() As String
+        Using db As New CustomToolsDravonix.CompanyDataDataContext(Security.ConvertToUnsecureString(_connection.SecuredConnectionString))
+            _connection.dbConnect(db)
+            Dim segments As New List(Of String)
+            If db.existsAccountFormatSetup() Then
+                Dim segment = db.getAccountFormatSetup(1).FirstOrDefault()
+                Do While segment IsNot Nothing
+                    segments.Add(New String("X"c, segment.LOFSGMNT))
+                    segment = db.getAccountFormatSetup(CShort(segments.Count + 1)).FirstOrDefault()
+                Loop
+            End If
+            Return String.Join("-", segments)
+        End Using
+    End Function
+
+    ''' <summary>Hands the window logic the connection and clears the window for a checkbook.</summary>
+    Friend Sub OpenWindow(processSettings As ProcessSettings, accountFormat As String)
+        _mainWindow = New MainWindow(processSettings, accountFormat) With {.ConnCls = _connection, .FormStatusBar = StatusBarGP}
+        Me.Text = String.Format("ezBank Rec - {0} ({1})", _company.CompanyName, _company.InterID)
+        _mainWindow.ClearWindow(Me)
+        StatusBarGP.Text = String.Format("Connected to {0} as {1}", _connection.Server, _connection.User)
+    End Sub
+#End Region
+
+#Region "List check handlers (attached and removed by BNK.ListviewExtensions)"
+    ''' <summary>Refuses a check whose linked lines on both lists do not total the same.</summary>
+    Friend Sub DragNDropListViewGP_ItemCheck(sender As Object, e As ItemCheckEventArgs)
+        ValidateCheck(sender, e)
+    End Sub
+
+    Friend Sub DragAndDropListViewBank_ItemCheck(sender As Object, e As ItemCheckEventArgs)
+        ValidateCheck(sender, e)
+    End Sub
+
+    ''' <summary>Marks the linked lines of both lists cleared (or not).</summary>
+    Friend Sub DragNDropListViewGP_ItemChecked(sender As Object, e As ItemCheckedEventArgs)
+        UpdateCleared(sender, e)
+    End Sub
+
+    Friend Sub DragAndDropListViewBank_ItemChecked(sender As Object, e As ItemCheckedEventArgs)
+        UpdateCleared(sender, e)
+    End Sub
+
+    Private Sub ValidateCheck(sender As Object, e As ItemCheckEventArgs)
+        Try
+            _mainWindow.ValidateMatch(sender, e, DragNDropListViewGP, DragAndDropListViewBank, StatusBarGP, StatusBarBank)
+        Catch ex As Exception
+            e.NewValue = e.CurrentValue
+            StatusBarGP.Text = ex.Message
+        End Try
+    End Sub
+
+    Private Sub UpdateCleared(sender As Object, e As ItemCheckedEventArgs)
+        Try
+            _mainWindow.UpdatedClearedAmounts(sender, e, CStr(ddlCheckbookID.SelectedItem), DragNDropListViewGP, DragAndDropListViewBank, StatusBarGP, StatusBarBank)
+        Catch ex As Exception
+            StatusBarGP.Text = ex.Message
+        End Try
+    End Sub
+#End Region
+
+End Class
