@@ -131,7 +131,7 @@ Public Class frmBankRec
         _mainWindow = New MainWindow(processSettings, accountFormat) With {.ConnCls = _connection, .FormStatusBar = StatusBarGP}
         Me.Text = String.Format("ezBank Rec - {0} ({1})", _company.CompanyName, _company.InterID)
         _mainWindow.ClearWindow(Me)
-        StatusBarGP.Text = String.Format("Connected to {0} as {1}", _connection.Server, _connection.User)
+        StatusBarGP.Text = String.Format("{0} ({1}) on {2} as {3}", _company.CompanyName, _company.InterID, _connection.Server, _connection.User)
     End Sub
 #End Region
 

@@ -21,8 +21,9 @@ Namespace My
             End Get
         End Property
 
+        ''' <summary>The ERP's system database, which lists the companies.</summary>
         <Global.System.Configuration.UserScopedSettingAttribute(),
-         Global.System.Configuration.DefaultSettingValueAttribute("")>
+         Global.System.Configuration.DefaultSettingValueAttribute("DYNAMICS")>
         Public Property EzBankRecLastSystemDatabase() As String
             Get
                 Return CType(Me("EzBankRecLastSystemDatabase"), String)
@@ -54,9 +55,12 @@ Namespace My
             End Set
         End Property
 
-        ''' <summary>The ODBC data source or server (host,port) the login control offers first.</summary>
+        ''' <summary>
+        ''' The ODBC data source or server (host,port) the login control offers first: until the user's
+        ''' own is saved, the SQL Server stand-in on this machine at scripts/start.sh's default port.
+        ''' </summary>
         <Global.System.Configuration.UserScopedSettingAttribute(),
-         Global.System.Configuration.DefaultSettingValueAttribute("")>
+         Global.System.Configuration.DefaultSettingValueAttribute("127.0.0.1,14330")>
         Public Property EzBankRecLastDSN() As String
             Get
                 Return CType(Me("EzBankRecLastDSN"), String)
