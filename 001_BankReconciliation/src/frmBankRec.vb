@@ -62,7 +62,7 @@ Public Class frmBankRec
             Me.Close()
             Return
         End If
-        OpenWindow(New ProcessSettings(), GetAccountFormat())
+        OpenWindow(New ProcessSettings(), GetAccountFormat(_connection))
     End Sub
 
 #Region "Start"
@@ -111,9 +111,9 @@ Public Class frmBankRec
     ''' The company's GL account format from its segment setup (SY00300): one group of X per
     ''' segment, as long as the segment, joined by dashes (e.g. XXX-XXXX-XX).
     ''' </summary>
-    Friend Function GetAccountFormat() As String
-        Using db As New CustomToolsDravonix.CompanyDataDataContext(Security.ConvertToUnsecureString(_connection.SecuredConnectionString))
-            _connection.dbConnect(db)
+    Friend Shared Function GetAccountFormat(ByVal connection As TWO.Connection.Connection) As String
+        Using db As New CustomToolsDravonix.CompanyDataDataContext(Security.ConvertToUnsecureString(connection.SecuredConnectionString))
+            connection.dbConnect(db)
             Dim segments As New List(Of String)
             If db.existsAccountFormatSetup() Then
                 Dim segment = db.getAccountFormatSetup(1).FirstOrDefault()
