@@ -75,7 +75,8 @@ Module Program
             Dim export = NewExport(source, fmt)
             export.DestinationType = cmlCrystal.TypeDestination.File
             export.ExportToFile = True
-            export.Filename = Path.Combine(outDir, "[@DOCID]-[@ID]-" & fmt.ToString() & "-[@YYYY][@MM][@DD].out")
+            Dim ext = {"rpt", "xls", "xls", "pdf", "rtf", "txt", "doc", "xml", "txt", "csv"}(fmt - 1)
+            export.Filename = Path.Combine(outDir, "[@DOCID]-[@ID]-" & fmt.ToString() & "-[@YYYY][@MM][@DD]." & ext)
             export.Init()
             export.openFile(conn, smtp)
             Console.WriteLine("E3 exported {0}", export.Filename)
