@@ -38,7 +38,6 @@ namespace Microsoft.Office.Interop.Outlook
         public string BCC { get; set; }
         public OlBodyFormat BodyFormat { get; set; }
         public string HTMLBody { get; set; }
-        public string Body { get; set; }
         public Attachments Attachments { get; } = new Attachments();
 
         public void Send() { Write("sent"); }
@@ -58,7 +57,7 @@ namespace Microsoft.Office.Interop.Outlook
             AddAll(m.To, To); AddAll(m.CC, CC); AddAll(m.Bcc, BCC);
             m.Subject = Subject ?? "";
             m.IsBodyHtml = BodyFormat == OlBodyFormat.olFormatHTML;
-            m.Body = m.IsBodyHtml ? HTMLBody : Body;
+            m.Body = HTMLBody;
             using (var client = new SmtpClient { DeliveryMethod = SmtpDeliveryMethod.SpecifiedPickupDirectory, PickupDirectoryLocation = dir })
                 client.Send(m);
         }
