@@ -1,5 +1,4 @@
 Imports EvtaNex.EzBankRec.DataModel.Models
-Imports TWO = EvtaNex
 Imports EzBankRec.BAL
 Imports EZLocal = EvtaNex.EzBankRec
 Imports System.Globalization
@@ -15,7 +14,7 @@ Friend Class ImportWindow
 
     Const ECRUSER As String = "ecr_user"
 #Region "Properties"
-    Private _connection As New TWO.Connection
+    Private _connection As New TWO.Connection.Connection
     Private _BankImportWorkWindowBuffer As New TWO_BankTrxImports_WORK
     Private _cm20500 As New CM20500
     Private _db As New CompanyDataDataContext(String.Empty)
@@ -50,11 +49,11 @@ Friend Class ImportWindow
         End Set
     End Property
 
-    Public Property ConnCls() As TWO.Connection
+    Public Property ConnCls() As TWO.Connection.Connection
         Get
             Return _connection
         End Get
-        Set(ByVal value As TWO.Connection)
+        Set(ByVal value As TWO.Connection.Connection)
             _connection = value
         End Set
     End Property
@@ -80,7 +79,7 @@ Friend Class ImportWindow
 
     Friend Sub GetHistoricalBankData(nCheckbookID As String, nImportID As String, sender As frmBankRec)
         Try
-            Using myConnectionClass As TWO.Connection = CType(ConnCls.Clone, TWO.Connection)
+            Using myConnectionClass As TWO.Connection.Connection = CType(ConnCls.Clone, TWO.Connection.Connection)
 
                 Dim myDB As CompanyDataDataContext = DB
                 ' DB is given a new context built from the cloned connection string. The checks
@@ -187,7 +186,7 @@ Friend Class ImportWindow
     Friend Function existsImportID(ByVal nImportID As String, ByVal nRecordType As ddlImportTypes) As Boolean
         Try
             ' Each call opens its own cloned connection, which is disposed before returning.
-            Using lConn As TWO.Connection = CType(ConnCls.Clone, TWO.Connection)
+            Using lConn As TWO.Connection.Connection = CType(ConnCls.Clone, TWO.Connection.Connection)
                 Using myDB As New CompanyDataDataContext(TWO.Authentication.Security.ConvertToUnsecureString(lConn.SecuredConnectionString))
                     lConn.dbConnect(myDB)
                     Return myDB.existsImportID(nImportID, nRecordType)
@@ -201,7 +200,7 @@ Friend Class ImportWindow
 
     Friend Sub deleteAllImportWorkTable(ByVal sender As frmBankRec)
         Try
-            Using myConnectionClass As TWO.Connection = CType(ConnCls.Clone, TWO.Connection)
+            Using myConnectionClass As TWO.Connection.Connection = CType(ConnCls.Clone, TWO.Connection.Connection)
                 EzBankRec.DAL.BankReconciliationHelper.DeleteAllImportWorkTable(myConnectionClass, sender.ddlCheckbookID.SelectedItem)
 
             End Using
@@ -213,7 +212,7 @@ Friend Class ImportWindow
     Friend Sub copyImportedToHistory(ByVal nCheckbookID As String, ByVal importID As String)
 
         Try
-            Using myConn As TWO.Connection = CType(ConnCls.Clone, TWO.Connection)
+            Using myConn As TWO.Connection.Connection = CType(ConnCls.Clone, TWO.Connection.Connection)
                 Using myDB As New CompanyDataDataContext(TWO.Authentication.Security.ConvertToUnsecureString(myConn.SecuredConnectionString))
                     Try
                         myConn.CheckConnection(myDB)
@@ -280,7 +279,7 @@ Friend Class ImportWindow
 
     Friend Sub ImportOFX(nFilename As String, sender As frmBankRec)
         Dim obj As New ProgressHelper
-        Dim p As New ProgressForm.Progress With {.Message = "Processing ofx file...", .Title = "® exBank Reconciliation", .VersionInfo = obj.Ver}
+        Dim p As New ProgressForm.ProgressDialog With {.Message = "Processing ofx file...", .Title = "® exBank Reconciliation", .VersionInfo = obj.Ver}
         ' The progress form runs on its own background thread so it keeps drawing while this
         ' thread does the import. Being a background thread, it does not keep the process alive.
         Dim th As New Thread(AddressOf p.Progress)
@@ -290,10 +289,10 @@ Friend Class ImportWindow
         Try
             Dim mCheckbookID = sender.ddlCheckbookID.SelectedItem.trim
 
-            Using lConn As TWO.Connection = CType(ConnCls.Clone, TWO.Connection)
+            Using lConn As TWO.Connection.Connection = CType(ConnCls.Clone, TWO.Connection.Connection)
                 lConn.init()
 
-                Dim ofxDocument = OfxController.OfxReader(OfxSettings.OfxTypeMappings, nFilename)
+                Dim ofxDocument = OfxController.OfxReader(OfxSettings.Mappings, nFilename)
 
                 OfxController.OFXEbrWriter(lConn,
                                            OfxSettings,
@@ -321,7 +320,7 @@ Friend Class ImportWindow
          {"REPEATPMT", "CHK"}, {"OTHER", "CHK"}}
 
             Dim obj As New ProgressHelper
-            Dim p As New ProgressForm.Progress With {.Message = "Processing text file...", .Title = "® exBank Reconciliation", .VersionInfo = obj.Ver}
+            Dim p As New ProgressForm.ProgressDialog With {.Message = "Processing text file...", .Title = "® exBank Reconciliation", .VersionInfo = obj.Ver}
             Dim th As New Thread(AddressOf p.Progress)
             th.IsBackground = True
             th.Start()
@@ -335,7 +334,7 @@ Friend Class ImportWindow
                 ' selects on it. It follows the current culture's date format with only slash,
                 ' dot, colon and space removed, so other separators remain.
                 Dim ieTxt As String = Now.ToString().Replace("/", "").Replace(".", "").Replace(":", "").Replace(" ", "")
-                Using lConn As TWO.Connection = CType(ConnCls.Clone, TWO.Connection)
+                Using lConn As TWO.Connection.Connection = CType(ConnCls.Clone, TWO.Connection.Connection)
 
                     Using myDB As New CompanyDataDataContext(TWO.Authentication.Security.ConvertToUnsecureString(lConn.SecuredConnectionString))
                         Try
@@ -374,7 +373,7 @@ Friend Class ImportWindow
                     myMSfileReader.TextFieldType = FileIO.FieldType.Delimited
                     myMSfileReader.Delimiters = delimiter
                     Dim headerSkipped As Boolean
-                    Using lConn As TWO.Connection = CType(ConnCls.Clone, TWO.Connection)
+                    Using lConn As TWO.Connection.Connection = CType(ConnCls.Clone, TWO.Connection.Connection)
 
                         Using myDB As New CompanyDataDataContext(TWO.Authentication.Security.ConvertToUnsecureString(lConn.SecuredConnectionString))
                             Try
@@ -469,7 +468,7 @@ Friend Class ImportWindow
                     End Using
                 End Using
 
-                Using lConn As TWO.Connection = CType(ConnCls.Clone, TWO.Connection)
+                Using lConn As TWO.Connection.Connection = CType(ConnCls.Clone, TWO.Connection.Connection)
                     Using myDB As New CompanyDataDataContext(TWO.Authentication.Security.ConvertToUnsecureString(lConn.SecuredConnectionString))
                         lConn.dbConnect(myDB)
                         ' Only rows carrying this file's Import_ID are copied. Rows kept by
