@@ -195,7 +195,7 @@ Partial Class MainWindow
                             gpTotals = linking.GPLinkTotals
                             bkTotals = linking.BKLinkTotals
                         Catch ex As Exception
-                            Logging.Logger.WriteLineException(ex)
+                            Logger.WriteLineException(ex)
                             Throw
                         Finally
                             RemoveHandler linking.OnMessageAlert, AddressOf Linking_OnMessageAlert
