@@ -22,9 +22,9 @@ Partial Class Login
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Dim Connection1 As EvtaNex.Connection = New EvtaNex.Connection
+        Dim Connection1 As TWO.Connection.Connection = New TWO.Connection.Connection
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(Login))
-        Me.DravonixLogin2 = New EvtaNex.CustomControls.DravonixLogin
+        Me.DravonixLogin2 = New CustomToolsDravonix.DravonixLogin
         Me.SuspendLayout()
         '
         'DravonixLogin2
@@ -80,5 +80,5 @@ Partial Class Login
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents DravonixLogin2 As EvtaNex.CustomControls.DravonixLogin
+    Friend WithEvents DravonixLogin2 As CustomToolsDravonix.DravonixLogin
 End Class
