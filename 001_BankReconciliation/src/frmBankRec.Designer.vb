@@ -45,6 +45,8 @@ Partial Class frmBankRec
         Me.lblBankList = New System.Windows.Forms.Label()
         Me.lblBankFilter = New System.Windows.Forms.Label()
         Me.DDLBankFilter = New DevComponents.DotNetBar.Controls.ComboBoxEx()
+        Me.btnImport = New DevComponents.DotNetBar.ButtonX()
+        Me.btnImportHistory = New DevComponents.DotNetBar.ButtonX()
         Me.StatusBarBank = New System.Windows.Forms.StatusBar()
         Me.lblDepositsGP = New System.Windows.Forms.Label()
         Me.lblPaymentsGP = New System.Windows.Forms.Label()
@@ -281,6 +283,8 @@ Partial Class frmBankRec
         Me.PanelHeaderBank.Dock = System.Windows.Forms.DockStyle.Top
         Me.PanelHeaderBank.Size = New System.Drawing.Size(575, 26)
         Me.PanelHeaderBank.Name = "PanelHeaderBank"
+        Me.PanelHeaderBank.Controls.Add(Me.btnImport)
+        Me.PanelHeaderBank.Controls.Add(Me.btnImportHistory)
         Me.PanelHeaderBank.Controls.Add(Me.lblBankList)
         Me.PanelHeaderBank.Controls.Add(Me.lblBankFilter)
         Me.PanelHeaderBank.Controls.Add(Me.DDLBankFilter)
@@ -306,6 +310,20 @@ Partial Class frmBankRec
         Me.DDLBankFilter.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.DDLBankFilter.Name = "DDLBankFilter"
         Me.DDLBankFilter.TabIndex = 9
+        '
+        'btnImport
+        '
+        Me.btnImport.Location = New System.Drawing.Point(150, 2)
+        Me.btnImport.Size = New System.Drawing.Size(80, 22)
+        Me.btnImport.Text = "Import..."
+        Me.btnImport.Name = "btnImport"
+        '
+        'btnImportHistory
+        '
+        Me.btnImportHistory.Location = New System.Drawing.Point(235, 2)
+        Me.btnImportHistory.Size = New System.Drawing.Size(85, 22)
+        Me.btnImportHistory.Text = "History..."
+        Me.btnImportHistory.Name = "btnImportHistory"
         '
         'StatusBarBank
         '
@@ -881,6 +899,8 @@ Partial Class frmBankRec
     Friend lblBankList As System.Windows.Forms.Label
     Friend lblBankFilter As System.Windows.Forms.Label
     Friend WithEvents DDLBankFilter As DevComponents.DotNetBar.Controls.ComboBoxEx
+    Friend WithEvents btnImport As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnImportHistory As DevComponents.DotNetBar.ButtonX
     Friend StatusBarBank As System.Windows.Forms.StatusBar
     Friend lblDepositsGP As System.Windows.Forms.Label
     Friend lblPaymentsGP As System.Windows.Forms.Label

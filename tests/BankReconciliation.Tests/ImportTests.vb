@@ -1,0 +1,240 @@
+Imports System.IO
+Imports System.Threading
+Imports BankReconciliation
+Imports DevComponents.AdvTree
+Imports TestSupport
+
+''' <summary>
+''' Importing a bank statement on the main window as the user does it, against the SQL Server
+''' stand-in: a delimited file (the canonical six columns, comma or tab) and an OFX file go into the
+''' checkbook's bank import work table, its history and the bank list; the import history lists the
+''' imports, reloads one into the bank lines and deletes one.
+''' </summary>
+Public Class ImportTests
+    Implements IClassFixture(Of SqlServerFixture)
+
+    Private Const Header As String = "Type,DocumentNumber,TrxDate,DepositAmount,PaymentAmount,Description"
+    Private ReadOnly _sql As SqlServerFixture
+    Private ReadOnly _files As New List(Of String)
+
+    Public Sub New(sql As SqlServerFixture)
+        _sql = sql
+        _sql.RunSql("DELETE FROM SY01500; INSERT INTO SY01500 (CMPANYID, CMPNYNAM, INTERID) VALUES (1, 'Fabrikam, Inc.', 'TWO')", SqlServerFixture.SystemDatabase)
+        _sql.RunSql("DELETE FROM CM00100; DELETE FROM CM20500; DELETE FROM TWO_BankTrxImports_WORK; DELETE FROM TWO_BankTrxImports_HIST;
+            INSERT INTO CM00100 (CHEKBKID, DSCRIPTN) VALUES ('FIRSTBANK', 'First Bank operating');
+            INSERT INTO CM20500 (CHEKBKID, RECONUM, Recond, StmntDate, StmntBal, CUTOFDAT) VALUES ('FIRSTBANK', 7, 0, '2026-11-30', 16000, '2026-11-30')")
+    End Sub
+
+    <Fact>
+    Public Sub CommaFile_ThreeLinesLandInTheWorkTableHistoryAndBankList()
+        Dim csv = NewFile(".csv", Header,
+                          "DEP,D1001,11/05/2026,1500.00,0,Customer deposit",
+                          "CHK,1002,11/06/2026,0,250.00,""Acme Supplies, Inc.""",
+                          "INC,INT1126,11/30/2026,1.25,0,Interest paid")
+        OnMainWindow(Sub(frm)
+                         frm.ImportFile(csv, 2)
+                         Assert.Equal("Imported " & Path.GetFileName(csv) & ".", frm.StatusBarBank.Text)
+
+                         Assert.Equal({"D1001", "1002", "INT1126"}, Cells(frm.DragAndDropListViewBank, "TrxDocNumber"))
+                         Assert.Equal({"DEP", "CHK", "INC"}, Cells(frm.DragAndDropListViewBank, "TrxType"))
+                         Assert.Equal({"Customer deposit", "Acme Supplies, Inc.", "Interest paid"}, Cells(frm.DragAndDropListViewBank, "TrxDescription"))
+                         Assert.Equal({"1,500.00", "0.00", "1.25"}, Cells(frm.DragAndDropListViewBank, "TrxDepositAmount"))
+                         Assert.Equal({"0.00", "250.00", "0.00"}, Cells(frm.DragAndDropListViewBank, "TrxPmtAmount"))
+                         frm.DragAndDropListViewBank.Items(0).Selected = True
+                         frm.DragAndDropListViewBank.Items(2).Selected = True
+                         Assert.Equal(2D, frm.txtSelectedItemCountDepBK.Value)
+                         Assert.Equal(1501.25D, frm.txtSelectedItemTotalsDepBK.Value)
+                     End Sub)
+        Assert.Equal({"1|DEP|2026-11-05|1500.00000|0.00000", "2|CHK|2026-11-06|0.00000|250.00000", "3|INC|2026-11-30|1.25000|0.00000"},
+                     Rows("SELECT SEQNUMBR, TRXTYPESTRING, TRXDATE, DepAmt, TRXAMNT FROM TWO_BankTrxImports_WORK ORDER BY SEQNUMBR"))
+        ' The history holds the same lines under the same Import ID.
+        Assert.Equal(Rows("SELECT Import_ID, SEQNUMBR, DOCNUMBR FROM TWO_BankTrxImports_WORK ORDER BY SEQNUMBR"),
+                     Rows("SELECT Import_ID, SEQNUMBR, DOCNUMBR FROM TWO_BankTrxImports_HIST ORDER BY SEQNUMBR"))
+    End Sub
+
+    <Fact>
+    Public Sub OfxFile_CheckDepositAndFeeTakeTheirMappedTypes()
+        Dim ofx = NewFile(".ofx", "OFXHEADER:100", "DATA:OFXSGML", "VERSION:102", "",
+                          "<OFX><BANKMSGSRSV1><STMTTRNRS><STMTRS><CURDEF>USD<BANKTRANLIST><DTSTART>20261101<DTEND>20261130",
+                          "<STMTTRN><TRNTYPE>CHECK<DTPOSTED>20261106120000.000[-5:EST]<TRNAMT>-250.00<FITID>20261106001<CHECKNUM>1002<NAME>ACME SUPPLIES</STMTTRN>",
+                          "<STMTTRN><TRNTYPE>DEP<DTPOSTED>20261105<TRNAMT>1500.00<FITID>20261105001<NAME>DEPOSIT</STMTTRN>",
+                          "<STMTTRN><TRNTYPE>FEE<DTPOSTED>20261130<TRNAMT>-12.50<FITID>20261130001<MEMO>MONTHLY FEE &amp; CHARGES</STMTTRN>",
+                          "</BANKTRANLIST></STMTRS></STMTTRNRS></BANKMSGSRSV1></OFX>")
+        OnMainWindow(Sub(frm)
+                         frm.ImportFile(ofx, 3)
+                         Assert.Equal("Imported " & Path.GetFileName(ofx) & ".", frm.StatusBarBank.Text)
+
+                         Assert.Equal({"CHK", "DEP", "DEC"}, Cells(frm.DragAndDropListViewBank, "TrxType"))
+                         Assert.Equal({"1002", "20261105001", "20261130001"}, Cells(frm.DragAndDropListViewBank, "TrxDocNumber"))
+                         Assert.Equal({"ACME SUPPLIES", "DEPOSIT", "MONTHLY FEE & CHARGES"}, Cells(frm.DragAndDropListViewBank, "TrxDescription"))
+                         Assert.Equal({"11/06/2026", "11/05/2026", "11/30/2026"}, Cells(frm.DragAndDropListViewBank, "TrxDate"))
+                     End Sub)
+        Assert.Equal({"1|CHK|0.00000|250.00000", "2|DEP|1500.00000|0.00000", "3|DEC|0.00000|12.50000"},
+                     Rows("SELECT SEQNUMBR, TRXTYPESTRING, DepAmt, TRXAMNT FROM TWO_BankTrxImports_WORK ORDER BY SEQNUMBR"))
+        ' Its history lines carry the open reconciliation's number.
+        Assert.Equal({"7.00000", "7.00000", "7.00000"}, Rows("SELECT RECONUM FROM TWO_BankTrxImports_HIST"))
+    End Sub
+
+    <Fact>
+    Public Sub TabFile_BadDateAndAmountTakeTheDefaults_AnExistingImportIsAppendedReplacedOrKept()
+        Dim tab = NewFile(".txt", Header.Replace(","c, vbTab),
+                          String.Join(vbTab, "CHK", "1003", "31/11/2026", "0", "n/a", "Bad date and amount"),
+                          String.Join(vbTab, "WDL", "ATM7", "11/20/2026 10:15", "", "40.00", "Cash"))
+        OnMainWindow(Sub(frm)
+                         frm.ImportFile(tab, 1)
+                         Assert.Equal({"1|CHK|1900-01-01|0.00000|0.00000", "2|WDL|2026-11-20|0.00000|40.00000"},
+                                      Rows("SELECT SEQNUMBR, TRXTYPESTRING, TRXDATE, DepAmt, TRXAMNT FROM TWO_BankTrxImports_WORK ORDER BY SEQNUMBR"))
+
+                         ' The checkbook has lines now: the user is asked to delete, cancel or append.
+                         Answer("Append")
+                         frm.ImportFile(tab, 1)
+                         Assert.Equal({"1", "2", "3", "4"}, Rows("SELECT SEQNUMBR FROM TWO_BankTrxImports_WORK ORDER BY SEQNUMBR"))
+                         Assert.Equal(4, frm.DragAndDropListViewBank.Items.Count)
+
+                         Answer("Cancel")
+                         frm.ImportFile(tab, 1)
+                         Assert.Equal("Operation cancelled at user request", frm.StatusBarBank.Text)
+                         Assert.Equal(4, Rows("SELECT SEQNUMBR FROM TWO_BankTrxImports_WORK").Length)
+
+                         Answer("Delete")
+                         frm.ImportFile(tab, 1)
+                         Assert.Equal({"1", "2"}, Rows("SELECT SEQNUMBR FROM TWO_BankTrxImports_WORK ORDER BY SEQNUMBR"))
+                     End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub History_ListsTheImports_ReloadsOneAndDeletesAnother()
+        _sql.RunSql("INSERT INTO TWO_BankTrxImports_HIST (Import_ID, CHEKBKID, SEQNUMBR, RECONUM, TRXTYPESTRING, DOCNUMBR, TRXDATE, DepAmt, TRXAMNT, DSCRIPTN, RANKINGVALUE, LinkID) VALUES
+              ('1001202610000', 'FIRSTBANK', 1, 0, 'DEP', 'D0901', '2026-10-02', 800, 0, 'October deposit', 0, 0),
+              ('1001202610000', 'FIRSTBANK', 2, 0, 'CHK', '0977', '2026-10-20', 0, 95, 'October check', 0, 0),
+              ('1101202610000', 'FIRSTBANK', 1, 0, 'CHK', '0990', '2026-11-03', 0, 120, 'November check', 0, 0)")
+        OnMainWindow(Sub(frm)
+                         Using history = frm.NewImportHistory("FIRSTBANK")
+                             history.Show()
+                             Dim tree = CType(history.Controls("AdvTreeImports"), AdvTree)
+                             Dim imports = tree.Nodes(0).Nodes.Cast(Of Node)().ToList()
+                             Assert.Equal({"1001202610000    10/02/2026    10/20/2026", "1101202610000    11/03/2026    11/03/2026"}, imports.Select(Function(n) n.Text))
+
+                             ' Selecting an import lists its lines.
+                             tree.SelectedNode = imports(0)
+                             Assert.Equal(2, imports(0).Nodes.Count)
+                             Assert.StartsWith("FIRSTBANK    DEP    D0901    October deposit", imports(0).Nodes(0).Text)
+
+                             Answer("OK")
+                             ClickButton(history, "btnReloadImport")
+                             Assert.Equal({"D0901", "0977"}, Cells(frm.DragAndDropListViewBank, "TrxDocNumber"))
+                             Assert.Equal({"1|D0901", "2|0977"}, Rows("SELECT SEQNUMBR, DOCNUMBR FROM TWO_BankTrxImports_WORK ORDER BY SEQNUMBR"))
+
+                             tree.SelectedNode = tree.Nodes(0).Nodes(1)
+                             ClickButton(history, "btnDeleteImport")
+                             Assert.Equal({"1001202610000"}, tree.Nodes(0).Nodes.Cast(Of Node)().Select(Function(n) CStr(n.Tag)))
+                             Assert.Equal({"1001202610000", "1001202610000"}, Rows("SELECT Import_ID FROM TWO_BankTrxImports_HIST"))
+
+                             ' The root is no import: nothing is deleted.
+                             tree.SelectedNode = tree.Nodes(0)
+                             ClickButton(history, "btnDeleteImport")
+                             Assert.Equal("You must select an Import ID from below.", history.Controls("StatusBarImports").Text)
+                         End Using
+                     End Sub)
+    End Sub
+
+    Private Function NewFile(extension As String, ParamArray lines As String()) As String
+        Dim name = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & extension)
+        File.WriteAllLines(name, lines)
+        _files.Add(name)
+        Return name
+    End Function
+
+    Private Function Rows(query As String) As String()
+        Dim result As New List(Of String)
+        Using cn As New Data.SqlClient.SqlConnection(_sql.ConnectionString()), cmd As New Data.SqlClient.SqlCommand(query, cn)
+            cn.Open()
+            Using r = cmd.ExecuteReader()
+                While r.Read()
+                    result.Add(String.Join("|", Enumerable.Range(0, r.FieldCount).Select(Function(i) Text(r.GetValue(i)))))
+                End While
+            End Using
+        End Using
+        Return result.ToArray()
+    End Function
+
+    Private Shared Function Text(value As Object) As String
+        If TypeOf value Is Date Then Return CDate(value).ToString("yyyy-MM-dd")
+        Return Convert.ToString(value, Globalization.CultureInfo.InvariantCulture).Trim()
+    End Function
+
+    Private Shared Function Cells(list As ListView, column As String) As String()
+        Return list.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(column).Text.Trim()).ToArray()
+    End Function
+
+    Private Shared Sub ClickButton(form As Form, name As String)
+        CType(form.Controls.Find(name, True)(0), Button).PerformClick()
+    End Sub
+
+    ''' <summary>The button the user presses on the next question or message box the program shows.</summary>
+    Private _answer As String
+
+    Private Sub Answer(button As String)
+        _answer = button
+    End Sub
+
+    ''' <summary>
+    ''' Starts the program's main form (its default instance) on a UI thread: a timer plays the user on
+    ''' Login, the company list and the program's questions; the checkbook with its open reconciliation
+    ''' is picked, then test runs on the loaded window.
+    ''' </summary>
+    Private Sub OnMainWindow(test As Action(Of frmBankRec))
+        Dim failure As Exception = Nothing
+        Dim ui As New Thread(Sub()
+                                 Try
+                                     Using timer As New Windows.Forms.Timer With {.Interval = 200}
+                                         AddHandler timer.Tick, Sub(s, e) PlayUser()
+                                         timer.Start()
+                                         Dim frm = BankReconciliation.My.MyProject.Forms.frmBankRec
+                                         Try
+                                             frm.Show()
+                                             frm.ddlCheckbookID.SelectedItem = "FIRSTBANK"
+                                             test(frm)
+                                         Finally
+                                             BankReconciliation.My.MyProject.Forms.frmBankRec = Nothing
+                                         End Try
+                                     End Using
+                                 Catch ex As Exception
+                                     failure = ex
+                                 End Try
+                             End Sub)
+        ui.SetApartmentState(ApartmentState.STA)
+        ui.Start()
+        ui.Join()
+        For Each f In _files
+            File.Delete(f)
+        Next
+        If failure IsNot Nothing Then Throw New Xunit.Sdk.XunitException(failure.ToString())
+    End Sub
+
+    Private Sub PlayUser()
+        Dim login = Application.OpenForms.OfType(Of Login)().FirstOrDefault(Function(f) f.Visible)
+        If login IsNot Nothing Then
+            login.DravonixLogin2.DSNList.Text = _sql.DataSource
+            login.DravonixLogin2.UserID = _sql.User
+            login.DravonixLogin2.Password = _sql.Password
+            login.DravonixLogin2.DefaultDatabase = SqlServerFixture.SystemDatabase
+            login.DravonixLogin2.pbLogin.PerformClick()
+        End If
+        Dim popup = Application.OpenForms.OfType(Of CompaniesSelectPopup)().FirstOrDefault(Function(f) f.Visible)
+        If popup IsNot Nothing Then popup.pbSelect.PerformClick()
+        If _answer Is Nothing Then Return
+        For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible AndAlso x.Modal).ToList()
+            Dim b = AllControls(f).OfType(Of Button)().FirstOrDefault(Function(x) x.Text.Replace("&", "") = _answer)
+            If b IsNot Nothing Then
+                _answer = Nothing
+                b.PerformClick()
+                Return
+            End If
+        Next
+    End Sub
+
+    Private Shared Function AllControls(parent As Control) As IEnumerable(Of Control)
+        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(AllControls(c)))
+    End Function
+End Class
