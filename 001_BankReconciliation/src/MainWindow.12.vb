@@ -41,6 +41,6 @@ End Class
 Class ColumnSort
     Public Property HeaderName As String
     Public Property SortSequence As Short
-    Public Property CurrentSortState As SortOrder
+    Public Property CurrentSortState As System.Windows.Forms.SortOrder
     Public Property ColumnNumber As Integer
 End Class

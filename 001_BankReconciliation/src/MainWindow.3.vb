@@ -47,7 +47,7 @@ Partial Friend Class MainWindow
     Friend Sub SetSortState(ByRef sender() As ColumnSort, ByVal e As System.Windows.Forms.ColumnClickEventArgs)
         Try
             If (From ary As ColumnSort In sender
-                Where ary.ColumnNumber = e.Column
+                Where ary.ColumnNumber = e.Column AndAlso ary.SortSequence <> 0
                 Select ary.ColumnNumber).Count = 0 Then
                 sender(e.Column).SortSequence = CShort(sender.Max(Function(ary) ary.SortSequence) + 1)
             End If
@@ -96,9 +96,9 @@ Partial Friend Class MainWindow
             ' payment when its payment amount is nonzero. A row with both amounts nonzero is
             ' counted in both. Subitems are looked up by the ColumnHeaderNames names, and CDec
             ' throws on text that is not a number, including empty text.
-            Dim DepositCount As Integer = (From s As ListViewItem In listview.CheckedItems Select s
+            Dim DepositCount As Integer = (From s As ListViewItem In listview.CheckedItems.Cast(Of ListViewItem)() Select s
                                            Where CDec(s.SubItems(ColumnHeaderNames.TrxDepositAmount.ToString).Text) <> 0D).Count
-            Dim PaymentCount As Integer = (From s As ListViewItem In listview.CheckedItems Select s
+            Dim PaymentCount As Integer = (From s As ListViewItem In listview.CheckedItems.Cast(Of ListViewItem)() Select s
                                            Where CDec(s.SubItems(ColumnHeaderNames.TrxPmtAmount.ToString).Text) <> 0D).Count
             ' Payments are reported under the Check key. Counts are returned as Decimal, the same
             ' type the totals functions use.
@@ -113,9 +113,9 @@ Partial Friend Class MainWindow
     ''' </summary>
     Friend Function SelectedItemsCount(ByVal listview As DragNDrop.DragAndDropListView) As Dictionary(Of CMTrxType, Decimal)
         Try
-            Dim DepositCount As Integer = (From s As ListViewItem In listview.SelectedItems Select s
+            Dim DepositCount As Integer = (From s As ListViewItem In listview.SelectedItems.Cast(Of ListViewItem)() Select s
                                            Where CDec(s.SubItems(ColumnHeaderNames.TrxDepositAmount.ToString).Text) <> 0D).Count
-            Dim PaymentCount As Integer = (From s As ListViewItem In listview.SelectedItems Select s
+            Dim PaymentCount As Integer = (From s As ListViewItem In listview.SelectedItems.Cast(Of ListViewItem)() Select s
                                            Where CDec(s.SubItems(ColumnHeaderNames.TrxPmtAmount.ToString).Text) <> 0D).Count
             Return New Dictionary(Of CMTrxType, Decimal) From {{CMTrxType.Deposit, DepositCount}, {CMTrxType.Check, PaymentCount}}
         Catch ex As Exception
@@ -127,8 +127,8 @@ Partial Friend Class MainWindow
         Try
             ' With nothing selected, both sums are 0. Example: selected rows with deposits 100.00
             ' and 0 and payments 0 and 25.50 give Deposit 100.00 and Check 25.50.
-            Dim DepositAmount = (From s As ListViewItem In listview.SelectedItems Select CDec(s.SubItems(ColumnHeaderNames.TrxDepositAmount.ToString).Text)).Sum()
-            Dim PaymentAmount = (From s As ListViewItem In listview.SelectedItems Select CDec(s.SubItems(ColumnHeaderNames.TrxPmtAmount.ToString).Text)).Sum()
+            Dim DepositAmount = (From s As ListViewItem In listview.SelectedItems.Cast(Of ListViewItem)() Select CDec(s.SubItems(ColumnHeaderNames.TrxDepositAmount.ToString).Text)).Sum()
+            Dim PaymentAmount = (From s As ListViewItem In listview.SelectedItems.Cast(Of ListViewItem)() Select CDec(s.SubItems(ColumnHeaderNames.TrxPmtAmount.ToString).Text)).Sum()
             Return New Dictionary(Of CMTrxType, Decimal) From {{CMTrxType.Deposit, DepositAmount}, {CMTrxType.Check, PaymentAmount}}
         Catch ex As Exception
             Throw ex
@@ -140,8 +140,8 @@ Partial Friend Class MainWindow
     ''' </summary>
     Friend Function ClearedItemsTotal(ByVal listview As DragNDrop.DragAndDropListView) As Dictionary(Of CMTrxType, Decimal)
         Try
-            Dim DepositAmount = (From s As ListViewItem In listview.CheckedItems Select CDec(s.SubItems(ColumnHeaderNames.TrxDepositAmount.ToString).Text)).Sum()
-            Dim PaymentAmount = (From s As ListViewItem In listview.CheckedItems Select CDec(s.SubItems(ColumnHeaderNames.TrxPmtAmount.ToString).Text)).Sum()
+            Dim DepositAmount = (From s As ListViewItem In listview.CheckedItems.Cast(Of ListViewItem)() Select CDec(s.SubItems(ColumnHeaderNames.TrxDepositAmount.ToString).Text)).Sum()
+            Dim PaymentAmount = (From s As ListViewItem In listview.CheckedItems.Cast(Of ListViewItem)() Select CDec(s.SubItems(ColumnHeaderNames.TrxPmtAmount.ToString).Text)).Sum()
             Return New Dictionary(Of CMTrxType, Decimal) From {{CMTrxType.Deposit, DepositAmount}, {CMTrxType.Check, PaymentAmount}}
         Catch ex As Exception
             Throw ex

@@ -45,6 +45,9 @@ Partial Class frmBankRec
         Me.lblBankList = New System.Windows.Forms.Label()
         Me.lblBankFilter = New System.Windows.Forms.Label()
         Me.DDLBankFilter = New DevComponents.DotNetBar.Controls.ComboBoxEx()
+        Me.lblGPFilter = New System.Windows.Forms.Label()
+        Me.DDLGPFilter = New DevComponents.DotNetBar.Controls.ComboBoxEx()
+        Me.btnLoadReconciliation = New DevComponents.DotNetBar.ButtonX()
         Me.StatusBarBank = New System.Windows.Forms.StatusBar()
         Me.lblDepositsGP = New System.Windows.Forms.Label()
         Me.lblPaymentsGP = New System.Windows.Forms.Label()
@@ -243,6 +246,8 @@ Partial Class frmBankRec
         Me.PanelHeaderGP.Size = New System.Drawing.Size(575, 26)
         Me.PanelHeaderGP.Name = "PanelHeaderGP"
         Me.PanelHeaderGP.Controls.Add(Me.lblGPList)
+        Me.PanelHeaderGP.Controls.Add(Me.lblGPFilter)
+        Me.PanelHeaderGP.Controls.Add(Me.DDLGPFilter)
         '
         'lblGPList
         '
@@ -306,6 +311,29 @@ Partial Class frmBankRec
         Me.DDLBankFilter.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.DDLBankFilter.Name = "DDLBankFilter"
         Me.DDLBankFilter.TabIndex = 9
+        '
+        'lblGPFilter
+        '
+        Me.lblGPFilter.Location = New System.Drawing.Point(330, 5)
+        Me.lblGPFilter.Size = New System.Drawing.Size(40, 17)
+        Me.lblGPFilter.Text = "Filter"
+        Me.lblGPFilter.Name = "lblGPFilter"
+        '
+        'DDLGPFilter
+        '
+        Me.DDLGPFilter.Location = New System.Drawing.Point(375, 2)
+        Me.DDLGPFilter.Size = New System.Drawing.Size(200, 21)
+        Me.DDLGPFilter.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.DDLGPFilter.Name = "DDLGPFilter"
+        Me.DDLGPFilter.TabIndex = 10
+        '
+        'btnLoadReconciliation
+        '
+        Me.btnLoadReconciliation.Location = New System.Drawing.Point(1010, 38)
+        Me.btnLoadReconciliation.Size = New System.Drawing.Size(90, 24)
+        Me.btnLoadReconciliation.Text = "Load"
+        Me.btnLoadReconciliation.Name = "btnLoadReconciliation"
+        Me.btnLoadReconciliation.TabIndex = 11
         '
         'StatusBarBank
         '
@@ -813,6 +841,7 @@ Partial Class frmBankRec
         Me.Controls.Add(Me.BankEndingBalance)
         Me.Controls.Add(Me.lblLastReconcileDate)
         Me.Controls.Add(Me.dtLastReconcileDate)
+        Me.Controls.Add(Me.btnLoadReconciliation)
         Me.Controls.Add(Me.PanelGP)
         Me.Controls.Add(Me.PanelBank)
         Me.Controls.Add(Me.lblDepositsGP)
@@ -881,6 +910,9 @@ Partial Class frmBankRec
     Friend lblBankList As System.Windows.Forms.Label
     Friend lblBankFilter As System.Windows.Forms.Label
     Friend WithEvents DDLBankFilter As DevComponents.DotNetBar.Controls.ComboBoxEx
+    Friend lblGPFilter As System.Windows.Forms.Label
+    Friend WithEvents DDLGPFilter As DevComponents.DotNetBar.Controls.ComboBoxEx
+    Friend WithEvents btnLoadReconciliation As DevComponents.DotNetBar.ButtonX
     Friend StatusBarBank As System.Windows.Forms.StatusBar
     Friend lblDepositsGP As System.Windows.Forms.Label
     Friend lblPaymentsGP As System.Windows.Forms.Label

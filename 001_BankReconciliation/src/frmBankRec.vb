@@ -62,7 +62,7 @@ Public Class frmBankRec
             Me.Close()
             Return
         End If
-        OpenWindow(New ProcessSettings(), GetAccountFormat(_connection))
+        OpenWindow(LoadProcessSettings(ProcessSettingsPath()), GetAccountFormat(_connection))
     End Sub
 
 #Region "Start"
@@ -126,11 +126,12 @@ Public Class frmBankRec
         End Using
     End Function
 
-    ''' <summary>Hands the window logic the connection and clears the window for a checkbook.</summary>
+    ''' <summary>Hands the window logic the connection and clears the window for a checkbook, whose list it fills.</summary>
     Friend Sub OpenWindow(processSettings As ProcessSettings, accountFormat As String)
         _mainWindow = New MainWindow(processSettings, accountFormat) With {.ConnCls = _connection, .FormStatusBar = StatusBarGP}
         Me.Text = String.Format("ezBank Rec - {0} ({1})", _company.CompanyName, _company.InterID)
         _mainWindow.ClearWindow(Me)
+        FillChoices()
         StatusBarGP.Text = String.Format("{0} ({1}) on {2} as {3}", _company.CompanyName, _company.InterID, _connection.Server, _connection.User)
     End Sub
 #End Region

@@ -35,6 +35,19 @@ Namespace DragNDrop
             End Set
         End Property
 
+        ''' <summary>
+        ''' Mono lays the column header out only while the list shows, so columns added while it was
+        ''' hidden get their header when it shows again.
+        ''' </summary>
+        Protected Overrides Sub OnVisibleChanged(e As EventArgs)
+            MyBase.OnVisibleChanged(e)
+            If Me.Visible AndAlso Me.View = View.Details Then
+                Dim style = Me.HeaderStyle
+                Me.HeaderStyle = If(style = ColumnHeaderStyle.Clickable, ColumnHeaderStyle.Nonclickable, ColumnHeaderStyle.Clickable)
+                Me.HeaderStyle = style
+            End If
+        End Sub
+
         Protected Overrides Sub OnItemDrag(e As ItemDragEventArgs)
             MyBase.OnItemDrag(e)
             If _allowReorder Then Me.DoDragDrop(Me, DragDropEffects.Move)
