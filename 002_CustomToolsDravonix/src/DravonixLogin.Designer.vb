@@ -132,8 +132,7 @@ Partial Class DravonixLogin
         '
         'DravonixLogin
         '
-        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
-        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
         Me.Controls.Add(Me.lblDSN)
         Me.Controls.Add(Me.ddlDSN)
         Me.Controls.Add(Me.lblUserID)
@@ -142,9 +141,9 @@ Partial Class DravonixLogin
         Me.Controls.Add(Me.txtPassword)
         Me.Controls.Add(Me.lblSysDatabase)
         Me.Controls.Add(Me.txtSysDatabase)
-        Me.Controls.Add(Me.lblStatus)
         Me.Controls.Add(Me.pbLogin)
         Me.Controls.Add(Me.pbCancel)
+        Me.Controls.Add(Me.lblStatus)
         Me.Name = "DravonixLogin"
         Me.Size = New System.Drawing.Size(428, 213)
         Me.ResumeLayout(False)

@@ -6,9 +6,15 @@ using System.Windows.Forms;
 
 namespace DevComponents.DotNetBar
 {
-    /// <summary>Push button (a plain Button).</summary>
+    /// <summary>Push button (a plain Button); like DotNetBar's, its image stands left of the text.</summary>
     public class ButtonX : Button
     {
+        // Only where there is an image: Mono draws no mnemonic underline beside one.
+        protected override void OnCreateControl()
+        {
+            if (Image != null) TextImageRelation = TextImageRelation.ImageBeforeText;
+            base.OnCreateControl();
+        }
         public eButtonColor ColorTable { get; set; }
         public eDotNetBarStyle Style { get; set; }
     }
