@@ -47,6 +47,9 @@ Partial Class frmBankRec
         Me.DDLBankFilter = New DevComponents.DotNetBar.Controls.ComboBoxEx()
         Me.btnImport = New DevComponents.DotNetBar.ButtonX()
         Me.btnImportHistory = New DevComponents.DotNetBar.ButtonX()
+        Me.lblGPFilter = New System.Windows.Forms.Label()
+        Me.DDLGPFilter = New DevComponents.DotNetBar.Controls.ComboBoxEx()
+        Me.btnLoadReconciliation = New DevComponents.DotNetBar.ButtonX()
         Me.StatusBarBank = New System.Windows.Forms.StatusBar()
         Me.lblDepositsGP = New System.Windows.Forms.Label()
         Me.lblPaymentsGP = New System.Windows.Forms.Label()
@@ -245,6 +248,8 @@ Partial Class frmBankRec
         Me.PanelHeaderGP.Size = New System.Drawing.Size(575, 26)
         Me.PanelHeaderGP.Name = "PanelHeaderGP"
         Me.PanelHeaderGP.Controls.Add(Me.lblGPList)
+        Me.PanelHeaderGP.Controls.Add(Me.lblGPFilter)
+        Me.PanelHeaderGP.Controls.Add(Me.DDLGPFilter)
         '
         'lblGPList
         '
@@ -324,6 +329,29 @@ Partial Class frmBankRec
         Me.btnImportHistory.Size = New System.Drawing.Size(85, 22)
         Me.btnImportHistory.Text = "History..."
         Me.btnImportHistory.Name = "btnImportHistory"
+        '
+        'lblGPFilter
+        '
+        Me.lblGPFilter.Location = New System.Drawing.Point(330, 5)
+        Me.lblGPFilter.Size = New System.Drawing.Size(40, 17)
+        Me.lblGPFilter.Text = "Filter"
+        Me.lblGPFilter.Name = "lblGPFilter"
+        '
+        'DDLGPFilter
+        '
+        Me.DDLGPFilter.Location = New System.Drawing.Point(375, 2)
+        Me.DDLGPFilter.Size = New System.Drawing.Size(200, 21)
+        Me.DDLGPFilter.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.DDLGPFilter.Name = "DDLGPFilter"
+        Me.DDLGPFilter.TabIndex = 10
+        '
+        'btnLoadReconciliation
+        '
+        Me.btnLoadReconciliation.Location = New System.Drawing.Point(1010, 38)
+        Me.btnLoadReconciliation.Size = New System.Drawing.Size(90, 24)
+        Me.btnLoadReconciliation.Text = "Load"
+        Me.btnLoadReconciliation.Name = "btnLoadReconciliation"
+        Me.btnLoadReconciliation.TabIndex = 11
         '
         'StatusBarBank
         '
@@ -831,6 +859,7 @@ Partial Class frmBankRec
         Me.Controls.Add(Me.BankEndingBalance)
         Me.Controls.Add(Me.lblLastReconcileDate)
         Me.Controls.Add(Me.dtLastReconcileDate)
+        Me.Controls.Add(Me.btnLoadReconciliation)
         Me.Controls.Add(Me.PanelGP)
         Me.Controls.Add(Me.PanelBank)
         Me.Controls.Add(Me.lblDepositsGP)
@@ -901,6 +930,9 @@ Partial Class frmBankRec
     Friend WithEvents DDLBankFilter As DevComponents.DotNetBar.Controls.ComboBoxEx
     Friend WithEvents btnImport As DevComponents.DotNetBar.ButtonX
     Friend WithEvents btnImportHistory As DevComponents.DotNetBar.ButtonX
+    Friend lblGPFilter As System.Windows.Forms.Label
+    Friend WithEvents DDLGPFilter As DevComponents.DotNetBar.Controls.ComboBoxEx
+    Friend WithEvents btnLoadReconciliation As DevComponents.DotNetBar.ButtonX
     Friend StatusBarBank As System.Windows.Forms.StatusBar
     Friend lblDepositsGP As System.Windows.Forms.Label
     Friend lblPaymentsGP As System.Windows.Forms.Label
