@@ -72,8 +72,8 @@ Partial Friend Class MainWindow
     End Sub
 
     ''' <summary>
-    ''' Returns row index to TrxSeqNumber, treating each value in the lookup groups as a row index.
-    ''' A repeated index makes Add throw, and a missing row raises "not visible".
+    ''' Returns row index to TrxSeqNumber for the rows whose TrxSeqNumber is a value in the lookup
+    ''' groups. A repeated row makes Add throw, and a missing row raises "not visible".
     ''' </summary>
     Private Function CreateListOfLinkedItems(ByVal nLinks As ILookup(Of Decimal, Decimal), ByVal nListview As DragAndDropListView) As Dictionary(Of Integer, Integer)
 
@@ -87,7 +87,7 @@ Partial Friend Class MainWindow
 
                     Dim _Value As Integer = Convert.ToInt32(_Key)
 
-                    Dim _list As Dictionary(Of Integer, Integer) = (From i As ListViewItem In nListview.Items.Cast(Of ListViewItem)() Where i.Index = _Value Select Index = i.Index, Seqnumber = CInt(i.SubItems(ColumnHeaderNames.TrxSeqNumber.ToString).Text)).ToDictionary(Function(k) k.Index, Function(k) k.Seqnumber)
+                    Dim _list As Dictionary(Of Integer, Integer) = (From i As ListViewItem In nListview.Items.Cast(Of ListViewItem)() Where CInt(i.SubItems(ColumnHeaderNames.TrxSeqNumber.ToString).Text) = _Value Select Index = i.Index, Seqnumber = CInt(i.SubItems(ColumnHeaderNames.TrxSeqNumber.ToString).Text)).ToDictionary(Function(k) k.Index, Function(k) k.Seqnumber)
 
                     If _list.Count > 0 Then
                         _linkedTrx.Add(_list.Keys(0), _list.Values(0))

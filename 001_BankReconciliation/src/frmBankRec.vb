@@ -1,4 +1,5 @@
 Imports TWO.EzBankRec.BAL
+Imports BankReconciliation.BNK
 
 ''' <summary>
 ''' The main window: the checkbook and statement header, the ERP (GP) list and the bank list with
@@ -163,12 +164,33 @@ Public Class frmBankRec
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The checked (or unchecked) line's link is marked on both lists and in the tables, with the
+    ''' check handlers detached meanwhile; a checked link whose totals differ is unmarked again.
+    ''' </summary>
     Private Sub UpdateCleared(sender As Object, e As ItemCheckedEventArgs)
+        Dim checkbookID = CStr(ddlCheckbookID.SelectedItem)
+        DragNDropListViewGP.RemoveLVCheckHandler(Me) : DragNDropListViewGP.RemoveLVCheckedHandler(Me)
+        DragAndDropListViewBank.RemoveLVCheckHandler(Me) : DragAndDropListViewBank.RemoveLVCheckedHandler(Me)
         Try
-            _mainWindow.UpdatedClearedAmounts(sender, e, CStr(ddlCheckbookID.SelectedItem), DragNDropListViewGP, DragAndDropListViewBank, StatusBarGP, StatusBarBank)
+            _mainWindow.UpdatedClearedAmounts(sender, e, checkbookID, DragNDropListViewGP, DragAndDropListViewBank, StatusBarGP, StatusBarBank)
+            If e.Item.Checked Then
+                Try
+                    _mainWindow.ValidateMatch(sender, e, DragNDropListViewGP, DragAndDropListViewBank, StatusBarGP, StatusBarBank)
+                Catch ex As MainWindow.MatchingException
+                    e.Item.Checked = False
+                    _mainWindow.UpdatedClearedAmounts(sender, e, checkbookID, DragNDropListViewGP, DragAndDropListViewBank, StatusBarGP, StatusBarBank)
+                    MessageBox.Show(ex.Message, "Error message", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                End Try
+            End If
         Catch ex As Exception
             StatusBarGP.Text = ex.Message
+        Finally
+            DragNDropListViewGP.AddLVCheckHandler(Me) : DragNDropListViewGP.AddLVCheckedHandler(Me)
+            DragAndDropListViewBank.AddLVCheckHandler(Me) : DragAndDropListViewBank.AddLVCheckedHandler(Me)
         End Try
+        _mainWindow.SetTotals(DragNDropListViewGP, Me, True)
+        _mainWindow.SetTotals(DragAndDropListViewBank, Me, False)
     End Sub
 #End Region
 
