@@ -181,7 +181,7 @@ Public Class frmBankRec
                 Catch ex As MainWindow.MatchingException
                     e.Item.Checked = False
                     _mainWindow.UpdatedClearedAmounts(sender, e, checkbookID, DragNDropListViewGP, DragAndDropListViewBank, StatusBarGP, StatusBarBank)
-                    MessageBox.Show(ex.Message, "Error message", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    StatusBarGP.Text = ex.Message
                 End Try
             End If
         Catch ex As Exception

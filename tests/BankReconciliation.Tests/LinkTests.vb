@@ -1,0 +1,244 @@
+Imports System.Data.SqlClient
+Imports System.Threading
+Imports BankReconciliation
+Imports TestSupport
+
+''' <summary>
+''' Linking GP lines with bank lines on the main window as the user does it through the pop-up
+''' menu, against the SQL Server stand-in: the link rows and link IDs written, the linked lines
+''' cleared, a difference made up by an adjustment, unlinking, a refused check, and adjustments
+''' entered and edited by hand.
+''' </summary>
+Public Class LinkTests
+    Implements IClassFixture(Of SqlServerFixture)
+
+    Private ReadOnly _sql As SqlServerFixture
+    ''' <summary>Plays the user on the adjustment form when it shows.</summary>
+    Private _onEntry As Action(Of TransactionEntry)
+
+    Public Sub New(sql As SqlServerFixture)
+        _sql = sql
+        _sql.RunSql("DELETE FROM SY01500; INSERT INTO SY01500 (CMPANYID, CMPNYNAM, INTERID) VALUES (1, 'Fabrikam, Inc.', 'TWO')", SqlServerFixture.SystemDatabase)
+        _sql.RunSql("DELETE FROM SY00300; DELETE FROM CM00100; DELETE FROM CM20200; DELETE FROM CM20500; DELETE FROM CM40100; DELETE FROM CM40101;
+            DELETE FROM TWO_BankTrxImports_WORK; DELETE FROM TWO_BankTrxRec_WORK; DELETE FROM TWO_BankTrxMatching_TEMP;
+            INSERT INTO SY00300 (SGMTNUMB, SGMTNAME, LOFSGMNT, MXLENSEG) VALUES (1, 'Division', 3, 3), (2, 'Account', 4, 4);
+            INSERT INTO CM00100 (CHEKBKID, DSCRIPTN) VALUES ('FIRSTBANK', 'First Bank operating');
+            INSERT INTO CM40100 (CMRECNUM, NXTNUM) VALUES (0, 1);
+            INSERT INTO CM40101 (CMTrxType, DOCTYNAM, DOCABREV) VALUES (101, 'Interest Income', 'INT'), (103, 'Other Expense', 'OEX');
+            INSERT INTO CM20200 (CMRECNUM, CHEKBKID, CMTrxNum, CMTrxType, TRXDATE, TRXAMNT, DSCRIPTN) VALUES
+              (1, 'FIRSTBANK', 'DEP0001', 1, '2026-11-02', 1000, 'Deposit A'),
+              (2, 'FIRSTBANK', 'CHK1001', 3, '2026-11-04', 120, 'Check Litware'),
+              (3, 'FIRSTBANK', 'CHK1002', 3, '2026-11-05', 80, 'Check Northwind'),
+              (4, 'FIRSTBANK', 'DEP0002', 1, '2026-11-08', 300, 'Deposit B');
+            INSERT INTO CM20500 (CHEKBKID, RECONUM, Recond, StmntDate, StmntBal, CUTOFDAT) VALUES ('FIRSTBANK', 7, 0, '2026-11-30', 1095, '2026-11-30');
+            INSERT INTO TWO_BankTrxImports_WORK (Import_ID, CHEKBKID, SEQNUMBR, TRXTYPESTRING, DOCNUMBR, TRXDATE, DepAmt, TRXAMNT, DSCRIPTN, LinkID, ReconStat, RANKINGVALUE) VALUES
+              ('GENERIC', 'FIRSTBANK', 1, 'DEP', 'DEP0001', '2026-11-03', 1000, 0, 'DEPOSIT', 0, 0, 0),
+              ('GENERIC', 'FIRSTBANK', 2, 'CHK', '1001', '2026-11-07', 0, 200, 'CHECKS 1001-1002', 0, 0, 0),
+              ('GENERIC', 'FIRSTBANK', 3, 'DEP', 'DEP0002', '2026-11-09', 295, 0, 'DEPOSIT', 0, 0, 0)")
+    End Sub
+
+    <Fact>
+    Public Sub Link_OneDepositWithItsBankLine_LinksAndClearsBoth()
+        OnMainWindow(Sub(frm)
+                         Dim linkID = Link(frm, {"DEP0001"}, {"DEP0001"})
+
+                         Assert.Equal(1, linkID)
+                         Assert.Equal({"1|7|0|1|1"}, Rows("SELECT LinkID, RECONUM, RCRDTYPE, GPSequenceNumber, BankSequenceNumber FROM TWO_BankTrxMatching_TEMP"))
+                         Assert.Equal({"1|1000|5"}, Rows("SELECT LinkID, ClrdAmt, RANKINGVALUE FROM TWO_BankTrxRec_WORK WHERE CMRECNUM = 1"))
+                         Assert.Equal({"1|1"}, Rows("SELECT LinkID, ReconStat FROM TWO_BankTrxImports_WORK WHERE SEQNUMBR = 1"))
+                         Assert.True(Line(frm.DragNDropListViewGP, "DEP0001").Checked)
+                         Assert.True(Line(frm.DragAndDropListViewBank, "DEP0001").Checked)
+                         Assert.Equal(1000D, frm.txtClearedTotalsDepGP.Value)
+                         Assert.Equal(1000D, frm.txtClearedTotalsDepBK.Value)
+                         Assert.Equal(0D, frm.txtDepositsDifference.Value)
+                     End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Link_TwoChecksWithOneBankLine_OneLinkClearedAndShown()
+        OnMainWindow(Sub(frm)
+                         Dim linkID = Link(frm, {"CHK1001", "CHK1002"}, {"1001"})
+
+                         Assert.Equal({"1|2|2", "1|3|2"}, Rows("SELECT LinkID, GPSequenceNumber, BankSequenceNumber FROM TWO_BankTrxMatching_TEMP ORDER BY GPSequenceNumber"))
+                         Assert.Equal({"1|120", "1|80"}, Rows("SELECT LinkID, ClrdAmt FROM TWO_BankTrxRec_WORK WHERE CMRECNUM IN (2, 3) ORDER BY CMRECNUM"))
+                         Assert.Equal(200D, frm.txtClearedTotalsPmtsGP.Value)
+                         Assert.Equal(200D, frm.txtClearedTotalsPmtBK.Value)
+                         ' Selecting one of the linked lines colours the others of its link.
+                         frm.DragNDropListViewGP.SelectedItems.Clear()
+                         frm.DragAndDropListViewBank.SelectedItems.Clear()
+                         Line(frm.DragNDropListViewGP, "CHK1001").Selected = True
+                         Assert.Equal(frmBankRec.LinkColor, Line(frm.DragNDropListViewGP, "CHK1002").BackColor)
+                         Assert.Equal(frmBankRec.LinkColor, Line(frm.DragAndDropListViewBank, "1001").BackColor)
+                         Assert.NotEqual(frmBankRec.LinkColor, Line(frm.DragNDropListViewGP, "DEP0001").BackColor)
+                     End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Link_WithADifference_TheAcceptedAdjustmentJoinsTheLink()
+        _onEntry = Sub(f) f.pbSave.PerformClick()
+        OnMainWindow(Sub(frm)
+                         Dim linkID = Link(frm, {"DEP0002"}, {"DEP0002"})
+
+                         ' 300 in the ERP, 295 at the bank: an other-expense adjustment of 5 in the link.
+                         Assert.Equal({"103|0|5|1|5|OEX000000001"}, Rows("SELECT TRXTYPE, DepAmt, TRXAMNT, LinkID, ClrdAmt, DOCNUMBR FROM TWO_BankTrxRec_WORK WHERE TRXTYPE > 100"))
+                         Assert.True(Line(frm.DragNDropListViewGP, "OEX000000001").Checked)
+                         Assert.Equal("ODec", Line(frm.DragNDropListViewGP, "OEX000000001").SubItems("TrxType").Text)
+                         Assert.True(Line(frm.DragNDropListViewGP, "DEP0002").Checked)
+                         Assert.True(Line(frm.DragAndDropListViewBank, "DEP0002").Checked)
+                         Assert.Equal({"1"}, Rows("SELECT ReconStat FROM TWO_BankTrxImports_WORK WHERE SEQNUMBR = 3"))
+                     End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Unlink_RemovesTheLinkRowsAndUnclears()
+        OnMainWindow(Sub(frm)
+                         Link(frm, {"DEP0001"}, {"DEP0001"})
+
+                         frm.DragNDropListViewGP.Focus()
+                         frm.RunPopUpOption(PopUp.Options.Unlink)
+
+                         Assert.Empty(Rows("SELECT LinkID FROM TWO_BankTrxMatching_TEMP"))
+                         Assert.Equal({"0|0"}, Rows("SELECT LinkID, ClrdAmt FROM TWO_BankTrxRec_WORK WHERE CMRECNUM = 1"))
+                         Assert.Equal({"0|0"}, Rows("SELECT LinkID, ReconStat FROM TWO_BankTrxImports_WORK WHERE SEQNUMBR = 1"))
+                         Assert.False(Line(frm.DragNDropListViewGP, "DEP0001").Checked)
+                         Assert.Equal("0", Line(frm.DragAndDropListViewBank, "DEP0001").SubItems("TrxLinkID").Text)
+                         Assert.Equal(0D, frm.txtClearedTotalsDepGP.Value)
+                     End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Check_ALinkWhoseTotalsDiffer_IsRefused()
+        _onEntry = Sub(f) f.pbCancel.PerformClick()
+        OnMainWindow(Sub(frm)
+                         Link(frm, {"DEP0002"}, {"DEP0002"})
+                         Dim gp = Line(frm.DragNDropListViewGP, "DEP0002")
+                         Assert.False(gp.Checked)
+
+                         ' The user clicks the line's box.
+                         gp.Focused = True
+                         gp.Checked = True
+
+                         Assert.False(gp.Checked)
+                         Assert.False(Line(frm.DragAndDropListViewBank, "DEP0002").Checked)
+                         Assert.Contains("do not match", frm.StatusBarGP.Text)
+                         Assert.Equal({"0"}, Rows("SELECT ClrdAmt FROM TWO_BankTrxRec_WORK WHERE CMRECNUM = 4"))
+                         Assert.Equal({"0"}, Rows("SELECT ReconStat FROM TWO_BankTrxImports_WORK WHERE SEQNUMBR = 3"))
+                     End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Adjustment_AddedThenEdited()
+        _onEntry = Sub(f)
+                       f.ddlTrxType.SelectedItem = "Int"
+                       f.txtDocNumber.Text = "INT-NOV"
+                       f.txtDescription.Text = "November interest"
+                       f.txtTrxamnt.Value = 12.5D
+                       f.pbSave.PerformClick()
+                   End Sub
+        OnMainWindow(Sub(frm)
+                         frm.RunPopUpOption(PopUp.Options.AdjustmentAdd)
+
+                         Assert.Equal({"101|12.5|0|12.5"}, Rows("SELECT TRXTYPE, DepAmt, TRXAMNT, ClrdAmt FROM TWO_BankTrxRec_WORK WHERE DOCNUMBR = 'INT-NOV'"))
+                         Dim row = Line(frm.DragNDropListViewGP, "INT-NOV")
+                         Assert.Equal("12.50", row.SubItems("TrxDepositAmount").Text)
+                         Assert.Equal(12.5D, frm.txtClearedTotalsDepGP.Value)
+
+                         _onEntry = Sub(f)
+                                        Assert.Equal("November interest", f.txtDescription.Text)
+                                        f.txtTrxamnt.Value = 15D
+                                        f.pbSave.PerformClick()
+                                    End Sub
+                         frm.DragNDropListViewGP.SelectedItems.Clear()
+                         row.Selected = True
+                         frm.RunPopUpOption(PopUp.Options.AdjustmentEdit)
+
+                         Assert.Equal({"101|15"}, Rows("SELECT TRXTYPE, DepAmt FROM TWO_BankTrxRec_WORK WHERE DOCNUMBR = 'INT-NOV'"))
+                         Assert.Equal("15.00", Line(frm.DragNDropListViewGP, "INT-NOV").SubItems("TrxDepositAmount").Text)
+                         Assert.Equal(15D, frm.txtClearedTotalsDepGP.Value)
+                     End Sub)
+    End Sub
+
+    ''' <summary>Selects the lines (by document number) in both lists and links them through the pop-up menu.</summary>
+    Private Shared Function Link(frm As frmBankRec, gpDocs As String(), bankDocs As String()) As Integer
+        frm.DragNDropListViewGP.SelectedItems.Clear()
+        frm.DragAndDropListViewBank.SelectedItems.Clear()
+        For Each d In gpDocs : Line(frm.DragNDropListViewGP, d).Selected = True : Next
+        For Each d In bankDocs : Line(frm.DragAndDropListViewBank, d).Selected = True : Next
+        frm.RunPopUpOption(PopUp.Options.Link)
+        Return CInt(Line(frm.DragAndDropListViewBank, bankDocs(0)).SubItems("TrxLinkID").Text)
+    End Function
+
+    Private Shared Function Line(list As ListView, docNumber As String) As ListViewItem
+        Return list.Items.Cast(Of ListViewItem)().Single(Function(i) i.SubItems("TrxDocNumber").Text.Trim() = docNumber)
+    End Function
+
+    ''' <summary>The rows of a query, each as its values joined by |, decimals without trailing zeros.</summary>
+    Private Function Rows(sql As String) As String()
+        Dim result As New List(Of String)
+        Using cn As New SqlConnection(_sql.ConnectionString()), cmd As New SqlCommand(sql, cn)
+            cn.Open()
+            Using r = cmd.ExecuteReader()
+                While r.Read()
+                    Dim values As New List(Of String)
+                    For i = 0 To r.FieldCount - 1
+                        Dim v = r.GetValue(i)
+                        values.Add(If(TypeOf v Is Decimal, CDec(v).ToString("0.#####", Globalization.CultureInfo.InvariantCulture), CStr(v).Trim()))
+                    Next
+                    result.Add(String.Join("|", values))
+                End While
+            End Using
+        End Using
+        Return result.ToArray()
+    End Function
+
+    ''' <summary>
+    ''' Starts the program's main form on a UI thread (a timer plays the user on Login, the company
+    ''' list and the adjustment form), picks the checkbook, whose reconciliation comes back with both
+    ''' lists, then runs test on the window.
+    ''' </summary>
+    Private Sub OnMainWindow(test As Action(Of frmBankRec))
+        Dim failure As Exception = Nothing
+        Dim ui As New Thread(Sub()
+                                 Try
+                                     Using timer As New Windows.Forms.Timer With {.Interval = 200}
+                                         AddHandler timer.Tick, Sub(s, e) PlayUser()
+                                         timer.Start()
+                                         Dim frm = BankReconciliation.My.MyProject.Forms.frmBankRec
+                                         Try
+                                             frm.Show()
+                                             frm.ddlCheckbookID.SelectedItem = "FIRSTBANK"
+                                             test(frm)
+                                         Finally
+                                             frm.Close()
+                                             BankReconciliation.My.MyProject.Forms.frmBankRec = Nothing
+                                         End Try
+                                     End Using
+                                 Catch ex As Exception
+                                     failure = ex
+                                 End Try
+                             End Sub)
+        ui.SetApartmentState(ApartmentState.STA)
+        ui.Start()
+        ui.Join()
+        If failure IsNot Nothing Then Throw New Xunit.Sdk.XunitException(failure.ToString())
+    End Sub
+
+    Private Sub PlayUser()
+        Dim login = Application.OpenForms.OfType(Of Login)().FirstOrDefault(Function(f) f.Visible)
+        If login IsNot Nothing Then
+            login.DravonixLogin2.DSNList.Text = _sql.DataSource
+            login.DravonixLogin2.UserID = _sql.User
+            login.DravonixLogin2.Password = _sql.Password
+            login.DravonixLogin2.DefaultDatabase = SqlServerFixture.SystemDatabase
+            login.DravonixLogin2.pbLogin.PerformClick()
+        End If
+        Dim popup = Application.OpenForms.OfType(Of CompaniesSelectPopup)().FirstOrDefault(Function(f) f.Visible)
+        If popup IsNot Nothing Then popup.pbSelect.PerformClick()
+        Dim entry = Application.OpenForms.OfType(Of TransactionEntry)().FirstOrDefault(Function(f) f.Visible)
+        If entry IsNot Nothing AndAlso _onEntry IsNot Nothing Then
+            Dim play = _onEntry
+            _onEntry = Nothing
+            play(entry)
+        End If
+    End Sub
+End Class
