@@ -185,6 +185,8 @@ Public Class frmBankRec
                 End Try
             End If
         Catch ex As Exception
+            ' A line that cannot be cleared (not linked) does not stay checked.
+            If e.Item.Checked Then e.Item.Checked = False
             StatusBarGP.Text = ex.Message
         Finally
             DragNDropListViewGP.AddLVCheckHandler(Me) : DragNDropListViewGP.AddLVCheckedHandler(Me)
