@@ -493,7 +493,7 @@ Friend Class ReconcileWindow
         Try
             'Create The Progress Form
             Dim prg As New ProgressHelper
-            Dim wait As New ProgressForm.Progress With {.Message = "Posting Reconciliation Data", _
+            Dim wait As New ProgressForm.ProgressDialog With {.Message = "Posting Reconciliation Data", _
                                                         .Title = "®ezBank Reconciliation", _
                                                         .VersionInfo = prg.Ver}
             ' The progress form runs on its own background thread while the posting runs on
@@ -665,7 +665,7 @@ Friend Class ReconcileWindow
     ''' then the adjustments are copied, then the cleared work rows are copied to history. The
     ''' work rows are deleted only after that copy succeeds.
     ''' </summary>
-    Public Sub PostToGPTables(ByVal nCheckbookID As String, ByVal nProgressForm As ProgressForm.Progress)
+    Public Sub PostToGPTables(ByVal nCheckbookID As String, ByVal nProgressForm As ProgressForm.ProgressDialog)
         Try
             Using connectionClone As Connection = ConnCls.Clone
                 connectionClone.CheckConnection(DB)
