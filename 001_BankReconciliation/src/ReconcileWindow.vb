@@ -565,7 +565,7 @@ Friend Class ReconcileWindow
                     ' The posting step below works on its own clone of the connection.
                     DB.Connection.Close()
 
-                    Using reconcileBAL As New BAL.Reconcile(connectionClone.Clone(), recInfo.CheckbookID, reconInfoModel, Logging.Logger.Debug)
+                    Using reconcileBAL As New BAL.Reconcile(connectionClone.Clone(), recInfo.CheckbookID, reconInfoModel, Logger.Debug)
                         reconcileBAL.Process()
                     End Using
                 End Using
@@ -705,7 +705,7 @@ Friend Class ReconcileWindow
 
                             ' Every cleared row must already exist in CM20200; a missing one
                             ' stops the post with the handler's error.
-                            If updateBuff.ReadRecord = CM20200Handler.ReturnValues.Success Then
+                            If updateBuff.ReadRecord = CM20200Handler.Results.Success Then
                                 updateBuff.CM20200FieldBuffer.RECONUM = .RECONUM
                                 updateBuff.CM20200FieldBuffer.Recond = 0
                                 ' The cleared date written is the reconciliation cutoff date,
@@ -716,7 +716,7 @@ Friend Class ReconcileWindow
                                 ' Update the Reconciled Amount Field
                                 updateBuff.Action = CM20200Handler.Actions.UpdateRecord
                                 nProgressForm.MessageUpdate("Updating GP Record " & updateBuff.CM20200FieldBuffer.CMTrxNum.Trim & " as cleared.")
-                                If updateBuff.UpdateRecord <> CM20200Handler.ReturnValues.Success Then Throw New Exception(updateBuff.ErrorMessage)
+                                If updateBuff.UpdateRecord <> CM20200Handler.Results.Success Then Throw New Exception(updateBuff.ErrorMessage)
                             Else
                                 Throw New Exception(updateBuff.ErrorMessage)
                             End If
@@ -1073,11 +1073,11 @@ Friend Class ReconcileWindow
     ''' </summary>
     Public Sub HandleReconciliation(ByRef connClass As Connection, ByVal checkBookID As String)
         Try
-            Logging.Logger.WriteLine(EzBankRec.Common.Descriptor.Messages.LogStartMethod, MethodInfo.GetCurrentMethod().Name, MethodInfo.GetCurrentMethod().DeclaringType)
+            Logger.WriteLine(EzBankRec.Descriptor.Messages.LogStartMethod, MethodInfo.GetCurrentMethod().Name, MethodInfo.GetCurrentMethod().DeclaringType)
 
             EzBankRec.DataModel.Models.ReconciliationHandler.RemoveRelatedData(connClass.Clone(), checkBookID)
         Catch ex As Exception
-            Logging.Logger.WriteLineException(ex)
+            Logger.WriteLineException(ex)
         End Try
     End Sub
 

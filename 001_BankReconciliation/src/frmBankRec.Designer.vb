@@ -74,6 +74,8 @@ Partial Class frmBankRec
         Me.txtDepositsDifference = New BankReconciliation.GPStyleNumericField()
         Me.txtPaymentsDifference = New BankReconciliation.GPStyleNumericField()
         Me.PanelExReconciliation = New DevComponents.DotNetBar.PanelEx()
+        Me.btnReconcile = New DevComponents.DotNetBar.ButtonX()
+        Me.btnDeleteReconciliation = New DevComponents.DotNetBar.ButtonX()
         Me.lblReconPriorBalance = New System.Windows.Forms.Label()
         Me.txtReconPriorBalance = New BankReconciliation.GPStyleNumericField()
         Me.lblReconClearedGPPayments = New System.Windows.Forms.Label()
@@ -538,6 +540,22 @@ Partial Class frmBankRec
         Me.txtPaymentsDifference.Name = "txtPaymentsDifference"
         Me.txtPaymentsDifference.TabIndex = 27
         '
+        'btnReconcile
+        '
+        Me.btnReconcile.Location = New System.Drawing.Point(1000, 8)
+        Me.btnReconcile.Size = New System.Drawing.Size(140, 30)
+        Me.btnReconcile.Name = "btnReconcile"
+        Me.btnReconcile.Text = "Reconcile"
+        Me.btnReconcile.TabIndex = 30
+        '
+        'btnDeleteReconciliation
+        '
+        Me.btnDeleteReconciliation.Location = New System.Drawing.Point(1000, 46)
+        Me.btnDeleteReconciliation.Size = New System.Drawing.Size(140, 30)
+        Me.btnDeleteReconciliation.Name = "btnDeleteReconciliation"
+        Me.btnDeleteReconciliation.Text = "Delete Reconciliation"
+        Me.btnDeleteReconciliation.TabIndex = 31
+        '
         'PanelExReconciliation
         '
         Me.PanelExReconciliation.Location = New System.Drawing.Point(10, 562)
@@ -571,6 +589,8 @@ Partial Class frmBankRec
         Me.PanelExReconciliation.Controls.Add(Me.txtReconBKAdjustedBalanceMirror)
         Me.PanelExReconciliation.Controls.Add(Me.lblAdjBalancesDifference)
         Me.PanelExReconciliation.Controls.Add(Me.txtAdjBalancesDifference)
+        Me.PanelExReconciliation.Controls.Add(Me.btnReconcile)
+        Me.PanelExReconciliation.Controls.Add(Me.btnDeleteReconciliation)
         '
         'lblReconPriorBalance
         '
@@ -938,4 +958,6 @@ Partial Class frmBankRec
     Friend txtReconBKAdjustedBalanceMirror As BankReconciliation.GPStyleNumericField
     Friend lblAdjBalancesDifference As System.Windows.Forms.Label
     Friend txtAdjBalancesDifference As BankReconciliation.GPStyleNumericField
+    Friend WithEvents btnReconcile As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnDeleteReconciliation As DevComponents.DotNetBar.ButtonX
 End Class

@@ -166,10 +166,56 @@ Public Class frmBankRec
     Private Sub UpdateCleared(sender As Object, e As ItemCheckedEventArgs)
         Try
             _mainWindow.UpdatedClearedAmounts(sender, e, CStr(ddlCheckbookID.SelectedItem), DragNDropListViewGP, DragAndDropListViewBank, StatusBarGP, StatusBarBank)
+            PopulateReconciliation()
         Catch ex As Exception
             StatusBarGP.Text = ex.Message
         End Try
     End Sub
+#End Region
+
+#Region "Reconciliation panel, reconcile, delete (ReconcileWindow)"
+    Private _reconcileWindow As ReconcileWindow
+
+    Private ReadOnly Property Reconciler As ReconcileWindow
+        Get
+            If _reconcileWindow Is Nothing Then _reconcileWindow = New ReconcileWindow With {.ConnCls = _connection}
+            Return _reconcileWindow
+        End Get
+    End Property
+
+    ''' <summary>Fills the reconciliation panel while the checkbook shown has an unposted reconciliation.</summary>
+    Friend Sub PopulateReconciliation()
+        Dim checkbookID = CStr(ddlCheckbookID.SelectedItem)
+        If String.IsNullOrEmpty(checkbookID) Then Return
+        Using db As New CompanyDataDataContext(Security.ConvertToUnsecureString(_connection.SecuredConnectionString))
+            _connection.dbConnect(db)
+            If Not db.existsActiveReconciliation(checkbookID, ReconciledState.Unposted) Then Return
+        End Using
+        Reconciler.PopulateWindow(Me, checkbookID, dtCutoffDate.Value, dtStatementEndDate.Value)
+    End Sub
+
+    ''' <summary>Zeroes the reconciliation panel once its reconciliation is posted or deleted.</summary>
+    Private Sub ClearReconciliationPanel()
+        For Each field In PanelExReconciliation.Controls.OfType(Of GPStyleNumericField)()
+            field.Text = FormatNumber(0, 2, TriState.UseDefault, TriState.False)
+        Next
+    End Sub
+
+    ''' <summary>Posts the checkbook's reconciliation when it balances; otherwise shows why not.</summary>
+    Private Sub btnReconcile_Click(sender As Object, e As EventArgs) Handles btnReconcile.Click
+        Dim checkbookID = CStr(ddlCheckbookID.SelectedItem)
+        If String.IsNullOrEmpty(checkbookID) Then Return
+        Try
+            ReconciliationInfo.CheckbookAccountNumber = txtAccountNumber.Text
+            Reconciler.Reconcile(checkbookID, ReconciliationInfo)
+            _mainWindow.ClearWindow(Me)
+            ClearReconciliationPanel()
+            StatusBarGP.Text = String.Format("Checkbook {0}: the reconciliation was posted.", checkbookID.Trim())
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+        End Try
+    End Sub
+
 #End Region
 
 End Class

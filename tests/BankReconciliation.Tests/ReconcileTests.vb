@@ -1,0 +1,97 @@
+Imports System.Data.SqlClient
+Imports System.IO
+Imports BankReconciliation
+Imports TestSupport
+Imports TWO.Authentication
+Imports TWO.EzBankRec.DataModel.Models
+
+''' <summary>
+''' Reconcile (J8) and delete a reconciliation (J9) against the SQL Server stand-in, with the data of
+''' reconcile.sql: checkbook FIRST balances (its report exports), SECOND is another checkbook.
+''' </summary>
+Public Class ReconcileTests
+    Implements IClassFixture(Of SqlServerFixture), IDisposable
+
+    Private ReadOnly _sql As SqlServerFixture
+    Private ReadOnly _folder As String = Path.Combine(Path.GetTempPath(), "recon-" & Guid.NewGuid().ToString("N"))
+
+    Public Sub New(sql As SqlServerFixture)
+        _sql = sql
+        _sql.RunSql("DELETE FROM CM00100; DELETE FROM CM20500; DELETE FROM CM20200; DELETE FROM CM20501; DELETE FROM TWO_BankTrxRec_WORK; DELETE FROM TWO_BankTrxRec_HIST; DELETE FROM TWO_BankTrxImports_WORK; DELETE FROM TWO_BankTrxImports_HIST; DELETE FROM TWO_BankTrxMatching_TEMP; DELETE FROM TWO04905")
+        _sql.RunSql("DELETE FROM SY01500; INSERT INTO SY01500 (CMPANYID, CMPNYNAM, INTERID) VALUES (1, 'Fabrikam, Inc.', 'TWO')", SqlServerFixture.SystemDatabase)
+        Dim seed = File.ReadAllText(Path.Combine(_sql.RepoRoot, "tests", "BankReconciliation.Tests", "reconcile.sql"))
+        _sql.RunSql(seed.Replace("@DEST@", Path.Combine(_folder, "@ID [@YYYYMMDD].pdf")))
+    End Sub
+
+    <Fact>
+    Public Sub Reconcile_Balanced_PostsToTheErpMovesWorkToHistoryAndExportsTheReport()
+        Window().Reconcile("FIRST", New Reconciliation With {.CheckbookAccountNumber = "1234567"})
+
+        Assert.Equal("101:500:5:1|102:300:5:1|103:0:0:0", Rows("SELECT CMRECNUM, ClrdAmt, RECONUM, Recond FROM CM20200 WHERE CHEKBKID = 'FIRST' ORDER BY CMRECNUM"))
+        Assert.Equal("1:104:20:7:41", Rows("SELECT DSTSQNUM, CMTrxType, TRXAMNT, DSTINDX, NOTEINDX FROM CM20501 WHERE CHEKBKID = 'FIRST' AND RECONUM = 5"))
+        Assert.Equal("42", Rows("SELECT NOTEINDX FROM DYNAMICS..SY01500 WHERE INTERID = 'TWO'"))
+        Assert.Equal("1:1:500:1:300:75:20", Rows("SELECT Recond, ClrdDep, ClrdDepAmt, ClrdPay, ClrePayAmt, OUTPAYTOT, DECADJTOT FROM CM20500 WHERE CHEKBKID = 'FIRST'"))
+        Assert.Equal("1180:2024-01-31", Rows("SELECT Last_Reconciled_Balance, CONVERT(char(10), Last_Reconciled_Date, 120) FROM CM00100 WHERE CHEKBKID = 'FIRST'"))
+        Assert.Equal("0:5|101:5|102:5", Rows("SELECT CMRECNUM, RECONUM FROM TWO_BankTrxRec_HIST WHERE CHEKBKID = 'FIRST' ORDER BY CMRECNUM"))
+        Assert.Equal("1:5|2:5|3:5", Rows("SELECT SEQNUMBR, RECONUM FROM TWO_BankTrxImports_HIST WHERE CHEKBKID = 'FIRST' ORDER BY SEQNUMBR"))
+        Assert.Equal("0:0:0", Rows("SELECT (SELECT COUNT(*) FROM TWO_BankTrxRec_WORK WHERE CHEKBKID = 'FIRST'), (SELECT COUNT(*) FROM TWO_BankTrxImports_WORK WHERE CHEKBKID = 'FIRST'), (SELECT COUNT(*) FROM TWO_BankTrxMatching_TEMP WHERE RECONUM = 5)"))
+        Assert.Equal("1:1:1", Rows("SELECT (SELECT COUNT(*) FROM TWO_BankTrxRec_WORK WHERE CHEKBKID = 'SECOND'), (SELECT COUNT(*) FROM TWO_BankTrxImports_WORK WHERE CHEKBKID = 'SECOND'), (SELECT COUNT(*) FROM TWO_BankTrxMatching_TEMP WHERE RECONUM = 6)"))
+
+        Dim report = File.ReadAllText(Directory.GetFiles(_folder).Single())
+        Assert.Contains("Report: DepositsOverShort", report)
+        Assert.Contains("Format: PortableDocFormat", report)
+        Assert.Contains("Parameter: CheckBookID | Checkbook ID | StringField | FIRST", report)
+        Assert.Contains("Parameter: ReconNumber | Reconciliation number | NumberField | 5", report)
+        Assert.Contains("logon server=" & _sql.DataSource & " database=TWO user=sa", report)
+    End Sub
+
+    ''' <summary>Each of the three balance rules refuses with the code's message and changes nothing.</summary>
+    <Theory>
+    <InlineData("UPDATE TWO_BankTrxRec_WORK SET ClrdAmt = 0 WHERE CHEKBKID = 'FIRST' AND TRXTYPE = 104")>
+    <InlineData("UPDATE TWO_BankTrxImports_WORK SET ReconStat = 0 WHERE CHEKBKID = 'FIRST' AND SEQNUMBR = 3")>
+    <InlineData("UPDATE CM20500 SET StmntBal = 1200 WHERE CHEKBKID = 'FIRST'")>
+    Public Sub Reconcile_Unbalanced_IsRefusedAndPostsNothing(unbalance As String)
+        _sql.RunSql(unbalance)
+        Dim before = Snapshot()
+
+        Dim refused = Assert.ThrowsAny(Of Exception)(Sub() Window().Reconcile("FIRST", New Reconciliation With {.CheckbookAccountNumber = "1234567"}))
+
+        Assert.StartsWith("Sorry, you cannot push the reconcile into Great Plains until the GP Adjusted Balance", refused.Message)
+        Assert.Equal(before, Snapshot())
+        Assert.False(Directory.Exists(_folder))
+    End Sub
+
+    Private Function Snapshot() As String
+        Return Rows("SELECT CMRECNUM, ClrdAmt, Recond FROM CM20200 ORDER BY CMRECNUM") & "/" &
+               Rows("SELECT CHEKBKID, Recond, ClrdDepAmt FROM CM20500 ORDER BY CHEKBKID") & "/" &
+               Rows("SELECT (SELECT COUNT(*) FROM CM20501), (SELECT COUNT(*) FROM TWO_BankTrxRec_WORK), (SELECT COUNT(*) FROM TWO_BankTrxRec_HIST), (SELECT COUNT(*) FROM TWO_BankTrxImports_WORK), (SELECT COUNT(*) FROM TWO_BankTrxImports_HIST), (SELECT COUNT(*) FROM TWO_BankTrxMatching_TEMP)")
+    End Function
+
+    Private Function Window() As ReconcileWindow
+        Return New ReconcileWindow With {.ConnCls = Connect()}
+    End Function
+
+    Private Function Connect() As TWO.Connection.Connection
+        Return New TWO.Connection.Connection With {.Server = _sql.DataSource, .User = _sql.User,
+            .Password = Security.ConvertToSecureString(_sql.Password), .Database = SqlServerFixture.CompanyDatabase,
+            .SysDatabase = SqlServerFixture.SystemDatabase}
+    End Function
+
+    ''' <summary>The rows of a query, columns joined by ":" and rows by "|".</summary>
+    Private Function Rows(query As String) As String
+        Dim lines As New List(Of String)
+        Using cn As New SqlConnection(_sql.ConnectionString()), cmd As New SqlCommand(query, cn)
+            cn.Open()
+            Using r = cmd.ExecuteReader()
+                Do While r.Read()
+                    lines.Add(String.Join(":", Enumerable.Range(0, r.FieldCount).Select(Function(i) If(TypeOf r.GetValue(i) Is Decimal, CDec(r.GetValue(i)).ToString("0.##", Globalization.CultureInfo.InvariantCulture), CStr(r.GetValue(i)).Trim()))))
+                Loop
+            End Using
+        End Using
+        Return String.Join("|", lines)
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If Directory.Exists(_folder) Then Directory.Delete(_folder, True)
+    End Sub
+End Class
