@@ -5,6 +5,10 @@ Imports TestSupport
 Imports TWO.Authentication
 Imports TWO.EzBankRec.DataModel.Models
 
+' Windows Forms under Mono has one driver for all UI threads: test classes that show windows (the
+' reconcile's wait dialog, the start dialogs) hang or abort when they run at the same time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Reconcile (J8) and delete a reconciliation (J9) against the SQL Server stand-in, with the data of
 ''' reconcile.sql: checkbook FIRST balances (its report exports), SECOND is another checkbook.
