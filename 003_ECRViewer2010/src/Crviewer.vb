@@ -259,16 +259,86 @@ Imports Microsoft.Win32
     End Sub
 
     ''' <summary>
-    ''' The connection string for a DSN, from obneVex's dravonixShared.DSNtoConnStr (the DSN's Server
-    ''' value in ODBC.INI, a SQL Server driver required). Results come back in connClass: ErrNumber 0
-    ''' on success, 1 when the driver is wrong, otherwise the exception message with ConnStr set to
-    ''' Nothing. No connection is opened.
+    ''' Reads the DSN's Server value from ODBC.INI and requires the SQL Native Client driver entry
+    ''' to point at sqlncli.dll. Results come back in connClass: ErrNumber 0 and "Success" on
+    ''' success, 1 when the driver is wrong, otherwise the exception message with ConnStr set to
+    ''' Nothing. A missing DSN or driver key throws here, before the Try, instead of being reported
+    ''' in the result.
     ''' </summary>
     Shared Function DSNtoConnStr(ByVal nDSN As String,
                                  ByVal nUserID As String,
                                  ByVal nPassword As String,
-                                 ByVal nDatabase As String) As obneVex.dravonixCom.connClass
-        Return obneVex.dravonixCom.dravonixShared.DSNtoConnStr(nDSN, nUserID, nPassword, nDatabase, Nothing)
+                                 ByVal nDatabase As String) As connClass
+
+        Dim mainRegKey As Microsoft.Win32.RegistryKey
+        Dim driverRegKey As Microsoft.Win32.RegistryKey
+        Dim tempServer As String
+        Dim tempDriver As String
+        mainRegKey = My.Computer.Registry.LocalMachine.OpenSubKey("SOFTWARE\ODBC\ODBC.INI\" & Trim(nDSN), False)
+        driverRegKey = My.Computer.Registry.LocalMachine.OpenSubKey("SOFTWARE\ODBC\ODBCINST.INI\SQL Native Client")
+        tempServer = mainRegKey.GetValue("Server")
+        tempDriver = driverRegKey.GetValue("Driver")
+        Dim connObj As New connClass
+        Try
+            If String.IsNullOrEmpty(nDatabase) Then Throw New ArgumentNullException(nDatabase, "Database cannot be null or empty")
+            If String.IsNullOrEmpty(nDSN) Then Throw New ArgumentNullException(nDatabase, "DSN cannot be null or empty")
+            If String.IsNullOrEmpty(tempServer) Then Throw New ArgumentNullException(nDatabase, "The driver chosen does not support a sql server.")
+            If Not tempDriver.Contains("sqlncli.dll") Then
+                connObj.ConnStr = Nothing
+                connObj.ErrNumber = 1
+                connObj.ErrMessage = "You must have the sql client driver installed on this machine for this application."
+                Return connObj
+            End If
+
+
+            Dim sqlConnStr As New System.Data.SqlClient.SqlConnectionStringBuilder
+            sqlConnStr("Server") = tempServer.Trim
+            sqlConnStr("Database") = nDatabase.Trim
+            ' User ID and password are set only when both are non-empty. Otherwise the builder
+            ' carries no credentials.
+            If String.IsNullOrEmpty(nPassword) Then
+            Else
+                If String.IsNullOrEmpty(nUserID) Then
+                Else
+                    'Us sql Server Security.
+                    sqlConnStr("Integrated Security") = False
+                    sqlConnStr.Password = nPassword.Trim
+                    sqlConnStr.UserID = nUserID.Trim
+                End If
+            End If
+            sqlConnStr("Persist Security Info") = False
+            sqlConnStr("Application Name") = My.Application.Info.Title
+
+            ' In VB an empty string equals Nothing, so an empty password also takes this branch.
+            ' For example, user "sa" with password "" gets no credentials and ";Integrated
+            ' Security=SSPI" appended.
+            If nPassword = Nothing Then 'Use trusted.
+                connObj.ConnStr = sqlConnStr.ConnectionString
+                ' Appended as raw text after the builder's output rather than through the builder.
+                connObj.ConnStr &= ";Integrated Security=SSPI"
+            Else
+                connObj.ConnStr = sqlConnStr.ConnectionString
+            End If
+
+            Try
+                connObj.Server = tempServer
+                connObj.Database = nDatabase
+                connObj.ErrMessage = "Success"
+                connObj.ErrNumber = 0
+                Return connObj
+
+            Catch ex As Exception
+                connObj.ErrMessage = ex.Message & " connStr=: " & connObj.ConnStr
+                connObj.ErrNumber = Err.Number
+                connObj.ConnStr = Nothing
+                Return connObj
+            End Try
+        Catch ex As Exception
+            connObj.ErrMessage = ex.Message & " connStr=: " & connObj.ConnStr
+            connObj.ErrNumber = Err.Number
+            connObj.ConnStr = Nothing
+            Return connObj
+        End Try
     End Function
 
     ''' <summary>

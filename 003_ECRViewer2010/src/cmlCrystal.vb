@@ -81,12 +81,12 @@ Public Class cmlCrystal
     End Enum
 
     ''' <summary>
-    ''' The viewer window's names for the client values in SendMailOptions.EmailClient: with no
-    ''' active mail client (Outlook) the mail goes by SMTP, so both are TypeEmailClient.SMTP.
+    ''' The viewer window's names for the client values in SendMailOptions.EmailClient;
+    ''' eNoActiveClient is 0, the value EmailClient has until it is set.
     ''' </summary>
     Enum eEmailClientType
-        eNoActiveClient = TypeEmailClient.SMTP
-        eSMTP = TypeEmailClient.SMTP
+        eNoActiveClient
+        eSMTP
     End Enum
 
     ''' <summary>

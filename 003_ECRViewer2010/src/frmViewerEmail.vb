@@ -390,8 +390,7 @@ Public Class frmViewerEmail
                     If vDetailForm.Canceled = False Then
                         Me.SendMailOpts.Recipients = vDetailForm.txtSendTo.Text
                         Me.SendMailOpts.CarbonCopy = vDetailForm.txtCarbonCopy.Text
-                        ' A browser without an HTML engine (Mono) has no document: the body given stays.
-                        If vDetailForm.txtMessageBody.Document IsNot Nothing Then Me.SendMailOpts.MailBodyMessage = vDetailForm.txtMessageBody.DocumentText
+                        Me.SendMailOpts.MailBodyMessage = vDetailForm.txtMessageBody.DocumentText
                         Me.SendMailOpts.Subject = vDetailForm.txtSubject.Text
                     End If
                     vDetailForm.Close()
@@ -635,7 +634,7 @@ Public Class frmViewerEmail
             If vDetailForm.Canceled = False Then
                 Me.SendMailOpts.Recipients = vDetailForm.txtSendTo.Text
                 Me.SendMailOpts.CarbonCopy = vDetailForm.txtCarbonCopy.Text
-                If vDetailForm.txtMessageBody.Document IsNot Nothing Then Me.SendMailOpts.MailBodyMessage = vDetailForm.txtMessageBody.DocumentText
+                Me.SendMailOpts.MailBodyMessage = vDetailForm.txtMessageBody.DocumentText
                 Me.SendMailOpts.Subject = vDetailForm.txtSubject.Text
             End If
             vDetailForm.Dispose()

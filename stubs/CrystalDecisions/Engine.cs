@@ -281,7 +281,6 @@ namespace CrystalDecisions.CrystalReports.Engine
         public string Name { get; set; }
         public string PromptText { get; set; }
         public FieldValueType ValueType { get; set; } = FieldValueType.StringField;
-        public ParameterValues CurrentValues { get { return _current; } }
         public void ApplyCurrentValues(ParameterValues values) { _current = values ?? new ParameterValues(); }
         internal void SetValue(object value) { _current = new ParameterValues { new ParameterDiscreteValue { Value = value } }; }
         internal string CurrentValueText

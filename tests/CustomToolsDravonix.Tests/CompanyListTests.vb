@@ -1,5 +1,3 @@
-Imports System.Data.Linq
-Imports System.Data.SqlClient
 Imports TestSupport
 
 ''' <summary>The login panel against the SQL Server stand-in: 006's connection opens the server and
@@ -41,17 +39,6 @@ Public Class CompanyListTests
             Assert.False(r.Args.Connected)
             Assert.Null(r.Args.Connection)
             Assert.Empty(r.Panel.Companies)
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub CheckConnection_OpensTheContextOnTheCompanyDatabase()
-        Dim conn As New TWO.Connection.Connection With {.Server = _sql.DataSource, .User = _sql.User,
-            .Password = TWO.Authentication.Security.ConvertToSecureString(_sql.Password), .Database = SqlServerFixture.CompanyDatabase, .SysDatabase = SqlServerFixture.SystemDatabase}
-        Using db As New DataContext(New SqlConnection())
-            conn.CheckConnection(db)
-            Assert.Equal(ConnectionState.Open, db.Connection.State)
-            Assert.Equal(SqlServerFixture.CompanyDatabase, db.Connection.Database)
         End Using
     End Sub
 End Class

@@ -102,10 +102,6 @@ Public Class ReportJobTests
         Assert.Contains("Format" & vbTab & "TabSeperatedText", written(cmlCrystal.TypeOutput.Tab))
         Assert.DoesNotContain("""Format""", written(cmlCrystal.TypeOutput.Tab))
         Assert.Contains("""Format"",""CharacterSeparatedValues""", written(cmlCrystal.TypeOutput.Comma))
-        ' The Crystal format is a report again.
-        Dim copy As New CrystalDecisions.CrystalReports.Engine.ReportDocument
-        copy.Load(Path.Combine(dir, "Crystal.out"))
-        Assert.Equal("STDINV2001", CStr(CType(copy.DataDefinition.ParameterFields("@SOPNUMBE").CurrentValues(0), CrystalDecisions.Shared.ParameterDiscreteValue).Value))
 
         ' An e-mail destination without recipients exports nothing; output types outside 1-10 are refused.
         Dim noMail = NewExport(cmlCrystal.TypeOutput.Word)

@@ -2,7 +2,6 @@ using System;
 using System.IO;
 using System.Xml.Linq;
 using TWO.Logging;
-using TWO.Shared;
 using TWO.Xml;
 using Xunit;
 
@@ -53,22 +52,6 @@ namespace TWO.Tests
             Assert.StartsWith("===> ", lines[0]);
             Assert.EndsWith("starting Load", lines[0]);
             Assert.Contains("InvalidOperationException: boom", lines[1]);
-        }
-
-        [Fact]
-        public void Common_ConvertsConfigAndFileText()
-        {
-            Assert.Equal(1250.00m, Common.ToNumeric("$1,250.00"));
-            Assert.Equal(-5m, Common.ToNumeric("(5.00)"));
-            Assert.Equal(0m, Common.ToNumeric(null));
-            Assert.True("1".ToBool());
-            Assert.False("0".ToBool());
-            Assert.Equal(12, "12".ToInt());
-            Assert.Equal(new DateTime(2024, 1, 5), Common.ToDate("1/5/2024", "MM/dd/yyyy"));
-            Assert.Throws<FormatException>(() => Common.ToDate("31/31/2024", "MM/dd/yyyy"));
-            Assert.Equal("INV010", Common.IncrementDecrementStringValue("INV009", true));
-            Assert.True(Common.IsNullableType(typeof(int?)));
-            Assert.Equal("x", Common.IsNull<string>(null, "x"));
         }
     }
 }

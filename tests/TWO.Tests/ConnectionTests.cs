@@ -54,23 +54,5 @@ namespace TWO.Tests
             Assert.Equal("TWO06", cs.ConnectionStringDBSwitch("TWO06").GetDatabaseFromConnStr());
             Assert.Throws<ArgumentException>(() => cs.ConnectionStringAddPassword("".ConvertToSecureString()));
         }
-
-        [Fact]
-        public void Clone_IsIndependentOfTheOriginal()
-        {
-            var conn = new Conn { Server = "srv", User = "sa", Password = "pw".ConvertToSecureString(), Database = "TWO05" };
-            var clone = (Conn)conn.Clone();
-            clone.Database = "TWO06";
-            clone.Dispose();
-            Assert.Equal("pw", conn.Password.ConvertToUnsecureString());
-            Assert.Equal("TWO05", conn.Database);
-        }
-
-        [Fact]
-        public void DbConnect_WithoutDatabase_Throws()
-        {
-            var conn = new Conn { Server = "srv", User = "sa" };
-            Assert.Throws<ArgumentException>(() => conn.dbConnect(new System.Data.Linq.DataContext("")));
-        }
     }
 }

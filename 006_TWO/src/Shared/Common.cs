@@ -69,13 +69,10 @@ namespace TWO.Shared {
             return attr == null ? value.ToString() : attr.Description;
         }
 
-        /// <summary>Adds or takes one from the trailing digits, keeping their width and any prefix ("INV009" → "INV010").</summary>
+        /// <summary>009's dravonixShared.incrementDecrementStringValue, giving the value back ("INV009" → "INV010").</summary>
         public static string IncrementDecrementStringValue(string value, bool increment) {
-            var text = (value ?? string.Empty).Trim();
-            int digits = text.Length - text.TrimEnd("0123456789".ToCharArray()).Length;
-            if (digits == 0) return text;
-            long number = long.Parse(text.Substring(text.Length - digits)) + (increment ? 1 : -1);
-            return text.Substring(0, text.Length - digits) + Math.Max(number, 0).ToString(new string('0', digits));
+            obneVex.dravonixCom.dravonixShared.incrementDecrementStringValue(ref value, increment);
+            return value;
         }
 
         /// <summary>
