@@ -185,7 +185,7 @@ Partial Public Class frmBankRec
         Attempt(AddressOf FillBankList, StatusBarBank)
     End Sub
 
-    Private Sub DragNDropListViewGP_ColumnClick(sender As Object, e As ColumnClickEventArgs) Handles DragNDropListViewGP.ColumnClick
+    Friend Sub DragNDropListViewGP_ColumnClick(sender As Object, e As ColumnClickEventArgs) Handles DragNDropListViewGP.ColumnClick
         If _gpSortStates Is Nothing Then Return
         Dim list = DragNDropListViewGP
         Attempt(Sub() _mainWindow.ManageGPSortStates(sender, e, _gpSortStates, list, _gpSortManager, StatusBarGP), StatusBarGP)

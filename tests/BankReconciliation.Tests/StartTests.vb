@@ -15,7 +15,7 @@ Public Class StartTests
 
     Public Sub New(sql As SqlServerFixture)
         _sql = sql
-        _sql.RunSql("DELETE FROM SY01500; INSERT INTO SY01500 (CMPANYID, CMPNYNAM, INTERID) VALUES (1, 'Fabrikam, Inc.   ', 'TWO'), (2, 'Contoso Ltd.', 'FOUR ')", SqlServerFixture.SystemDatabase)
+        _sql.RunSql("DELETE FROM SY01500; INSERT INTO SY01500 (CMPANYID, CMPNYNAM, INTERID) VALUES (1, 'Fabrikam, Inc.   ', 'FOUR'), (2, 'Contoso Ltd.', 'TWO ')", SqlServerFixture.SystemDatabase)
         _sql.RunSql("DELETE FROM SY00300; INSERT INTO SY00300 (SGMTNUMB, SGMTNAME, LOFSGMNT, MXLENSEG, USDFSGKY, MNSEGIND, SegmentWidth) VALUES (1, 'Division', 3, 3, 0, 0, ''), (2, 'Account', 4, 4, 1, 1, ''), (3, 'Department', 2, 2, 0, 0, '')")
     End Sub
 
@@ -44,7 +44,7 @@ Public Class StartTests
                        Assert.True(frm.LogIn())
                        Assert.Equal(2, logins)
                        Assert.True(frm.ChooseCompany())
-                       Assert.Equal("FOUR", frm.ConnCls.Database)
+                       Assert.Equal("TWO", frm.ConnCls.Database)
                        Assert.Equal(SqlServerFixture.SystemDatabase, frm.ConnCls.SysDatabase)
                        Assert.Equal(2, frm.CompanyInfo.CompanyID)
                        Assert.Equal("Contoso Ltd.", frm.CompanyInfo.CompanyName)
@@ -52,7 +52,7 @@ Public Class StartTests
                        frm.OpenWindow(New TWO.EzBankRec.BAL.ProcessSettings(), "XXX-XXXX-XX")
                        Assert.Same(frm.ConnCls, frm.Window.ConnCls)
                        Assert.Equal(Date.Parse("1900-01-01"), frm.dtLastReconcileDate.Value)
-                       Assert.StartsWith("Contoso Ltd. (FOUR)", frm.StatusBarGP.Text)
+                       Assert.StartsWith("Contoso Ltd. (TWO)", frm.StatusBarGP.Text)
                    End Sub)
     End Sub
 
