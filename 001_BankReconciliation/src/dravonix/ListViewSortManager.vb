@@ -6,7 +6,7 @@ Namespace dravonix
     ''' Sorts a list view by several columns at once. Each column of the list has a sorter type
     ''' (an IListViewSorter that compares two cell texts); the columns to sort by are given in
     ''' order of precedence, each with its own sort order. Creating the manager sorts the list and
-    ''' leaves it sorted that way as rows are added.
+    ''' leaves it sorted that way as rows are added; without columns it leaves the list unsorted.
     ''' </summary>
     Public Class ListViewSortManager
         Implements IComparer
@@ -21,6 +21,11 @@ Namespace dravonix
             _sorters = sorterTypes.Select(Function(t) CType(Activator.CreateInstance(t), IListViewSorter)).ToArray()
             _columns = columns
             _orders = sortOrders
+            ' With no column to sort by (the sorts were cleared) the rows keep the order they have.
+            If _columns.Length = 0 Then
+                _listView.ListViewItemSorter = Nothing
+                Return
+            End If
             _listView.ListViewItemSorter = Me
             _listView.Sort()
         End Sub
