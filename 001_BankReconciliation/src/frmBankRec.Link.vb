@@ -79,6 +79,7 @@ Partial Public Class frmBankRec
         End Try
         _mainWindow.SetTotals(DragNDropListViewGP, Me, True)
         _mainWindow.SetTotals(DragAndDropListViewBank, Me, False)
+        PopulateReconciliation()
     End Sub
 
     ''' <summary>The adjustment form for a new (cmRecNum 0) or an existing adjustment; a saved one is shown in the GP list.</summary>
