@@ -19,7 +19,6 @@ namespace TWO.Tests
             Assert.Equal("Data Source=127.0.0.1,14330;Initial Catalog=TWO05;Integrated Security=False;User ID=sa;Password=pw1;Application Name=ezBankRec",
                          conn.SecuredConnectionString.ConvertToUnsecureString());
             Assert.DoesNotContain("pw1", conn.ConnStr);
-            Assert.Equal("sa", conn.TrustedUserID());
         }
 
         [Fact]

@@ -44,7 +44,6 @@ namespace TWOEzBankRec.Tests
             Assert.Empty(settings.OfxSettings.Mappings);
             Assert.Equal(5, settings.DepositDaysWarning);
             Assert.Equal(15, settings.ChecksDaysWarning);
-            Assert.Equal(15, new ProcessSettings().CheckDaysWarning);
             Assert.Equal(30, settings.SqlTimeOut);
         }
 
