@@ -36,7 +36,7 @@ Partial Class MainWindow
             Else
                 ' Other columns' states are cleared only when one of them is sorted. A click on
                 ' the column that is already the only sorted one keeps its state.
-                If (From s As ColumnSort In columnSortState Where s.ColumnNumber <> e.Column Select s.ColumnNumber).Count >= 1 Then
+                If (From s As ColumnSort In columnSortState Where s.ColumnNumber <> e.Column AndAlso s.SortSequence <> 0 Select s.ColumnNumber).Count >= 1 Then
                     columnSortState = ClearSortStates(columnSortState, listview)
                 End If
                 SetSortState(columnSortState, e)

@@ -191,6 +191,12 @@ Partial Public Class frmBankRec
         Attempt(Sub() _mainWindow.ManageGPSortStates(sender, e, _gpSortStates, list, _gpSortManager, StatusBarGP), StatusBarGP)
     End Sub
 
+    Friend Sub DragAndDropListViewBank_ColumnClick(sender As Object, e As ColumnClickEventArgs) Handles DragAndDropListViewBank.ColumnClick
+        If _bankSortStates Is Nothing Then Return
+        Dim list = DragAndDropListViewBank
+        Attempt(Sub() _mainWindow.ManageBankSortStates(sender, e, _bankSortStates, list, _bankSortManager, StatusBarBank), StatusBarBank)
+    End Sub
+
     Private Sub DragNDropListViewGP_Totals(sender As Object, e As EventArgs) Handles DragNDropListViewGP.SelectedIndexChanged, DragNDropListViewGP.ItemChecked
         If _listsLoaded Then _mainWindow.SetTotals(DragNDropListViewGP, Me, True)
     End Sub

@@ -95,18 +95,22 @@ Public Class CheckbookTests
     End Sub
 
     <Fact>
-    Public Sub ColumnClick_SortsTheGPListByAmountThenByDate()
+    Public Sub ColumnClick_SortsTheGPListByAmountAndTheBankListByDate()
         OnMainWindow(Sub(frm)
                          frm.ddlCheckbookID.SelectedItem = "FIRSTBANK"
                          Dim gp = frm.DragNDropListViewGP
+                         Dim bank = frm.DragAndDropListViewBank
 
                          frm.DragNDropListViewGP_ColumnClick(gp, New ColumnClickEventArgs(gp.Columns("TrxPmtAmount").Index))
                          Assert.Equal({"0.00", "0.00", "250.75", "980.00"}, Cells(gp, "TrxPmtAmount"))
                          Assert.Equal("Sorting by: [Payment Amount - Asc]", frm.StatusBarGP.Text)
 
-                         frm.DragNDropListViewGP_ColumnClick(gp, New ColumnClickEventArgs(gp.Columns("TrxDate").Index))
-                         Assert.Equal({"11/03/2026", "11/05/2026", "11/12/2026", "11/14/2026"}, Cells(gp, "TrxDate"))
-                         Assert.Equal("Sorting by: [Date - Asc]", frm.StatusBarGP.Text)
+                         ' A second click on the bank list's only sorted column turns it descending.
+                         frm.DragAndDropListViewBank_ColumnClick(bank, New ColumnClickEventArgs(bank.Columns("TrxDate").Index))
+                         Assert.Equal({"11/04/2026", "11/09/2026", "11/13/2026", "11/18/2026"}, Cells(bank, "TrxDate"))
+                         frm.DragAndDropListViewBank_ColumnClick(bank, New ColumnClickEventArgs(bank.Columns("TrxDate").Index))
+                         Assert.Equal({"11/18/2026", "11/13/2026", "11/09/2026", "11/04/2026"}, Cells(bank, "TrxDate"))
+                         Assert.Equal("Sorting by: [Date - Desc]", frm.StatusBarBank.Text)
                      End Sub)
     End Sub
 
@@ -173,6 +177,7 @@ Public Class CheckbookTests
                                              timer.Stop()
                                              test(frm)
                                          Finally
+                                             frm.Close()
                                              BankReconciliation.My.MyProject.Forms.frmBankRec = Nothing
                                          End Try
                                      End Using
