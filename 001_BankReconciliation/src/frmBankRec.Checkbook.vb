@@ -185,10 +185,16 @@ Partial Public Class frmBankRec
         Attempt(AddressOf FillBankList, StatusBarBank)
     End Sub
 
-    Private Sub DragNDropListViewGP_ColumnClick(sender As Object, e As ColumnClickEventArgs) Handles DragNDropListViewGP.ColumnClick
+    Friend Sub DragNDropListViewGP_ColumnClick(sender As Object, e As ColumnClickEventArgs) Handles DragNDropListViewGP.ColumnClick
         If _gpSortStates Is Nothing Then Return
         Dim list = DragNDropListViewGP
         Attempt(Sub() _mainWindow.ManageGPSortStates(sender, e, _gpSortStates, list, _gpSortManager, StatusBarGP), StatusBarGP)
+    End Sub
+
+    Friend Sub DragAndDropListViewBank_ColumnClick(sender As Object, e As ColumnClickEventArgs) Handles DragAndDropListViewBank.ColumnClick
+        If _bankSortStates Is Nothing Then Return
+        Dim list = DragAndDropListViewBank
+        Attempt(Sub() _mainWindow.ManageBankSortStates(sender, e, _bankSortStates, list, _bankSortManager, StatusBarBank), StatusBarBank)
     End Sub
 
     Private Sub DragNDropListViewGP_Totals(sender As Object, e As EventArgs) Handles DragNDropListViewGP.SelectedIndexChanged, DragNDropListViewGP.ItemChecked

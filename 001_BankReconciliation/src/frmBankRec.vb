@@ -1,4 +1,5 @@
 Imports TWO.EzBankRec.BAL
+Imports BankReconciliation.BNK
 
 ''' <summary>
 ''' The main window: the checkbook and statement header, the ERP (GP) list and the bank list with
@@ -164,13 +165,82 @@ Public Class frmBankRec
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The checked (or unchecked) line's link is marked on both lists and in the tables, with the
+    ''' check handlers detached meanwhile; a checked link whose totals differ is unmarked again.
+    ''' </summary>
     Private Sub UpdateCleared(sender As Object, e As ItemCheckedEventArgs)
+        Dim checkbookID = CStr(ddlCheckbookID.SelectedItem)
+        DragNDropListViewGP.RemoveLVCheckHandler(Me) : DragNDropListViewGP.RemoveLVCheckedHandler(Me)
+        DragAndDropListViewBank.RemoveLVCheckHandler(Me) : DragAndDropListViewBank.RemoveLVCheckedHandler(Me)
         Try
-            _mainWindow.UpdatedClearedAmounts(sender, e, CStr(ddlCheckbookID.SelectedItem), DragNDropListViewGP, DragAndDropListViewBank, StatusBarGP, StatusBarBank)
+            _mainWindow.UpdatedClearedAmounts(sender, e, checkbookID, DragNDropListViewGP, DragAndDropListViewBank, StatusBarGP, StatusBarBank)
+            If e.Item.Checked Then
+                Try
+                    _mainWindow.ValidateMatch(sender, e, DragNDropListViewGP, DragAndDropListViewBank, StatusBarGP, StatusBarBank)
+                Catch ex As MainWindow.MatchingException
+                    e.Item.Checked = False
+                    _mainWindow.UpdatedClearedAmounts(sender, e, checkbookID, DragNDropListViewGP, DragAndDropListViewBank, StatusBarGP, StatusBarBank)
+                    StatusBarGP.Text = ex.Message
+                End Try
+            End If
+            PopulateReconciliation()
         Catch ex As Exception
+            ' A line that cannot be cleared (not linked) does not stay checked.
+            If e.Item.Checked Then e.Item.Checked = False
             StatusBarGP.Text = ex.Message
+        Finally
+            DragNDropListViewGP.AddLVCheckHandler(Me) : DragNDropListViewGP.AddLVCheckedHandler(Me)
+            DragAndDropListViewBank.AddLVCheckHandler(Me) : DragAndDropListViewBank.AddLVCheckedHandler(Me)
+        End Try
+        _mainWindow.SetTotals(DragNDropListViewGP, Me, True)
+        _mainWindow.SetTotals(DragAndDropListViewBank, Me, False)
+    End Sub
+#End Region
+
+#Region "Reconciliation panel, reconcile, delete (ReconcileWindow)"
+    Private _reconcileWindow As ReconcileWindow
+
+    Private ReadOnly Property Reconciler As ReconcileWindow
+        Get
+            If _reconcileWindow Is Nothing Then _reconcileWindow = New ReconcileWindow With {.ConnCls = _connection}
+            Return _reconcileWindow
+        End Get
+    End Property
+
+    ''' <summary>Fills the reconciliation panel while the checkbook shown has an unposted reconciliation.</summary>
+    Friend Sub PopulateReconciliation()
+        Dim checkbookID = CStr(ddlCheckbookID.SelectedItem)
+        If String.IsNullOrEmpty(checkbookID) Then Return
+        Using db As New CompanyDataDataContext(Security.ConvertToUnsecureString(_connection.SecuredConnectionString))
+            _connection.dbConnect(db)
+            If Not db.existsActiveReconciliation(checkbookID, ReconciledState.Unposted) Then Return
+        End Using
+        Reconciler.PopulateWindow(Me, checkbookID, dtCutoffDate.Value, dtStatementEndDate.Value)
+    End Sub
+
+    ''' <summary>Zeroes the reconciliation panel once its reconciliation is posted or deleted.</summary>
+    Private Sub ClearReconciliationPanel()
+        For Each field In PanelExReconciliation.Controls.OfType(Of GPStyleNumericField)()
+            field.Text = FormatNumber(0, 2, TriState.UseDefault, TriState.False)
+        Next
+    End Sub
+
+    ''' <summary>Posts the checkbook's reconciliation when it balances; otherwise shows why not.</summary>
+    Private Sub btnReconcile_Click(sender As Object, e As EventArgs) Handles btnReconcile.Click
+        Dim checkbookID = CStr(ddlCheckbookID.SelectedItem)
+        If String.IsNullOrEmpty(checkbookID) Then Return
+        Try
+            ReconciliationInfo.CheckbookAccountNumber = txtAccountNumber.Text
+            Reconciler.Reconcile(checkbookID, ReconciliationInfo)
+            _mainWindow.ClearWindow(Me)
+            ClearReconciliationPanel()
+            StatusBarGP.Text = String.Format("Checkbook {0}: the reconciliation was posted.", checkbookID.Trim())
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Try
     End Sub
+
 #End Region
 
 End Class

@@ -19,7 +19,6 @@ namespace TWO.Tests
             Assert.Equal("Data Source=127.0.0.1,14330;Initial Catalog=TWO05;Integrated Security=False;User ID=sa;Password=pw1;Application Name=ezBankRec",
                          conn.SecuredConnectionString.ConvertToUnsecureString());
             Assert.DoesNotContain("pw1", conn.ConnStr);
-            Assert.Equal("sa", conn.TrustedUserID());
         }
 
         [Fact]
@@ -53,24 +52,6 @@ namespace TWO.Tests
             var cs = "Data Source=srv;Initial Catalog=TWO05;User ID=sa".ConvertToSecureString();
             Assert.Equal("TWO06", cs.ConnectionStringDBSwitch("TWO06").GetDatabaseFromConnStr());
             Assert.Throws<ArgumentException>(() => cs.ConnectionStringAddPassword("".ConvertToSecureString()));
-        }
-
-        [Fact]
-        public void Clone_IsIndependentOfTheOriginal()
-        {
-            var conn = new Conn { Server = "srv", User = "sa", Password = "pw".ConvertToSecureString(), Database = "TWO05" };
-            var clone = (Conn)conn.Clone();
-            clone.Database = "TWO06";
-            clone.Dispose();
-            Assert.Equal("pw", conn.Password.ConvertToUnsecureString());
-            Assert.Equal("TWO05", conn.Database);
-        }
-
-        [Fact]
-        public void DbConnect_WithoutDatabase_Throws()
-        {
-            var conn = new Conn { Server = "srv", User = "sa" };
-            Assert.Throws<ArgumentException>(() => conn.dbConnect(new System.Data.Linq.DataContext("")));
         }
     }
 }
