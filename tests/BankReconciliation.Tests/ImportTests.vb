@@ -112,13 +112,13 @@ Public Class ImportTests
                          Using history = frm.NewImportHistory("FIRSTBANK")
                              history.Show()
                              Dim tree = CType(history.Controls("AdvTreeImports"), AdvTree)
-                             Dim imports = tree.Nodes(0).Nodes.Cast(Of Node)().ToList()
-                             Assert.Equal({"1001202610000    10/02/2026    10/20/2026", "1101202610000    11/03/2026    11/03/2026"}, imports.Select(Function(n) n.Text))
+                             Dim importNodes = tree.Nodes(0).Nodes.Cast(Of Node)().ToList()
+                             Assert.Equal({"1001202610000    10/02/2026    10/20/2026", "1101202610000    11/03/2026    11/03/2026"}, importNodes.Select(Function(n) n.Text))
 
                              ' Selecting an import lists its lines.
-                             tree.SelectedNode = imports(0)
-                             Assert.Equal(2, imports(0).Nodes.Count)
-                             Assert.StartsWith("FIRSTBANK    DEP    D0901    October deposit", imports(0).Nodes(0).Text)
+                             tree.SelectedNode = importNodes(0)
+                             Assert.Equal(2, importNodes(0).Nodes.Count)
+                             Assert.StartsWith("FIRSTBANK    DEP    D0901    October deposit", importNodes(0).Nodes(0).Text)
 
                              Answer("OK")
                              ClickButton(history, "btnReloadImport")
