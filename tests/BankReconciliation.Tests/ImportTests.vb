@@ -196,6 +196,7 @@ Public Class ImportTests
                                              frm.ddlCheckbookID.SelectedItem = "FIRSTBANK"
                                              test(frm)
                                          Finally
+                                             frm.Close()
                                              BankReconciliation.My.MyProject.Forms.frmBankRec = Nothing
                                          End Try
                                      End Using
