@@ -70,6 +70,15 @@ Namespace My
             End Set
         End Property
 
+        ' Mono's settings provider writes a user setting that still holds its default as an empty
+        ' value: each is set to itself before saving, so that it is written as it reads.
+        Public Overrides Sub Save()
+            For Each p As Global.System.Configuration.SettingsProperty In Me.Properties
+                If p.Attributes.Contains(GetType(Global.System.Configuration.UserScopedSettingAttribute)) Then Me(p.Name) = Me(p.Name)
+            Next
+            MyBase.Save()
+        End Sub
+
         <Global.System.Configuration.ApplicationScopedSettingAttribute(),
          Global.System.Configuration.SpecialSettingAttribute(Global.System.Configuration.SpecialSetting.ConnectionString),
          Global.System.Configuration.DefaultSettingValueAttribute("Data Source=127.0.0.1;Initial Catalog=TWO05;Integrated Security=False")>
