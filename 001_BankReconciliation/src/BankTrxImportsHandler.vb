@@ -282,7 +282,7 @@ Friend Class BankTrxImportsHandler
                 Throw New ApplicationException("The Action State and DeleteRecords conflict in nature.")
             End If
             Using conn As Connection = CType(ConnCls.Clone(), Connection)
-                Using cls As New SqlConnection With {.ConnectionString = conn.ConnStr}
+                Using cls As New SqlConnection With {.ConnectionString = Authentication.Security.ConvertToUnsecureString(conn.SecuredConnectionString)}
                     cls.Open()
                     cls.ChangeDatabase(conn.Database)
                     Dim cmdText As String = "Delete [" & ConnCls.Database & "].dbo.[" & TableTechnicleNames.TWO_BankTrxImports_WORK.ToString & "] where CHEKBKID = @CHEKBKID"

@@ -258,7 +258,7 @@ Class BankTrxRecWorkHandler
 
             Me.BankTrxRecsWorkFieldBuffer.CHEKBKID = nCheckBookID
             Using cn = CType(Me.ConnCls.Clone, TWO.Connection.Connection)
-                Using sqlcn = New SqlConnection With {.ConnectionString = cn.ConnStr}
+                Using sqlcn = New SqlConnection With {.ConnectionString = Authentication.Security.ConvertToUnsecureString(cn.SecuredConnectionString)}
                     sqlcn.Open()
                     sqlcn.ChangeDatabase(cn.Database)
 

@@ -135,6 +135,7 @@ Partial Public Class frmBankRec
         FillGPList()
         FillBankList()
         _listsLoaded = True
+        PopulateReconciliation()
     End Sub
 
     Private Sub FillGPList()

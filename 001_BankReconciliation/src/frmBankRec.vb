@@ -231,7 +231,6 @@ Public Class frmBankRec
         Dim checkbookID = CStr(ddlCheckbookID.SelectedItem)
         If String.IsNullOrEmpty(checkbookID) Then Return
         Try
-            ReconciliationInfo.CheckbookAccountNumber = txtAccountNumber.Text
             Reconciler.Reconcile(checkbookID, ReconciliationInfo)
             _mainWindow.ClearWindow(Me)
             ClearReconciliationPanel()
@@ -241,6 +240,20 @@ Public Class frmBankRec
         End Try
     End Sub
 
+    ''' <summary>Deletes the checkbook's unposted reconciliation: the bank side, then the GP side and its header.</summary>
+    Private Sub btnDeleteReconciliation_Click(sender As Object, e As EventArgs) Handles btnDeleteReconciliation.Click
+        Dim checkbookID = CStr(ddlCheckbookID.SelectedItem)
+        If String.IsNullOrEmpty(checkbookID) Then Return
+        Try
+            _mainWindow.DeleteBankReconciliation(checkbookID)
+            _mainWindow.DeleteGPReconciliation(checkbookID, Me)
+            _mainWindow.ClearWindow(Me)
+            ClearReconciliationPanel()
+            StatusBarGP.Text = String.Format("Checkbook {0}: the reconciliation was deleted.", checkbookID.Trim())
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+        End Try
+    End Sub
 #End Region
 
 End Class

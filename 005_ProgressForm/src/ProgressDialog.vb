@@ -8,6 +8,7 @@ Public Class ProgressDialog
     Public Delegate Sub QuitDelegate()
 
     Private _message As String
+    Private _quitting As Boolean
     Private _title As String
     Private _verioninfo As System.Version
     Public Property VersionInfo As System.Version
@@ -64,6 +65,8 @@ Public Class ProgressDialog
         End If
     End Sub
     Public Sub Quit()
+        ' A Quit that comes before Progress has shown the form closes it as soon as it loads.
+        _quitting = True
         If Me.InvokeRequired Then
             Dim d As New QuitDelegate(AddressOf Quit)
             Me.Invoke(d)
@@ -80,6 +83,7 @@ Public Class ProgressDialog
         ' Replaces the designer's FixedDialog border when the form loads.
         Me.FormBorderStyle = FormBorderStyle.FixedToolWindow
         Copyright.Text = "Fabrikam Software Ltd. Copyright ©  2009"
+        If _quitting Then Me.BeginInvoke(New QuitDelegate(AddressOf Close))
     End Sub
 
 End Class

@@ -24,8 +24,15 @@ Public Class ReconcileTests
     End Sub
 
     <Fact>
-    Public Sub Reconcile_Balanced_PostsToTheErpMovesWorkToHistoryAndExportsTheReport()
-        Window().Reconcile("FIRST", New Reconciliation With {.CheckbookAccountNumber = "1234567"})
+    Public Sub Reconcile_OnTheMainWindow_PanelBalances_PostsToTheErpMovesWorkToHistoryAndExportsTheReport()
+        OnMainWindow(Sub(frm)
+                         frm.ddlCheckbookID.SelectedItem = "FIRST"
+                         Assert.Equal({1000D, -300D, 500D, -20D, 1180D}, {frm.txtReconPriorBalance.Value, frm.txtReconClearedGPPayments.Value, frm.txtReconClearedGPDeposits.Value, frm.txtReconClearedGPAdjustments.Value, frm.txtReconGPAdjustedBalance.Value})
+                         Assert.Equal({-320D, 500D, 0D, 1180D, 0D, 0D}, {frm.txtReconBKClearedPayments.Value, frm.txtReconBKClearedDeposits.Value, frm.txtReconBKUnclearedItems.Value, frm.txtReconBKAdjustedBalance.Value, frm.txtAdjustedBankDifference.Value, frm.txtAdjBalancesDifference.Value})
+
+                         frm.btnReconcile.PerformClick()
+                         Assert.Equal("Checkbook FIRST: the reconciliation was posted.", frm.StatusBarGP.Text)
+                     End Sub)
 
         Assert.Equal("101:500:5:1|102:300:5:1|103:0:0:0", Rows("SELECT CMRECNUM, ClrdAmt, RECONUM, Recond FROM CM20200 WHERE CHEKBKID = 'FIRST' ORDER BY CMRECNUM"))
         Assert.Equal("1:104:20:7:41", Rows("SELECT DSTSQNUM, CMTrxType, TRXAMNT, DSTINDX, NOTEINDX FROM CM20501 WHERE CHEKBKID = 'FIRST' AND RECONUM = 5"))
@@ -34,8 +41,8 @@ Public Class ReconcileTests
         Assert.Equal("1180:2024-01-31", Rows("SELECT Last_Reconciled_Balance, CONVERT(char(10), Last_Reconciled_Date, 120) FROM CM00100 WHERE CHEKBKID = 'FIRST'"))
         Assert.Equal("0:5|101:5|102:5", Rows("SELECT CMRECNUM, RECONUM FROM TWO_BankTrxRec_HIST WHERE CHEKBKID = 'FIRST' ORDER BY CMRECNUM"))
         Assert.Equal("1:5|2:5|3:5", Rows("SELECT SEQNUMBR, RECONUM FROM TWO_BankTrxImports_HIST WHERE CHEKBKID = 'FIRST' ORDER BY SEQNUMBR"))
-        Assert.Equal("0:0:0", Rows("SELECT (SELECT COUNT(*) FROM TWO_BankTrxRec_WORK WHERE CHEKBKID = 'FIRST'), (SELECT COUNT(*) FROM TWO_BankTrxImports_WORK WHERE CHEKBKID = 'FIRST'), (SELECT COUNT(*) FROM TWO_BankTrxMatching_TEMP WHERE RECONUM = 5)"))
-        Assert.Equal("1:1:1", Rows("SELECT (SELECT COUNT(*) FROM TWO_BankTrxRec_WORK WHERE CHEKBKID = 'SECOND'), (SELECT COUNT(*) FROM TWO_BankTrxImports_WORK WHERE CHEKBKID = 'SECOND'), (SELECT COUNT(*) FROM TWO_BankTrxMatching_TEMP WHERE RECONUM = 6)"))
+        Assert.Equal("0:0:0", Counts("FIRST", 5))
+        Assert.Equal("1:1:1", Counts("SECOND", 6))
 
         Dim report = File.ReadAllText(Directory.GetFiles(_folder).Single())
         Assert.Contains("Report: DepositsOverShort", report)
@@ -43,6 +50,21 @@ Public Class ReconcileTests
         Assert.Contains("Parameter: CheckBookID | Checkbook ID | StringField | FIRST", report)
         Assert.Contains("Parameter: ReconNumber | Reconciliation number | NumberField | 5", report)
         Assert.Contains("logon server=" & _sql.DataSource & " database=TWO user=sa", report)
+    End Sub
+
+    <Fact>
+    Public Sub DeleteReconciliation_OnTheMainWindow_ClearsOnlyThatCheckbook()
+        OnMainWindow(Sub(frm)
+                         frm.ddlCheckbookID.SelectedItem = "SECOND"
+                         frm.btnDeleteReconciliation.PerformClick()
+                         Assert.Equal("Checkbook SECOND: the reconciliation was deleted.", frm.StatusBarGP.Text)
+                         Assert.Equal(0, frm.DragNDropListViewGP.Items.Count)
+                     End Sub)
+
+        Assert.Equal("0:0:0", Counts("SECOND", 6))
+        Assert.Equal("", Rows("SELECT RECONUM FROM CM20500 WHERE CHEKBKID = 'SECOND'"))
+        Assert.Equal("4:3:3", Counts("FIRST", 5))
+        Assert.Equal("5:0", Rows("SELECT RECONUM, Recond FROM CM20500 WHERE CHEKBKID = 'FIRST'"))
     End Sub
 
     ''' <summary>Each of the three balance rules refuses with the code's message and changes nothing.</summary>
@@ -61,10 +83,55 @@ Public Class ReconcileTests
         Assert.False(Directory.Exists(_folder))
     End Sub
 
+    Private Sub OnMainWindow(test As Action(Of frmBankRec))
+        Dim failure As Exception = Nothing
+        Dim ui As New Threading.Thread(Sub()
+                                           Try
+                                               Using timer As New Windows.Forms.Timer With {.Interval = 200}
+                                                   AddHandler timer.Tick, Sub(s, e) PlayUser()
+                                                   timer.Start()
+                                                   Dim frm = BankReconciliation.My.MyProject.Forms.frmBankRec
+                                                   Try
+                                                       frm.Show()
+                                                       timer.Stop()
+                                                       test(frm)
+                                                   Finally
+                                                       frm.Close()
+                                                       BankReconciliation.My.MyProject.Forms.frmBankRec = Nothing
+                                                   End Try
+                                               End Using
+                                           Catch ex As Exception
+                                               failure = ex
+                                           End Try
+                                       End Sub)
+        ui.SetApartmentState(Threading.ApartmentState.STA)
+        ui.Start()
+        ui.Join()
+        If failure IsNot Nothing Then Throw New Xunit.Sdk.XunitException(failure.ToString())
+    End Sub
+
+    Private Sub PlayUser()
+        Dim login = Application.OpenForms.OfType(Of Login)().FirstOrDefault(Function(f) f.Visible)
+        If login IsNot Nothing Then
+            login.DravonixLogin2.DSNList.Text = _sql.DataSource
+            login.DravonixLogin2.UserID = _sql.User
+            login.DravonixLogin2.Password = _sql.Password
+            login.DravonixLogin2.DefaultDatabase = SqlServerFixture.SystemDatabase
+            login.DravonixLogin2.pbLogin.PerformClick()
+        End If
+        Dim popup = Application.OpenForms.OfType(Of CompaniesSelectPopup)().FirstOrDefault(Function(f) f.Visible)
+        If popup IsNot Nothing Then popup.pbSelect.PerformClick()
+    End Sub
+
     Private Function Snapshot() As String
         Return Rows("SELECT CMRECNUM, ClrdAmt, Recond FROM CM20200 ORDER BY CMRECNUM") & "/" &
                Rows("SELECT CHEKBKID, Recond, ClrdDepAmt FROM CM20500 ORDER BY CHEKBKID") & "/" &
                Rows("SELECT (SELECT COUNT(*) FROM CM20501), (SELECT COUNT(*) FROM TWO_BankTrxRec_WORK), (SELECT COUNT(*) FROM TWO_BankTrxRec_HIST), (SELECT COUNT(*) FROM TWO_BankTrxImports_WORK), (SELECT COUNT(*) FROM TWO_BankTrxImports_HIST), (SELECT COUNT(*) FROM TWO_BankTrxMatching_TEMP)")
+    End Function
+
+    ''' <summary>The checkbook's work rows, import rows and its reconciliation's link rows.</summary>
+    Private Function Counts(checkbookID As String, reconum As Integer) As String
+        Return Rows(String.Format("SELECT (SELECT COUNT(*) FROM TWO_BankTrxRec_WORK WHERE CHEKBKID = '{0}'), (SELECT COUNT(*) FROM TWO_BankTrxImports_WORK WHERE CHEKBKID = '{0}'), (SELECT COUNT(*) FROM TWO_BankTrxMatching_TEMP WHERE RECONUM = {1})", checkbookID, reconum))
     End Function
 
     Private Function Window() As ReconcileWindow

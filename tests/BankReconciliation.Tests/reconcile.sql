@@ -2,7 +2,9 @@
 -- deposit 500.00, a cleared check 300.00, a cleared service charge 20.00 (an adjustment on the GP
 -- side, a DEC line at the bank), one uncleared check 75.00; statement balance 1,180.00. The
 -- auto-export report DepositsOverShort (compiled into the program) goes to @DEST@.
--- A second checkbook SECOND has its own reconciliation, work, link and import rows.
+-- Its lines were cleared without links (the window resets linked lines when it loads them); the link
+-- rows are the pairs as TWO_BankTrxMatching_TEMP holds them. A second checkbook SECOND has its own
+-- reconciliation, work, link and import rows.
 UPDATE DYNAMICS..SY01500 SET NOTEINDX = 41 WHERE INTERID = 'TWO'
 GO
 DELETE FROM MC40000
@@ -19,15 +21,15 @@ INSERT INTO CM20200 (CMRECNUM, CHEKBKID, CMTrxNum, CMTrxType, TRXDATE, TRXAMNT, 
     (103, 'FIRST', '1003', 3, '2024-01-20', 75, 'Office Co', 'Office supplies'),
     (201, 'SECOND', '2001', 3, '2024-01-10', 50, 'Payroll', 'Payroll')
 INSERT INTO TWO_BankTrxRec_WORK (Import_ID, RECONUM, CMRECNUM, SEQNUMBR, CHEKBKID, TRXTYPE, DOCNUMBR, TRXDATE, DepAmt, TRXAMNT, DSCRIPTN, ClrdAmt, clearedate, RANKINGVALUE, LinkID, ACTINDX) VALUES
-    ('', 5, 101, 101, 'FIRST', 1, 'D1001', '2024-01-05', 500, 0, 'Customer deposit', 500, '1900-01-01', 1, 1, 0),
-    ('', 5, 102, 102, 'FIRST', 3, '1002', '2024-01-06', 0, 300, 'Acme Supplies', 300, '1900-01-01', 1, 2, 0),
+    ('', 5, 101, 101, 'FIRST', 1, 'D1001', '2024-01-05', 500, 0, 'Customer deposit', 500, '1900-01-01', 1, 0, 0),
+    ('', 5, 102, 102, 'FIRST', 3, '1002', '2024-01-06', 0, 300, 'Acme Supplies', 300, '1900-01-01', 1, 0, 0),
     ('', 5, 103, 103, 'FIRST', 3, '1003', '2024-01-20', 0, 75, 'Office supplies', 0, '1900-01-01', 0, 0, 0),
-    ('', 5, 0, 1, 'FIRST', 104, 'SVC0124', '2024-01-31', 0, 20, 'Service charge', 20, '1900-01-01', 1, 3, 7),
+    ('', 5, 0, 1, 'FIRST', 104, 'SVC0124', '2024-01-31', 0, 20, 'Service charge', 20, '1900-01-01', 1, 0, 7),
     ('', 6, 201, 201, 'SECOND', 3, '2001', '2024-01-10', 0, 50, 'Payroll', 50, '1900-01-01', 1, 1, 0)
 INSERT INTO TWO_BankTrxImports_WORK (Import_ID, CHEKBKID, SEQNUMBR, TRXTYPESTRING, DOCNUMBR, TRXDATE, DepAmt, TRXAMNT, DSCRIPTN, LinkID, ReconStat, RANKINGVALUE) VALUES
-    ('IMP1', 'FIRST', 1, 'DEP', 'D1001', '2024-01-05', 500, 0, 'Customer deposit', 1, 1, 1),
-    ('IMP1', 'FIRST', 2, 'CHK', '1002', '2024-01-08', 0, 300, 'Acme Supplies', 2, 1, 1),
-    ('IMP1', 'FIRST', 3, 'DEC', 'SVC0124', '2024-01-31', 0, 20, 'Service charge', 3, 1, 1),
+    ('IMP1', 'FIRST', 1, 'DEP', 'D1001', '2024-01-05', 500, 0, 'Customer deposit', 0, 1, 1),
+    ('IMP1', 'FIRST', 2, 'CHK', '1002', '2024-01-08', 0, 300, 'Acme Supplies', 0, 1, 1),
+    ('IMP1', 'FIRST', 3, 'DEC', 'SVC0124', '2024-01-31', 0, 20, 'Service charge', 0, 1, 1),
     ('IMP2', 'SECOND', 1, 'CHK', '2001', '2024-01-12', 0, 50, 'Payroll', 1, 1, 1)
 INSERT INTO TWO_BankTrxMatching_TEMP (LinkID, RECONUM, RCRDTYPE, GPSequenceNumber, BankSequenceNumber) VALUES
     (1, 5, 1, 101, 1), (2, 5, 1, 102, 2), (3, 5, 1, 1, 3), (1, 6, 1, 201, 1)

@@ -219,6 +219,8 @@ namespace SqlServerStandIn
                     {
                         if (j.Type.EndsWith("APPLY")) throw new SqlError(102, "CROSS/OUTER APPLY is not supported by this server.", 15);
                         string l = Src(j.L, sc), r = Src(j.R, sc);
+                        // A parenthesized join on the right (JOIN (a JOIN b ON x) ON y) keeps its parentheses.
+                        if (j.R is JoinSrc) r = "(" + r + ")";
                         if (j.Type == "CROSS") return l + " CROSS JOIN " + r;
                         return l + " " + j.Type + " JOIN " + r + " ON " + E(j.On, sc, out _);
                     }
