@@ -70,7 +70,7 @@ Public Class ProgressDialog
         If Me.InvokeRequired Then
             Dim d As New QuitDelegate(AddressOf Quit)
             Me.Invoke(d)
-        Else
+        ElseIf Me.IsHandleCreated Then
             Me.Close()
         End If
     End Sub
