@@ -199,12 +199,10 @@ Public Class frmBankRec
 #End Region
 
 #Region "Reconciliation panel, reconcile, delete (ReconcileWindow)"
-    Private _reconcileWindow As ReconcileWindow
-
+    ''' <summary>A ReconcileWindow for one action: its data context keeps what it read, so each action reads anew.</summary>
     Private ReadOnly Property Reconciler As ReconcileWindow
         Get
-            If _reconcileWindow Is Nothing Then _reconcileWindow = New ReconcileWindow With {.ConnCls = _connection}
-            Return _reconcileWindow
+            Return New ReconcileWindow With {.ConnCls = _connection}
         End Get
     End Property
 
@@ -219,11 +217,14 @@ Public Class frmBankRec
         Reconciler.PopulateWindow(Me, checkbookID, dtCutoffDate.Value, dtStatementEndDate.Value)
     End Sub
 
-    ''' <summary>Zeroes the reconciliation panel once its reconciliation is posted or deleted.</summary>
+    ''' <summary>Zeroes the reconciliation panel and the list totals once the reconciliation is posted or deleted.</summary>
     Private Sub ClearReconciliationPanel()
         For Each field In PanelExReconciliation.Controls.OfType(Of GPStyleNumericField)()
             field.Text = FormatNumber(0, 2, TriState.UseDefault, TriState.False)
         Next
+        txtReconBKUnclearedItems.ForeColor = Color.Green
+        _mainWindow.SetTotals(DragNDropListViewGP, Me, True)
+        _mainWindow.SetTotals(DragAndDropListViewBank, Me, False)
     End Sub
 
     ''' <summary>Posts the checkbook's reconciliation when it balances; otherwise shows why not.</summary>
