@@ -850,7 +850,7 @@ Friend Class ReconcileWindow
                                 workCheckRec.CHEKBKID = t.CHEKBKID.Trim
                                 workCheckRec.CMRECNUM = 0
                                 workCheckRec.CMTrxType = t.TRXTYPE
-                                ' Empty when the company has no functional currency on record.
+                                ' Empty (index 0) when the company has no functional currency on record.
                                 workCheckRec.CURNCYID = getFunctionalCurr()
                                 workCheckRec.CURRNIDX = getFunctionalCurrIDX()
                                 workCheckRec.RATETPID = String.Empty
@@ -1061,7 +1061,7 @@ Friend Class ReconcileWindow
             If DB.existsCompanyFunctionalCurr Then
                 Return DB.getCompanyFunctionalCurrIDX
             End If
-            Return String.Empty
+            Return "0"
         Catch ex As Exception
             Throw ex
         End Try
