@@ -44,4 +44,6 @@ trap 'bash "$root/scripts/sqlserver.sh" stop --data "$data"' EXIT
 
 echo "Log in to server 127.0.0.1,$port, system database DYNAMICS, as ${logins[0]%%:*} (password ${logins[0]#*:}); companies: ${companies[*]}" >&2
 cd "$(dirname "$exe")"
+# The ERP's amounts and dates read as in the US unless the machine names a culture of its own.
+case "${LANG:-C}" in C|C.*|POSIX) export LANG=en_US.UTF-8 ;; esac
 MONO_IOMAP=all mono "$exe"
