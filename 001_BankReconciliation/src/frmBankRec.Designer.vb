@@ -47,6 +47,8 @@ Partial Class frmBankRec
         Me.DDLBankFilter = New DevComponents.DotNetBar.Controls.ComboBoxEx()
         Me.btnImport = New DevComponents.DotNetBar.ButtonX()
         Me.btnImportHistory = New DevComponents.DotNetBar.ButtonX()
+        Me.btnMatch = New DevComponents.DotNetBar.ButtonX()
+        Me.btnUnmatch = New DevComponents.DotNetBar.ButtonX()
         Me.lblGPFilter = New System.Windows.Forms.Label()
         Me.DDLGPFilter = New DevComponents.DotNetBar.Controls.ComboBoxEx()
         Me.btnLoadReconciliation = New DevComponents.DotNetBar.ButtonX()
@@ -249,6 +251,8 @@ Partial Class frmBankRec
         Me.PanelHeaderGP.Dock = System.Windows.Forms.DockStyle.Top
         Me.PanelHeaderGP.Size = New System.Drawing.Size(575, 26)
         Me.PanelHeaderGP.Name = "PanelHeaderGP"
+        Me.PanelHeaderGP.Controls.Add(Me.btnMatch)
+        Me.PanelHeaderGP.Controls.Add(Me.btnUnmatch)
         Me.PanelHeaderGP.Controls.Add(Me.lblGPList)
         Me.PanelHeaderGP.Controls.Add(Me.lblGPFilter)
         Me.PanelHeaderGP.Controls.Add(Me.DDLGPFilter)
@@ -331,6 +335,20 @@ Partial Class frmBankRec
         Me.btnImportHistory.Size = New System.Drawing.Size(85, 22)
         Me.btnImportHistory.Text = "History..."
         Me.btnImportHistory.Name = "btnImportHistory"
+        '
+        'btnMatch
+        '
+        Me.btnMatch.Location = New System.Drawing.Point(150, 2)
+        Me.btnMatch.Size = New System.Drawing.Size(80, 22)
+        Me.btnMatch.Text = "Match"
+        Me.btnMatch.Name = "btnMatch"
+        '
+        'btnUnmatch
+        '
+        Me.btnUnmatch.Location = New System.Drawing.Point(235, 2)
+        Me.btnUnmatch.Size = New System.Drawing.Size(85, 22)
+        Me.btnUnmatch.Text = "Unmatch"
+        Me.btnUnmatch.Name = "btnUnmatch"
         '
         'lblGPFilter
         '
@@ -950,6 +968,8 @@ Partial Class frmBankRec
     Friend WithEvents DDLBankFilter As DevComponents.DotNetBar.Controls.ComboBoxEx
     Friend WithEvents btnImport As DevComponents.DotNetBar.ButtonX
     Friend WithEvents btnImportHistory As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnMatch As DevComponents.DotNetBar.ButtonX
+    Friend WithEvents btnUnmatch As DevComponents.DotNetBar.ButtonX
     Friend lblGPFilter As System.Windows.Forms.Label
     Friend WithEvents DDLGPFilter As DevComponents.DotNetBar.Controls.ComboBoxEx
     Friend WithEvents btnLoadReconciliation As DevComponents.DotNetBar.ButtonX

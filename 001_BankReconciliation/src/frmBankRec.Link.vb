@@ -1,9 +1,9 @@
 Imports BankReconciliation.BNK
 
 ''' <summary>
-''' frmBankRec's link, unlink and adjustment triggers: the pop-up menu (right click on either
-''' list), the linked lines shown when a linked line is selected, and the adjustments that
-''' MainWindow reports through AdjustmentCalled.
+''' frmBankRec's link, unlink, match and adjustment triggers: the pop-up menu (right click on either
+''' list), the Match and Unmatch buttons, the linked lines shown when a linked line is selected, and
+''' the adjustments that MainWindow reports through AdjustmentCalled.
 ''' </summary>
 Partial Public Class frmBankRec
 
@@ -47,7 +47,32 @@ Partial Public Class frmBankRec
         End Try
     End Sub
 
+    ''' <summary>Match (True) or Unmatch: clears or unclears the selected link's lines in both lists.</summary>
+    Private Sub MatchButtons_Click(sender As Object, e As EventArgs) Handles btnMatch.Click, btnUnmatch.Click
+        If _mainWindow Is Nothing OrElse ddlCheckbookID.SelectedItem Is Nothing Then Return
+        Try
+            MatchSelectedLink(sender Is btnMatch)
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Error message", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
+    End Sub
+
+    ''' <summary>MatchLinkedRecords and UnMatchLinkedRecords detach and reattach the check handlers themselves.</summary>
+    Friend Sub MatchSelectedLink(ByVal match As Boolean)
+        Dim checkbookID = CStr(ddlCheckbookID.SelectedItem)
+        If match Then
+            _mainWindow.MatchLinkedRecords(Me, checkbookID)
+        Else
+            _mainWindow.UnMatchLinkedRecords(Me, checkbookID)
+        End If
+        ShowTotals()
+    End Sub
+
     Friend Sub RunPopUpOption(ByVal choice As PopUp.Options)
+        If choice = PopUp.Options.Match Then
+            MatchSelectedLink(True)
+            Return
+        End If
         Dim checkbookID = CStr(ddlCheckbookID.SelectedItem)
         ' Linking and unlinking check and uncheck lines themselves: the check handlers are detached meanwhile.
         DragNDropListViewGP.RemoveLVCheckHandler(Me) : DragNDropListViewGP.RemoveLVCheckedHandler(Me)
@@ -59,8 +84,6 @@ Partial Public Class frmBankRec
                                             StatusBarGP, True, ReconciliationInfo, GetAccountFormat(_connection))
                 Case PopUp.Options.Unlink
                     _mainWindow.UnlinkRecords(DragNDropListViewGP, DragAndDropListViewBank, checkbookID, _coloredGP, _coloredBank, LinkColor, StatusBarGP)
-                Case PopUp.Options.Match
-                    _mainWindow.MatchLinkedRecords(Me, checkbookID)
                 Case PopUp.Options.AdjustmentAdd
                     EnterAdjustment(checkbookID, 0D, 0)
                 Case PopUp.Options.AdjustmentEdit
@@ -77,6 +100,10 @@ Partial Public Class frmBankRec
             DragNDropListViewGP.AddLVCheckHandler(Me) : DragNDropListViewGP.AddLVCheckedHandler(Me)
             DragAndDropListViewBank.AddLVCheckHandler(Me) : DragAndDropListViewBank.AddLVCheckedHandler(Me)
         End Try
+        ShowTotals()
+    End Sub
+
+    Private Sub ShowTotals()
         _mainWindow.SetTotals(DragNDropListViewGP, Me, True)
         _mainWindow.SetTotals(DragAndDropListViewBank, Me, False)
         PopulateReconciliation()

@@ -107,6 +107,38 @@ Public Class LinkTests
     End Sub
 
     <Fact>
+    Public Sub UnmatchThenMatch_ALinkedPair_UnclearsAndClearsIt_AcrossTwoLinksIsRefused()
+        OnMainWindow(Sub(frm)
+                         Link(frm, {"DEP0001"}, {"DEP0001"})
+                         Link(frm, {"CHK1001", "CHK1002"}, {"1001"})
+
+                         SelectLines(frm, {"DEP0001"}, {"DEP0001"})
+                         frm.btnUnmatch.PerformClick()
+                         Assert.False(Line(frm.DragNDropListViewGP, "DEP0001").Checked)
+                         Assert.False(Line(frm.DragAndDropListViewBank, "DEP0001").Checked)
+                         Assert.Equal(0D, frm.txtClearedTotalsDepGP.Value)
+                         Assert.Equal(0D, frm.txtClearedTotalsDepBK.Value)
+                         Assert.Equal({"1|0"}, Rows("SELECT LinkID, ISNULL(ClrdAmt, 0) FROM TWO_BankTrxRec_WORK WHERE CMRECNUM = 1"))
+                         Assert.Equal({"1|0"}, Rows("SELECT LinkID, ReconStat FROM TWO_BankTrxImports_WORK WHERE SEQNUMBR = 1"))
+
+                         frm.btnMatch.PerformClick()
+                         Assert.True(Line(frm.DragNDropListViewGP, "DEP0001").Checked)
+                         Assert.True(Line(frm.DragAndDropListViewBank, "DEP0001").Checked)
+                         Assert.Equal(1000D, frm.txtClearedTotalsDepGP.Value)
+                         Assert.Equal(1000D, frm.txtClearedTotalsDepBK.Value)
+                         Assert.Equal({"1000"}, Rows("SELECT ClrdAmt FROM TWO_BankTrxRec_WORK WHERE CMRECNUM = 1"))
+                         Assert.Equal({"1"}, Rows("SELECT ReconStat FROM TWO_BankTrxImports_WORK WHERE SEQNUMBR = 1"))
+
+                         ' The deposit of link 1 with the bank line of link 2.
+                         SelectLines(frm, {"DEP0001"}, {"1001"})
+                         Dim ex = Assert.Throws(Of MainWindow.MatchingException)(Sub() frm.MatchSelectedLink(False))
+                         Assert.Equal(BNK.Messages.MatchError, ex.Message)
+                         Assert.True(Line(frm.DragNDropListViewGP, "DEP0001").Checked)
+                         Assert.True(Line(frm.DragAndDropListViewBank, "1001").Checked)
+                     End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Check_ALinkWhoseTotalsDiffer_IsRefused()
         _onEntry = Sub(f) f.pbCancel.PerformClick()
         OnMainWindow(Sub(frm)
@@ -160,13 +192,17 @@ Public Class LinkTests
 
     ''' <summary>Selects the lines (by document number) in both lists and links them through the pop-up menu.</summary>
     Private Shared Function Link(frm As frmBankRec, gpDocs As String(), bankDocs As String()) As Integer
+        SelectLines(frm, gpDocs, bankDocs)
+        frm.RunPopUpOption(PopUp.Options.Link)
+        Return CInt(Line(frm.DragAndDropListViewBank, bankDocs(0)).SubItems("TrxLinkID").Text)
+    End Function
+
+    Private Shared Sub SelectLines(frm As frmBankRec, gpDocs As String(), bankDocs As String())
         frm.DragNDropListViewGP.SelectedItems.Clear()
         frm.DragAndDropListViewBank.SelectedItems.Clear()
         For Each d In gpDocs : Line(frm.DragNDropListViewGP, d).Selected = True : Next
         For Each d In bankDocs : Line(frm.DragAndDropListViewBank, d).Selected = True : Next
-        frm.RunPopUpOption(PopUp.Options.Link)
-        Return CInt(Line(frm.DragAndDropListViewBank, bankDocs(0)).SubItems("TrxLinkID").Text)
-    End Function
+    End Sub
 
     Private Shared Function Line(list As ListView, docNumber As String) As ListViewItem
         Return list.Items.Cast(Of ListViewItem)().Single(Function(i) i.SubItems("TrxDocNumber").Text.Trim() = docNumber)
