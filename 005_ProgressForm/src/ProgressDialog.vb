@@ -52,7 +52,7 @@ Public Class ProgressDialog
     Public Sub Progress()
         ' Blocks the calling thread until Quit closes the form, so other threads reach it through
         ' MessageUpdate and Quit.
-        MyClass.ShowDialog()
+        Application.Run(Me)
     End Sub
 
     Public Sub MessageUpdate(ByVal value As String)
