@@ -19,7 +19,7 @@ Partial Public Class frmBankRec
 
     ''' <summary>
     ''' Imports the file into the selected checkbook's bank lines as the dialog's filter (1 tab,
-    ''' 2 comma, 3 OFX) says, then shows them; a failure shows on the bank status bar.
+    ''' 2 comma, 3 OFX) says, then shows them and the reconciliation panel; a failure shows on the bank status bar.
     ''' </summary>
     Friend Sub ImportFile(ByVal fileName As String, ByVal filterIndex As Integer)
         Attempt(Sub()
@@ -31,7 +31,10 @@ Partial Public Class frmBankRec
                         Case Else
                             NewImportWindow().ImportDelimitedFile(fileName, Me, {vbTab})
                     End Select
-                    If _listsLoaded Then FillBankList()
+                    If _listsLoaded Then
+                        FillBankList()
+                        PopulateReconciliation()
+                    End If
                     StatusBarBank.Text = String.Format("Imported {0}.", Path.GetFileName(fileName))
                 End Sub, StatusBarBank)
     End Sub
@@ -72,7 +75,10 @@ Partial Public Class frmBankRec
                                                        Dim n = selectedImport()
                                                        If n Is Nothing OrElse n.Tag Is Nothing Then Throw New ApplicationException("You must select an Import ID from below.")
                                                        NewImportWindow().GetHistoricalBankData(checkbookID, CStr(n.Tag), Me)
-                                                       If _listsLoaded Then FillBankList()
+                                                       If _listsLoaded Then
+                        FillBankList()
+                        PopulateReconciliation()
+                    End If
                                                        status.Text = String.Format("Import {0} reloaded.", n.Tag)
                                                    End Sub, status)
         AddHandler delete.Click, Sub(s, e) Attempt(Sub()
