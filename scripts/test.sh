@@ -30,7 +30,9 @@ for dll in tests/*/bin/Debug/net48/*.Tests.dll; do
     [ "$name" = "$(basename "$(dirname "$(dirname "$(dirname "$(dirname "$dll")")")")")" ] || continue
     echo "== $name"
     xml="$results/$name.xml"
-    (cd "$(dirname "$dll")" && timeout 1800 xvfb-run -a mono "$runner" "$name.dll" -noappdomain -nologo -xml "$xml")
+    # Mono now and then aborts on exit, after the results are written, and then hangs in its crash
+    # reporter: a run is ended after 10 minutes, and the results it wrote still count.
+    (cd "$(dirname "$dll")" && xvfb-run -a timeout -s KILL 600 mono "$runner" "$name.dll" -noappdomain -nologo -xml "$xml")
     head=$(grep -o '<assembly [^>]*>' "$xml" 2>/dev/null | head -1)
     if [ -z "$head" ]; then
         echo "$name: the runner gave no results"
