@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Threading
 Imports BankReconciliation
 Imports TestSupport
 
@@ -159,48 +158,7 @@ Public Class CheckbookTests
         Return list.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(column).Text.Trim()).ToArray()
     End Function
 
-    ''' <summary>
-    ''' Starts the program's main form (its default instance, which the bank list reads its filter
-    ''' from) on a UI thread: a timer plays the user on Login and the company list as the form loads,
-    ''' then test runs on the loaded window.
-    ''' </summary>
     Private Sub OnMainWindow(test As Action(Of frmBankRec))
-        Dim failure As Exception = Nothing
-        Dim ui As New Thread(Sub()
-                                 Try
-                                     Using timer As New Windows.Forms.Timer With {.Interval = 200}
-                                         AddHandler timer.Tick, Sub(s, e) PlayUser()
-                                         timer.Start()
-                                         Dim frm = BankReconciliation.My.MyProject.Forms.frmBankRec
-                                         Try
-                                             frm.Show()
-                                             timer.Stop()
-                                             test(frm)
-                                         Finally
-                                             frm.Close()
-                                             BankReconciliation.My.MyProject.Forms.frmBankRec = Nothing
-                                         End Try
-                                     End Using
-                                 Catch ex As Exception
-                                     failure = ex
-                                 End Try
-                             End Sub)
-        ui.SetApartmentState(ApartmentState.STA)
-        ui.Start()
-        ui.Join()
-        If failure IsNot Nothing Then Throw New Xunit.Sdk.XunitException(failure.ToString())
-    End Sub
-
-    Private Sub PlayUser()
-        Dim login = Application.OpenForms.OfType(Of Login)().FirstOrDefault(Function(f) f.Visible)
-        If login IsNot Nothing Then
-            login.DravonixLogin2.DSNList.Text = _sql.DataSource
-            login.DravonixLogin2.UserID = _sql.User
-            login.DravonixLogin2.Password = _sql.Password
-            login.DravonixLogin2.DefaultDatabase = SqlServerFixture.SystemDatabase
-            login.DravonixLogin2.pbLogin.PerformClick()
-        End If
-        Dim popup = Application.OpenForms.OfType(Of CompaniesSelectPopup)().FirstOrDefault(Function(f) f.Visible)
-        If popup IsNot Nothing Then popup.pbSelect.PerformClick()
+        MainWindowDriver.OnMainWindow(_sql, Nothing, Nothing, test)
     End Sub
 End Class

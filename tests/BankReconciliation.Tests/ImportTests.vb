@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Threading
 Imports BankReconciliation
 Imports DevComponents.AdvTree
 Imports TestSupport
@@ -178,52 +177,18 @@ Public Class ImportTests
         _answer = button
     End Sub
 
-    ''' <summary>
-    ''' Starts the program's main form (its default instance) on a UI thread: a timer plays the user on
-    ''' Login, the company list and the program's questions; the checkbook with its open reconciliation
-    ''' is picked, then test runs on the loaded window.
-    ''' </summary>
+    ''' <summary>The main window with checkbook FIRSTBANK and its open reconciliation picked; the user answers the program's questions.</summary>
     Private Sub OnMainWindow(test As Action(Of frmBankRec))
-        Dim failure As Exception = Nothing
-        Dim ui As New Thread(Sub()
-                                 Try
-                                     Using timer As New Windows.Forms.Timer With {.Interval = 200}
-                                         AddHandler timer.Tick, Sub(s, e) PlayUser()
-                                         timer.Start()
-                                         Dim frm = BankReconciliation.My.MyProject.Forms.frmBankRec
-                                         Try
-                                             frm.Show()
-                                             frm.ddlCheckbookID.SelectedItem = "FIRSTBANK"
-                                             test(frm)
-                                         Finally
-                                             frm.Close()
-                                             BankReconciliation.My.MyProject.Forms.frmBankRec = Nothing
-                                         End Try
-                                     End Using
-                                 Catch ex As Exception
-                                     failure = ex
-                                 End Try
-                             End Sub)
-        ui.SetApartmentState(ApartmentState.STA)
-        ui.Start()
-        ui.Join()
-        For Each f In _files
-            File.Delete(f)
-        Next
-        If failure IsNot Nothing Then Throw New Xunit.Sdk.XunitException(failure.ToString())
+        Try
+            MainWindowDriver.OnMainWindow(_sql, "FIRSTBANK", AddressOf PlayAnswer, test)
+        Finally
+            For Each f In _files
+                File.Delete(f)
+            Next
+        End Try
     End Sub
 
-    Private Sub PlayUser()
-        Dim login = Application.OpenForms.OfType(Of Login)().FirstOrDefault(Function(f) f.Visible)
-        If login IsNot Nothing Then
-            login.DravonixLogin2.DSNList.Text = _sql.DataSource
-            login.DravonixLogin2.UserID = _sql.User
-            login.DravonixLogin2.Password = _sql.Password
-            login.DravonixLogin2.DefaultDatabase = SqlServerFixture.SystemDatabase
-            login.DravonixLogin2.pbLogin.PerformClick()
-        End If
-        Dim popup = Application.OpenForms.OfType(Of CompaniesSelectPopup)().FirstOrDefault(Function(f) f.Visible)
-        If popup IsNot Nothing Then popup.pbSelect.PerformClick()
+    Private Sub PlayAnswer()
         If _answer Is Nothing Then Return
         For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible AndAlso x.Modal).ToList()
             Dim b = AllControls(f).OfType(Of Button)().FirstOrDefault(Function(x) x.Text.Replace("&", "") = _answer)

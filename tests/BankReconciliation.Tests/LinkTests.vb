@@ -1,5 +1,4 @@
 Imports System.Data.SqlClient
-Imports System.Threading
 Imports BankReconciliation
 Imports TestSupport
 
@@ -227,49 +226,12 @@ Public Class LinkTests
         Return result.ToArray()
     End Function
 
-    ''' <summary>
-    ''' Starts the program's main form on a UI thread (a timer plays the user on Login, the company
-    ''' list and the adjustment form), picks the checkbook, whose reconciliation comes back with both
-    ''' lists, then runs test on the window.
-    ''' </summary>
+    ''' <summary>The main window with checkbook FIRSTBANK picked; the user is played on the adjustment form.</summary>
     Private Sub OnMainWindow(test As Action(Of frmBankRec))
-        Dim failure As Exception = Nothing
-        Dim ui As New Thread(Sub()
-                                 Try
-                                     Using timer As New Windows.Forms.Timer With {.Interval = 200}
-                                         AddHandler timer.Tick, Sub(s, e) PlayUser()
-                                         timer.Start()
-                                         Dim frm = BankReconciliation.My.MyProject.Forms.frmBankRec
-                                         Try
-                                             frm.Show()
-                                             frm.ddlCheckbookID.SelectedItem = "FIRSTBANK"
-                                             test(frm)
-                                         Finally
-                                             frm.Close()
-                                             BankReconciliation.My.MyProject.Forms.frmBankRec = Nothing
-                                         End Try
-                                     End Using
-                                 Catch ex As Exception
-                                     failure = ex
-                                 End Try
-                             End Sub)
-        ui.SetApartmentState(ApartmentState.STA)
-        ui.Start()
-        ui.Join()
-        If failure IsNot Nothing Then Throw New Xunit.Sdk.XunitException(failure.ToString())
+        MainWindowDriver.OnMainWindow(_sql, "FIRSTBANK", AddressOf PlayEntry, test)
     End Sub
 
-    Private Sub PlayUser()
-        Dim login = Application.OpenForms.OfType(Of Login)().FirstOrDefault(Function(f) f.Visible)
-        If login IsNot Nothing Then
-            login.DravonixLogin2.DSNList.Text = _sql.DataSource
-            login.DravonixLogin2.UserID = _sql.User
-            login.DravonixLogin2.Password = _sql.Password
-            login.DravonixLogin2.DefaultDatabase = SqlServerFixture.SystemDatabase
-            login.DravonixLogin2.pbLogin.PerformClick()
-        End If
-        Dim popup = Application.OpenForms.OfType(Of CompaniesSelectPopup)().FirstOrDefault(Function(f) f.Visible)
-        If popup IsNot Nothing Then popup.pbSelect.PerformClick()
+    Private Sub PlayEntry()
         Dim entry = Application.OpenForms.OfType(Of TransactionEntry)().FirstOrDefault(Function(f) f.Visible)
         If entry IsNot Nothing AndAlso _onEntry IsNot Nothing Then
             Dim play = _onEntry

@@ -1,0 +1,56 @@
+Imports System.Threading
+Imports BankReconciliation
+Imports TestSupport
+
+''' <summary>Runs the program's main window as the user starts it, for the tests that work on it.</summary>
+Friend Module MainWindowDriver
+
+    ''' <summary>
+    ''' Starts the program's main form (its default instance, which the bank list reads its filter
+    ''' from) on a UI thread: a timer plays the user on Login and the company list as the form loads,
+    ''' and then, with a checkbook to pick, goes on playing the user through play (the forms and
+    ''' questions the program shows later); test runs on the loaded window.
+    ''' </summary>
+    Friend Sub OnMainWindow(sql As SqlServerFixture, checkbook As String, play As Action, test As Action(Of frmBankRec))
+        Dim failure As Exception = Nothing
+        Dim ui As New Thread(Sub()
+                                 Try
+                                     Using timer As New Windows.Forms.Timer With {.Interval = 200}
+                                         AddHandler timer.Tick, Sub(s, e)
+                                                                    PlayLogin(sql)
+                                                                    If play IsNot Nothing Then play()
+                                                                End Sub
+                                         timer.Start()
+                                         Dim frm = BankReconciliation.My.MyProject.Forms.frmBankRec
+                                         Try
+                                             frm.Show()
+                                             If checkbook Is Nothing Then timer.Stop() Else frm.ddlCheckbookID.SelectedItem = checkbook
+                                             test(frm)
+                                         Finally
+                                             frm.Close()
+                                             BankReconciliation.My.MyProject.Forms.frmBankRec = Nothing
+                                         End Try
+                                     End Using
+                                 Catch ex As Exception
+                                     failure = ex
+                                 End Try
+                             End Sub)
+        ui.SetApartmentState(ApartmentState.STA)
+        ui.Start()
+        ui.Join()
+        If failure IsNot Nothing Then Throw New Xunit.Sdk.XunitException(failure.ToString())
+    End Sub
+
+    Private Sub PlayLogin(sql As SqlServerFixture)
+        Dim login = Application.OpenForms.OfType(Of Login)().FirstOrDefault(Function(f) f.Visible)
+        If login IsNot Nothing Then
+            login.DravonixLogin2.DSNList.Text = sql.DataSource
+            login.DravonixLogin2.UserID = sql.User
+            login.DravonixLogin2.Password = sql.Password
+            login.DravonixLogin2.DefaultDatabase = SqlServerFixture.SystemDatabase
+            login.DravonixLogin2.pbLogin.PerformClick()
+        End If
+        Dim popup = Application.OpenForms.OfType(Of CompaniesSelectPopup)().FirstOrDefault(Function(f) f.Visible)
+        If popup IsNot Nothing Then popup.pbSelect.PerformClick()
+    End Sub
+End Module
