@@ -205,6 +205,16 @@ Partial Public Class CompanyDataDataContext
     End Function
 
     ''' <summary>
+    ''' True when the bank line's link is broken: no TWO_BankTrxMatching_TEMP row of its checkbook's
+    ''' open reconciliation carries its LinkID (CheckLinkRecords resets such lines).
+    ''' </summary>
+    Public Function existsBankTrxImportsWork(ByVal nRecord As TWO_BankTrxImports_WORK) As Boolean
+        Return (From l In Me.TWO_BankTrxMatching_TEMPs Join r In Me.CM20500s On l.RECONUM Equals r.RECONUM
+                Where r.CHEKBKID = nRecord.CHEKBKID.Trim AndAlso r.Recond = ReconciledState.Unreconciled AndAlso l.LinkID = nRecord.LinkID
+                Select l.LinkID Take 1).Count = 0
+    End Function
+
+    ''' <summary>
     ''' Throws when the checkbook has no staged rows instead of returning an empty sequence. The
     ''' returned query is deferred and runs when it is enumerated.
     ''' </summary>

@@ -134,6 +134,15 @@ Partial Public Class CompanyDataDataContext
 
     End Function
     '==================================================================================================
+    ' True when the record's link is broken: no TWO_BankTrxMatching_TEMP row of its reconciliation
+    ' carries its LinkID (CheckLinkRecords resets such records).
+    '==================================================================================================
+    Public Function existsBankTrxRecords(ByVal nRecord As TWO_BankTrxRec_WORK) As Boolean
+        Return (From l In Me.TWO_BankTrxMatching_TEMPs
+                Where l.RECONUM = nRecord.RECONUM And l.LinkID = nRecord.LinkID
+                Select l.LinkID).Take(1).Count() = 0
+    End Function
+    '==================================================================================================
     ' A concurrency check with the record number, CheckbookId and the TrxType.
     '==================================================================================================
     Public Function existsBankTrxRecords(ByVal nCheckbookID As String, ByVal nReconum As Decimal, ByVal nTrxType As CMTrxType) As Boolean

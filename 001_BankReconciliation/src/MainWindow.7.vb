@@ -22,8 +22,9 @@ Partial Friend Class MainWindow
 
     ''' <summary>
     ''' For one checkbook and reconciliation number, drops temporary match rows whose bank line and
-    ''' ledger record carry different link IDs, then zeroes the link fields on every linked bank
-    ''' line and ledger record. Returns True on success; any failure is rethrown.
+    ''' ledger record carry different link IDs, then zeroes the link fields of the linked bank lines
+    ''' and ledger records whose link no temporary match row of the reconciliation carries any more;
+    ''' lines of intact links keep theirs. Returns True on success; any failure is rethrown.
     ''' </summary>
     Friend Function CheckLinkRecords(nCheckbookID As String, nReconNum As Decimal) As Boolean
 
@@ -95,12 +96,12 @@ Partial Friend Class MainWindow
                         ' side had no records.
                         If _db.existsBankTrxImportsWork(nCheckbookID.Trim) Then
 
-                            ' Distinct on SEQNUMBR resets each sequence number once, even when
-                            ' several rows share it.
+                            ' Lines with a broken link are reset. Distinct on SEQNUMBR resets each
+                            ' sequence number once, even when several rows share it.
                             For Each bk In _db.getBankTrxImportsWork(nCheckbookID.Trim) _
                                               .Where(Function(r) r.LinkID <> 0) _
                                               .Select(Function(r) r) _
-                                              .Where(Function(r) _db.existsBankTrxImportsWork(nCheckbookID.Trim, r.SEQNUMBR)) _
+                                              .Where(AddressOf _db.existsBankTrxImportsWork) _
                                               .Select(Function(b) New With {b.SEQNUMBR}).Distinct
 
                                 For Each i In _db.getBankTrxImportsWork(nCheckbookID.Trim, bk.SEQNUMBR)
@@ -117,12 +118,12 @@ Partial Friend Class MainWindow
                         End If
                         If _db.existsBankTrxRecords(nCheckbookID, nReconNum) Then
 
-                            ' Only ledger records with TRXTYPE below 101 and a nonzero link are
-                            ' reset.
+                            ' Only ledger records with TRXTYPE below 101 and a nonzero, broken link
+                            ' are reset.
                             For Each g In _db.getBankTrxRecords(nCheckbookID, nReconNum) _
                                              .Where(Function(r) r.TRXTYPE < 101 And r.LinkID <> 0) _
                                              .Select(Function(r) r) _
-                                             .Where(Function(r) _db.existsBankTrxRecords(nCheckbookID.Trim, r.CMRECNUM, True)) _
+                                             .Where(AddressOf _db.existsBankTrxRecords) _
                                              .Select(Function(l) New With {l.CMRECNUM}).Distinct
 
                                 For Each k In _db.getBankTrxRecords(nCheckbookID.Trim, g.CMRECNUM, True)

@@ -54,21 +54,35 @@ Public Class LinkTests
     End Sub
 
     <Fact>
-    Public Sub Link_TwoChecksWithOneBankLine_OneLinkClearedAndShown()
+    Public Sub Link_ARefillOfTheGPListKeepsIt_ItsLinesShowEachOther()
         OnMainWindow(Sub(frm)
-                         Dim linkID = Link(frm, {"CHK1001", "CHK1002"}, {"1001"})
+                         Link(frm, {"DEP0001"}, {"DEP0001"})
 
-                         Assert.Equal({"1|2|2", "1|3|2"}, Rows("SELECT LinkID, GPSequenceNumber, BankSequenceNumber FROM TWO_BankTrxMatching_TEMP ORDER BY GPSequenceNumber"))
-                         Assert.Equal({"1|120", "1|80"}, Rows("SELECT LinkID, ClrdAmt FROM TWO_BankTrxRec_WORK WHERE CMRECNUM IN (2, 3) ORDER BY CMRECNUM"))
-                         Assert.Equal(200D, frm.txtClearedTotalsPmtsGP.Value)
-                         Assert.Equal(200D, frm.txtClearedTotalsPmtBK.Value)
-                         ' Selecting one of the linked lines colours the others of its link.
-                         frm.DragNDropListViewGP.SelectedItems.Clear()
-                         frm.DragAndDropListViewBank.SelectedItems.Clear()
-                         Line(frm.DragNDropListViewGP, "CHK1001").Selected = True
-                         Assert.Equal(frmBankRec.LinkColor, Line(frm.DragNDropListViewGP, "CHK1002").BackColor)
-                         Assert.Equal(frmBankRec.LinkColor, Line(frm.DragAndDropListViewBank, "1001").BackColor)
-                         Assert.NotEqual(frmBankRec.LinkColor, Line(frm.DragNDropListViewGP, "DEP0001").BackColor)
+                         frm.DDLGPFilter.SelectedItem = "Unlinked"
+                         Assert.DoesNotContain(frm.DragNDropListViewGP.Items.Cast(Of ListViewItem)(), Function(i) i.SubItems("TrxDocNumber").Text.Trim() = "DEP0001")
+                         Assert.Equal({"1|1000|5"}, Rows("SELECT LinkID, ClrdAmt, RANKINGVALUE FROM TWO_BankTrxRec_WORK WHERE CMRECNUM = 1"))
+                         Assert.Equal({"1|1"}, Rows("SELECT LinkID, ReconStat FROM TWO_BankTrxImports_WORK WHERE SEQNUMBR = 1"))
+
+                         frm.DDLGPFilter.SelectedItem = "None"
+                         Assert.Equal("1", Line(frm.DragNDropListViewGP, "DEP0001").SubItems("TrxLinkID").Text)
+                         Assert.True(Line(frm.DragNDropListViewGP, "DEP0001").Checked)
+                         ' Selecting a linked line colours the others of its link.
+                         SelectLines(frm, {"DEP0001"}, {})
+                         Assert.Equal(frmBankRec.LinkColor, Line(frm.DragAndDropListViewBank, "DEP0001").BackColor)
+                         Assert.NotEqual(frmBankRec.LinkColor, Line(frm.DragNDropListViewGP, "DEP0002").BackColor)
+                     End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Refill_ALinkWithNoMatchRowLeft_IsReset()
+        OnMainWindow(Sub(frm)
+                         Link(frm, {"DEP0001"}, {"DEP0001"})
+                         _sql.RunSql("DELETE FROM TWO_BankTrxMatching_TEMP")
+
+                         frm.DDLGPFilter.SelectedItem = "Unlinked"
+                         Assert.Equal("0", Line(frm.DragNDropListViewGP, "DEP0001").SubItems("TrxLinkID").Text)
+                         Assert.Equal({"0|0"}, Rows("SELECT LinkID, ClrdAmt FROM TWO_BankTrxRec_WORK WHERE CMRECNUM = 1"))
+                         Assert.Equal({"0|0"}, Rows("SELECT LinkID, ReconStat FROM TWO_BankTrxImports_WORK WHERE SEQNUMBR = 1"))
                      End Sub)
     End Sub
 

@@ -2,7 +2,7 @@
 -- deposit 500.00, a cleared check 300.00, a cleared service charge 20.00 (an adjustment on the GP
 -- side, a DEC line at the bank), one uncleared check 75.00; statement balance 1,180.00. The
 -- auto-export report DepositsOverShort (compiled into the program) goes to @DEST@.
--- Its lines were cleared without links (the window resets linked lines when it loads them); the link
+-- Its lines were cleared without links; the link
 -- rows are the pairs as TWO_BankTrxMatching_TEMP holds them. A second checkbook SECOND has its own
 -- reconciliation, work, link and import rows.
 UPDATE DYNAMICS..SY01500 SET NOTEINDX = 41 WHERE INTERID = 'TWO'
