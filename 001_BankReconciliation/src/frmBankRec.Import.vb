@@ -62,6 +62,8 @@ Partial Public Class frmBankRec
                              End Function
         Dim build = Sub()
                         vault.ConstructTree(tree, checkbookID)
+                        ' Under Mono the cleared tree keeps its old node as the selection.
+                        tree.SelectedNode = Nothing
                         tree.Nodes(0).Expand()
                     End Sub
         build()

@@ -40,6 +40,8 @@ Partial Public Class frmBankRec
             menu.ShowDialog(Me)
             choice = menu.SelectedOption
         End Using
+        ' Unlink works on the focused list's selection, and the pop-up took the focus.
+        DirectCast(sender, Control).Focus()
         Try
             RunPopUpOption(choice)
         Catch ex As Exception

@@ -128,6 +128,10 @@ Public Class ImportTests
                              ClickButton(history, "btnDeleteImport")
                              Assert.Equal({"1001202610000"}, tree.Nodes(0).Nodes.Cast(Of Node)().Select(Function(n) CStr(n.Tag)))
                              Assert.Equal({"1001202610000", "1001202610000"}, Rows("SELECT Import_ID FROM TWO_BankTrxImports_HIST"))
+                             ' The rebuilt tree has no import selected: Reload asks for one.
+                             Assert.Null(tree.SelectedNode)
+                             ClickButton(history, "btnReloadImport")
+                             Assert.Equal("You must select an Import ID from below.", history.Controls("StatusBarImports").Text)
 
                              ' The root is no import: nothing is deleted.
                              tree.SelectedNode = tree.Nodes(0)

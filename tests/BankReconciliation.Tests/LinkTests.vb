@@ -14,6 +14,8 @@ Public Class LinkTests
     Private ReadOnly _sql As SqlServerFixture
     ''' <summary>Plays the user on the adjustment form when it shows.</summary>
     Private _onEntry As Action(Of TransactionEntry)
+    ''' <summary>The user's choice on the pop-up menu when it shows.</summary>
+    Private _popUpChoice As PopUp.Options?
 
     Public Sub New(sql As SqlServerFixture)
         _sql = sql
@@ -103,19 +105,25 @@ Public Class LinkTests
     End Sub
 
     <Fact>
-    Public Sub Unlink_RemovesTheLinkRowsAndUnclears()
+    Public Sub Unlink_FromTheGPList_RemovesItsLinkRowsAndUnclears()
         OnMainWindow(Sub(frm)
                          Link(frm, {"DEP0001"}, {"DEP0001"})
+                         Link(frm, {"CHK1001", "CHK1002"}, {"1001"})
 
-                         frm.DragNDropListViewGP.Focus()
-                         frm.RunPopUpOption(PopUp.Options.Unlink)
+                         ' A GP line of link 1 and a bank line of link 2; the user right-clicks the GP list and picks Unlink.
+                         SelectLines(frm, {"DEP0001"}, {"1001"})
+                         frm.DragAndDropListViewBank.Focus()
+                         _popUpChoice = PopUp.Options.Unlink
+                         GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+                             .Invoke(frm.DragNDropListViewGP, {New MouseEventArgs(MouseButtons.Right, 1, 10, 10, 0)})
 
-                         Assert.Empty(Rows("SELECT LinkID FROM TWO_BankTrxMatching_TEMP"))
+                         Assert.Equal({"2", "2"}, Rows("SELECT LinkID FROM TWO_BankTrxMatching_TEMP"))
                          Assert.Equal({"0|0"}, Rows("SELECT LinkID, ClrdAmt FROM TWO_BankTrxRec_WORK WHERE CMRECNUM = 1"))
                          Assert.Equal({"0|0"}, Rows("SELECT LinkID, ReconStat FROM TWO_BankTrxImports_WORK WHERE SEQNUMBR = 1"))
                          Assert.False(Line(frm.DragNDropListViewGP, "DEP0001").Checked)
                          Assert.Equal("0", Line(frm.DragAndDropListViewBank, "DEP0001").SubItems("TrxLinkID").Text)
                          Assert.Equal(0D, frm.txtClearedTotalsDepGP.Value)
+                         Assert.True(Line(frm.DragAndDropListViewBank, "1001").Checked)
                      End Sub)
     End Sub
 
@@ -246,6 +254,12 @@ Public Class LinkTests
     End Sub
 
     Private Sub PlayEntry()
+        Dim menu = Application.OpenForms.OfType(Of PopUp)().FirstOrDefault(Function(f) f.Visible)
+        If menu IsNot Nothing AndAlso _popUpChoice.HasValue Then
+            menu.SelectedOption = _popUpChoice.Value
+            _popUpChoice = Nothing
+            menu.Close()
+        End If
         Dim entry = Application.OpenForms.OfType(Of TransactionEntry)().FirstOrDefault(Function(f) f.Visible)
         If entry IsNot Nothing AndAlso _onEntry IsNot Nothing Then
             Dim play = _onEntry
