@@ -78,9 +78,9 @@ Partial Public Class frmBankRec
                                                        If n Is Nothing OrElse n.Tag Is Nothing Then Throw New ApplicationException("You must select an Import ID from below.")
                                                        NewImportWindow().GetHistoricalBankData(checkbookID, CStr(n.Tag), Me)
                                                        If _listsLoaded Then
-                        FillBankList()
-                        PopulateReconciliation()
-                    End If
+                                                           FillBankList()
+                                                           PopulateReconciliation()
+                                                       End If
                                                        status.Text = String.Format("Import {0} reloaded.", n.Tag)
                                                    End Sub, status)
         AddHandler delete.Click, Sub(s, e) Attempt(Sub()

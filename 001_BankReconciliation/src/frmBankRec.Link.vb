@@ -71,10 +71,6 @@ Partial Public Class frmBankRec
     End Sub
 
     Friend Sub RunPopUpOption(ByVal choice As PopUp.Options)
-        If choice = PopUp.Options.Match Then
-            MatchSelectedLink(True)
-            Return
-        End If
         Dim checkbookID = CStr(ddlCheckbookID.SelectedItem)
         ' Linking and unlinking check and uncheck lines themselves: the check handlers are detached meanwhile.
         DragNDropListViewGP.RemoveLVCheckHandler(Me) : DragNDropListViewGP.RemoveLVCheckedHandler(Me)

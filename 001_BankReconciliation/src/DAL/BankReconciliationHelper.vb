@@ -10,13 +10,8 @@ Namespace Global.TWO.EzBankRec.DAL
 
         ''' <summary>Deletes every line of the checkbook from the bank import work table (TWO_BankTrxImports_WORK).</summary>
         Public Shared Sub DeleteAllImportWorkTable(ByVal conn As TWO.Connection.Connection, ByVal checkbookID As String)
-            Using db As New BankReconciliation.CompanyDataDataContext(Authentication.Security.ConvertToUnsecureString(conn.SecuredConnectionString))
-                conn.dbConnect(db)
-                If db.existsBankTrxImportsWork(checkbookID) Then
-                    db.TWO_BankTrxImports_WORKs.DeleteAllOnSubmit(db.getBankTrxImportsWork(checkbookID))
-                    db.SubmitChanges()
-                End If
-                db.Connection.Close()
+            Using handler As New BankReconciliation.BankTrxImportsHandler With {.ConnCls = conn, .Action = BankReconciliation.BankTrxImportsHandler.Actions.DeleteRecord}
+                handler.DeleteAllRecords(checkbookID)
             End Using
         End Sub
 

@@ -1,6 +1,5 @@
 Imports BankReconciliation
 Imports BankReconciliation.BNK
-Imports TWO.EzBankRec.DataModel.EventArgz
 
 Namespace Global.TWO.EzBankRec.BAL
 
@@ -88,14 +87,7 @@ Namespace Global.TWO.EzBankRec.BAL
                     db.getBankTrxImportsWork(_checkbookID, seq).Single.LinkID = _linkID
                 Next
 
-                If gp.Count > 0 AndAlso bk.Count > 0 Then
-                    For Each cmRecNum In gpNumbers
-                        For Each seq In bkNumbers
-                            db.TWO_BankTrxMatching_TEMPs.InsertOnSubmit(New TWO_BankTrxMatching_TEMP With {.LinkID = _linkID, .RECONUM = reconum, .RCRDTYPE = 0,
-                                                                                                            .GPSequenceNumber = cmRecNum, .BankSequenceNumber = seq})
-                        Next
-                    Next
-                Else
+                If gp.Count = 0 OrElse bk.Count = 0 Then
                     Dim side As ListViewSelection = If(gp.Count > 0, ListViewSelection.GP, ListViewSelection.Bank)
                     For Each n In If(gp.Count > 0, gpNumbers, bkNumbers.Select(Function(s) CDec(s)).ToList)
                         db.TWO_BankTrxMatching_TEMPs.InsertOnSubmit(New TWO_BankTrxMatching_TEMP With {.LinkID = _linkID, .RECONUM = reconum, .RCRDTYPE = CShort(side),
@@ -103,10 +95,16 @@ Namespace Global.TWO.EzBankRec.BAL
                                                                                                         .BankSequenceNumber = If(side = ListViewSelection.Bank, n, 0D)})
                     Next
                 End If
-                ' One SubmitChanges: the link rows and both tables' link IDs are written together.
+                ' One SubmitChanges: both tables' link IDs and a one-sided link's rows are written together.
                 db.SubmitChanges()
                 db.Connection.Close()
             End Using
+            ' A row per GP/bank pair (record type 0); a pair that has one already is left.
+            For Each cmRecNum In gpNumbers
+                For Each seq In bkNumbers
+                    DataAccessHelper.LinkRecords(_connection, _linkID, CInt(reconum), CInt(cmRecNum), seq)
+                Next
+            Next
 
             For Each lvi In gp.Concat(bk)
                 lvi.SubItems(MainWindow.ColumnHeaderNames.TrxLinkID.ToString).Text = _linkID.ToString("#,##0")
