@@ -368,7 +368,14 @@ namespace SqlServerStandIn
                 return;
             }
             if (string.Equals(ex.Proc.Name, "sp_executesql", StringComparison.OrdinalIgnoreCase))
-                throw new SqlError(102, "sp_executesql inside T-SQL is not supported by this server.", 15);
+            {
+                // EXEC sp_executesql N'statement', N'@p type, …', @p = value, … (as SqlClient's GetSchema sends it)
+                string Text(int i) => Convert.ToString(Eval(ex.Args[i].E, f, SqlType.NVarCharMax));
+                var decl = (DeclareStmt)new Parser("DECLARE " + Text(1)).ParseBatch()[0];
+                ExecuteSql(Text(0), decl.Vars.Select(v => new RpcParam { Name = v.Name, Type = v.Type,
+                    Value = Eval(ex.Args.First(a => string.Equals(a.Name, v.Name, StringComparison.OrdinalIgnoreCase)).E, f, v.Type) }).ToList());
+                return;
+            }
             var pi = FindProc(ex.Proc);
             var args = new List<RpcParam>();
             foreach (var a in ex.Args)

@@ -237,8 +237,8 @@ namespace SqlServerStandIn
             var rows = new List<object[]>();
             if (name == "sysdatabases" || (schema == "sys" && name == "databases"))
             {
-                cols = new List<OutCol> { new() { Name = "name", Type = nv }, new() { Name = (name == "databases" ? "database_id" : "dbid"), Type = SqlType.SmallInt } };
-                foreach (var d in S.Server.Catalog.All()) rows.Add(new object[] { d.Name, (long)d.Id });
+                cols = new List<OutCol> { new() { Name = "name", Type = nv }, new() { Name = (name == "databases" ? "database_id" : "dbid"), Type = SqlType.SmallInt }, new() { Name = "crdate", Type = SqlType.DateTime } };
+                foreach (var d in S.Server.Catalog.All()) rows.Add(new object[] { d.Name, (long)d.Id, System.IO.File.GetCreationTime(d.Path) });
             }
             else if (name == "sysobjects" || (schema == "sys" && (name == "objects" || name == "tables" || name == "views" || name == "procedures")) || (schema == "information_schema" && name == "tables"))
             {
