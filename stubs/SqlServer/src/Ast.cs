@@ -61,7 +61,7 @@ namespace SqlServerStandIn
     sealed class CreateTableStmt : Stmt { public NamedTable Name; public List<ColDef> Cols = new(); public List<string> PrimaryKey; public List<List<string>> Uniques = new(); }
     sealed class CreateViewStmt : Stmt { public NamedTable Name; public string Body; public SelectStmt Select; }
     sealed class ProcParam { public string Name; public SqlType Type; public Expr Default; public bool Output; }
-    sealed class CreateProcStmt : Stmt { public NamedTable Name; public List<ProcParam> Params = new(); public string Body; public string Text; }
+    sealed class CreateProcStmt : Stmt { public NamedTable Name; public List<ProcParam> Params = new(); public string Body; }
     sealed class CreateDbStmt : Stmt { public string Name; }
     sealed class CreateIndexStmt : Stmt { public bool Unique; public string Name; public NamedTable Table; public List<string> Cols = new(); }
     sealed class DropStmt : Stmt { public string Kind; public NamedTable Name; public bool IfExists; }

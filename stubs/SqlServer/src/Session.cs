@@ -505,6 +505,5 @@ namespace SqlServerStandIn
     {
         public string Name; public SqlType Type; public object Value; public bool Output, IsDefault;
         public ProcParam Target;
-        public byte[] TypeInfo;   // the TYPE_INFO the client sent (echoed in RETURNVALUE for sp_executesql)
     }
 }
