@@ -1,4 +1,4 @@
-// Stand-in for Microsoft SQL Server: its databases (one SQLite file each) and what they hold (tables, views, procedures).
+// Stand-in for Microsoft SQL Server: its databases (one SQLite file each) and what they hold (tables, procedures).
 using System;
 using System.Collections.Generic;
 using System.IO;
@@ -7,12 +7,11 @@ using Microsoft.Data.Sqlite;
 
 namespace SqlServerStandIn
 {
-    sealed class ColumnInfo { public string Name; public SqlType Type; public bool Nullable = true, Identity; }
+    sealed class ColumnInfo { public string Name; public SqlType Type; public bool Identity; }
 
     sealed class TableInfo
     {
-        public string Db, Name; public List<ColumnInfo> Cols = new(); public SelectStmt View;
-        public ColumnInfo Identity => Cols.FirstOrDefault(c => c.Identity);
+        public string Db, Name; public List<ColumnInfo> Cols = new();
         public ColumnInfo Col(string n) => Cols.FirstOrDefault(c => string.Equals(c.Name, n, StringComparison.OrdinalIgnoreCase));
     }
 
@@ -96,19 +95,12 @@ namespace SqlServerStandIn
                 {
                     case CreateTableStmt ct:
                         var ti = new TableInfo { Db = d.Name, Name = ct.Name.Name };
-                        foreach (var c in ct.Cols) ti.Cols.Add(new ColumnInfo { Name = c.Name, Type = c.Type, Nullable = c.Nullable && !c.Identity && !c.PrimaryKey && !(ct.PrimaryKey?.Contains(c.Name, StringComparer.OrdinalIgnoreCase) ?? false), Identity = c.Identity });
+                        foreach (var c in ct.Cols) ti.Cols.Add(new ColumnInfo { Name = c.Name, Type = c.Type, Identity = c.Identity });
                         d.Tables[ti.Name] = ti; break;
-                    case CreateViewStmt cv:
-                        d.Tables[cv.Name.Name] = new TableInfo { Db = d.Name, Name = cv.Name.Name, View = cv.Select }; break;
                     case CreateProcStmt cp:
                         d.Procs[cp.Name.Name] = new ProcInfo { Db = d.Name, Name = cp.Name.Name, Params = cp.Params, Body = new Parser(cp.Body).ParseBatch() }; break;
                 }
             }
-        }
-
-        public void Unregister(DbInfo d, string kind, string name)
-        {
-            lock (Lock) { if (kind == "PROCEDURE") d.Procs.Remove(name); else d.Tables.Remove(name); }
         }
     }
 }

@@ -100,7 +100,7 @@ namespace SqlServerStandIn
                 else
                 {
                     string two = i + 1 < n ? sql.Substring(i, 2) : "";
-                    if (two == "<=" || two == ">=" || two == "<>" || two == "!=" || two == "!<" || two == "!>" || two == "+=" || two == "-=" || two == "*=" || two == "/=" || two == "::")
+                    if (two == "<=" || two == ">=" || two == "<>")
                     { t.Text = two; i += 2; }
                     else { t.Text = ch.ToString(); i++; }
                     t.Kind = Tok.Op;

@@ -1,4 +1,7 @@
-// Stand-in for Microsoft SQL Server: a parser for the T-SQL subset that the project and the ERP's procedures use.
+// Stand-in for Microsoft SQL Server: a parser for the T-SQL that reaches it — what the project's SqlClient and LINQ to SQL
+// calls send (SELECT with TOP, inner joins, derived tables, IN, ORDER BY; INSERT … VALUES; UPDATE, also … FROM; DELETE; USE;
+// EXEC sp_executesql; IF/ELSE), and the shipped .sql files (CREATE TABLE, CREATE PROCEDURE with DECLARE, SET, SELECT @v =,
+// IF, BEGIN … END, RETURN; INSERT seed rows).
 using System;
 using System.Collections.Generic;
 using System.Globalization;
@@ -57,18 +60,20 @@ namespace SqlServerStandIn
 
         Stmt StatementCore()
         {
-            if (IsOp("(") ) return SelectFull();
             if (Cur.Kind != Tok.Ident) throw Err();
-            string kw = Cur.Text.ToUpperInvariant();
-            switch (kw)
+            switch (Cur.Text.ToUpperInvariant())
             {
                 case "SELECT": return SelectFull();
-                case "WITH": throw new SqlError(102, "Common table expressions are not supported by this server.", 15);
                 case "INSERT": return Insert();
                 case "UPDATE": return Update();
                 case "DELETE": return Delete();
                 case "DECLARE": return Declare();
-                case "SET": return SetStmt();
+                case "SET":
+                    {
+                        p++; if (Cur.Kind != Tok.Var) throw Err();
+                        var s = new SetVarStmt { Name = t[p++].Text }; ExpectOp("=");
+                        s.E = Expr(); return s;
+                    }
                 case "IF":
                     {
                         p++; var s = new IfStmt { Cond = Condition() };
@@ -76,72 +81,23 @@ namespace SqlServerStandIn
                         if (Accept("ELSE")) s.Else = Statement();
                         return s;
                     }
-                case "WHILE": { p++; var s = new WhileStmt { Cond = Condition() }; s.Body = Statement(); return s; }
-                case "BREAK": p++; return new BreakStmt();
-                case "CONTINUE": p++; return new BreakStmt { Continue = true };
                 case "BEGIN":
-                    if (Peek().Is("TRAN") || Peek().Is("TRANSACTION")) { p += 2; if (IsName || Cur.Kind == Tok.Var) p++; return new TranStmt { Kind = "BEGIN" }; }
-                    if (Peek().Is("TRY") || Peek().Is("CATCH")) throw new SqlError(102, "TRY/CATCH is not supported by this server.", 15);
                     {
                         p++; var b = new BlockStmt();
                         while (!Is("END")) { if (AtEnd) throw Err(); while (AcceptOp(";")) { } if (Is("END")) break; b.Body.Add(Statement()); }
                         p++; return b;
                     }
-                case "COMMIT": case "ROLLBACK":
-                    p++; if (Accept("TRAN") || Accept("TRANSACTION") || Accept("WORK")) { if (IsName || Cur.Kind == Tok.Var) p++; }
-                    return new TranStmt { Kind = kw };
-                case "SAVE": p++; Accept("TRAN"); Accept("TRANSACTION"); Name(); return new NoopStmt();
                 case "RETURN":
                     {
                         p++; var r = new ReturnStmt();
-                        if (!AtEnd && !IsOp(";") && !(Cur.Kind == Tok.Ident && Reserved.Contains(Cur.Text) && !Is("CASE") && !Is("NULL"))) r.E = Expr();
+                        if (!AtEnd && !IsOp(";") && !(Cur.Kind == Tok.Ident && Reserved.Contains(Cur.Text) && !Is("NULL"))) r.E = Expr();
                         return r;
                     }
                 case "EXEC": case "EXECUTE": return Exec();
                 case "USE": p++; return new UseStmt { Db = Name() };
-                case "PRINT": p++; return new PrintStmt { E = Expr() };
-                case "RAISERROR":
-                    {
-                        p++; ExpectOp("("); var r = new RaiserrorStmt { Msg = Expr() }; ExpectOp(","); r.Severity = Expr(); ExpectOp(","); r.State = Expr();
-                        while (AcceptOp(",")) Expr();
-                        ExpectOp(")"); if (Accept("WITH")) { Name(); while (AcceptOp(",")) Name(); }
-                        return r;
-                    }
                 case "CREATE": return Create();
-                case "ALTER":
-                    if (Peek().Is("PROCEDURE") || Peek().Is("PROC") || Peek().Is("VIEW")) { p++; var c = Create(); return c; }
-                    throw new SqlError(102, "ALTER is not supported by this server.", 15);
-                case "DROP":
-                    {
-                        p++; var d = new DropStmt { Kind = Name().ToUpperInvariant() };
-                        if (d.Kind == "PROC") d.Kind = "PROCEDURE";
-                        if (Accept("IF")) { Expect("EXISTS"); d.IfExists = true; }
-                        d.Name = TableName(); return d;
-                    }
-                case "TRUNCATE": p++; Expect("TABLE"); return new TruncateStmt { Table = TableName() };
-                case "GRANT": case "DENY": case "REVOKE": case "CHECKPOINT": case "DBCC":
-                    while (!AtEnd && !IsOp(";") && !(Cur.Kind == Tok.Ident && StatementStarts.Contains(Cur.Text) && Cur.Text.ToUpperInvariant() != kw)) p++;
-                    return new NoopStmt();
             }
             throw Err();
-        }
-
-        static readonly HashSet<string> StatementStarts = new(StringComparer.OrdinalIgnoreCase) { "SELECT", "INSERT", "UPDATE", "DELETE", "DECLARE", "SET", "IF", "WHILE", "BEGIN", "END", "COMMIT", "ROLLBACK", "RETURN", "EXEC", "EXECUTE", "USE", "PRINT", "CREATE", "DROP", "GRANT" };
-
-        Stmt SetStmt()
-        {
-            p++;
-            if (Cur.Kind == Tok.Var)
-            {
-                var s = new SetVarStmt { Name = t[p++].Text };
-                if (Cur.Kind == Tok.Op && (Cur.Text == "=" || Cur.Text == "+=" || Cur.Text == "-=" || Cur.Text == "*=" || Cur.Text == "/=")) s.Op = t[p++].Text; else throw Err();
-                s.E = Expr(); return s;
-            }
-            // SET NOCOUNT ON, SET ANSI_NULLS ON, SET TRANSACTION ISOLATION LEVEL …, SET DATEFORMAT mdy …
-            if (Accept("TRANSACTION")) { Expect("ISOLATION"); Expect("LEVEL"); while (Cur.Kind == Tok.Ident && !StatementStarts.Contains(Cur.Text)) p++; return new NoopStmt(); }
-            string opt = Name(); while (AcceptOp(",")) Name();
-            string val = Cur.Kind == Tok.Ident || Cur.Kind == Tok.Num || Cur.Kind == Tok.Str ? t[p++].Text : "";
-            return new SetOptionStmt { Name = opt.ToUpperInvariant(), Value = val.ToUpperInvariant() };
         }
 
         Stmt Declare()
@@ -150,28 +106,20 @@ namespace SqlServerStandIn
             do
             {
                 if (Cur.Kind != Tok.Var) throw Err();
-                string n = t[p++].Text; Accept("AS");
-                if (Is("TABLE") || Is("CURSOR")) throw new SqlError(102, "Table variables and cursors are not supported by this server.", 15);
-                var ty = TypeName(); Expr init = null;
-                if (AcceptOp("=")) init = Expr();
-                d.Vars.Add((n, ty, init));
+                string n = t[p++].Text;
+                d.Vars.Add((n, TypeName()));
             } while (AcceptOp(","));
             return d;
         }
 
         Stmt Exec()
         {
-            p++; var e = new ExecStmt();
-            if (IsOp("(")) { p++; e.Dynamic = Expr(); ExpectOp(")"); return e; }
-            if (Cur.Kind == Tok.Var && Peek().IsOp("=")) { e.ReturnVar = t[p].Text; p += 2; }
-            e.Proc = TableName();
-            if (AtEnd || IsOp(";") || (Cur.Kind == Tok.Ident && StatementStarts.Contains(Cur.Text) && !(Cur.Is("SET") && false))) return e;
+            p++; var e = new ExecStmt { Proc = TableName() };
             do
             {
                 var a = new ExecArg();
                 if (Cur.Kind == Tok.Var && Peek().IsOp("=")) { a.Name = t[p].Text; p += 2; }
-                if (Accept("DEFAULT")) a.Default = true; else a.E = Expr();
-                if (Accept("OUTPUT") || Accept("OUT")) a.Output = true;
+                a.E = Expr();
                 e.Args.Add(a);
             } while (AcceptOp(","));
             return e;
@@ -180,70 +128,35 @@ namespace SqlServerStandIn
         Stmt Create()
         {
             p++;
-            if (Accept("DATABASE")) { var c = new CreateDbStmt { Name = Name() }; while (!AtEnd && !IsOp(";") && !(Cur.Kind == Tok.Ident && StatementStarts.Contains(Cur.Text))) p++; return c; }
             if (Accept("TABLE")) return CreateTable();
-            if (Accept("VIEW"))
+            Expect("PROCEDURE");
+            var pr = new CreateProcStmt { Name = TableName() };
+            while (Cur.Kind == Tok.Var)
             {
-                var v = new CreateViewStmt { Name = TableName() };
-                Expect("AS"); int start = Cur.Pos;
-                v.Select = SelectFull();
-                v.Body = src.Substring(start, Cur.Pos - start).Trim().TrimEnd(';');
-                return v;
+                var pp = new ProcParam { Name = t[p++].Text, Type = TypeName() };
+                pp.Output = Accept("OUTPUT");
+                pr.Params.Add(pp);
+                if (!AcceptOp(",")) break;
             }
-            if (Accept("PROCEDURE") || Accept("PROC"))
-            {
-                var pr = new CreateProcStmt { Name = TableName() };
-                bool paren = AcceptOp("(");
-                while (Cur.Kind == Tok.Var)
-                {
-                    var pp = new ProcParam { Name = t[p++].Text }; Accept("AS"); pp.Type = TypeName();
-                    if (AcceptOp("=")) pp.Default = Expr();
-                    if (Accept("OUTPUT") || Accept("OUT")) pp.Output = true;
-                    Accept("READONLY");
-                    pr.Params.Add(pp);
-                    if (!AcceptOp(",")) break;
-                }
-                if (paren) ExpectOp(")");
-                if (Accept("WITH")) { Name(); while (AcceptOp(",")) Name(); }
-                Expect("AS");
-                int start = Cur.Pos;
-                var body = new List<Stmt>();
-                while (!AtEnd) { while (AcceptOp(";")) { } if (AtEnd) break; body.Add(Statement()); }   // checks the body parses
-                pr.Body = src.Substring(start);
-                return pr;
-            }
-            bool unique = Accept("UNIQUE"); Accept("CLUSTERED"); Accept("NONCLUSTERED");
-            if (Accept("INDEX"))
-            {
-                var ix = new CreateIndexStmt { Unique = unique, Name = Name() }; Expect("ON"); ix.Table = TableName(); ExpectOp("(");
-                do { ix.Cols.Add(Name()); if (!Accept("ASC")) Accept("DESC"); } while (AcceptOp(","));
-                ExpectOp(")");
-                SkipWithOn();
-                return ix;
-            }
-            throw Err();
-        }
-
-        void SkipWithOn()
-        {
-            if (Accept("WITH")) { ExpectOp("("); int d = 1; while (d > 0 && !AtEnd) { if (IsOp("(")) d++; if (IsOp(")")) d--; p++; } }
-            if (Accept("ON")) Name();
-            if (Accept("TEXTIMAGE_ON")) Name();
+            Expect("AS");
+            int start = Cur.Pos;
+            while (!AtEnd) { while (AcceptOp(";")) { } if (AtEnd) break; Statement(); }   // checks the body parses
+            pr.Body = src.Substring(start);
+            return pr;
         }
 
         Stmt CreateTable()
         {
             var c = new CreateTableStmt { Name = TableName() };
             ExpectOp("(");
-            while (true)
+            do
             {
-                if (Is("CONSTRAINT")) { p++; Name(); }
                 if (Accept("PRIMARY"))
                 {
-                    Expect("KEY"); Accept("CLUSTERED"); Accept("NONCLUSTERED"); c.PrimaryKey = NameList(); SkipWithOn();
+                    Expect("KEY"); ExpectOp("("); c.PrimaryKey = new List<string>();
+                    do c.PrimaryKey.Add(Name()); while (AcceptOp(","));
+                    ExpectOp(")");
                 }
-                else if (Accept("UNIQUE")) { Accept("CLUSTERED"); Accept("NONCLUSTERED"); c.Uniques.Add(NameList()); SkipWithOn(); }
-                else if (Is("CHECK") || Is("FOREIGN")) { SkipConstraint(); }
                 else
                 {
                     var col = new ColDef { Name = Name() };
@@ -251,43 +164,15 @@ namespace SqlServerStandIn
                     while (true)
                     {
                         if (Accept("NOT")) { Expect("NULL"); col.Nullable = false; }
-                        else if (Accept("NULL")) col.Nullable = true;
-                        else if (Accept("IDENTITY")) { col.Identity = true; if (AcceptOp("(")) { Expr(); ExpectOp(","); Expr(); ExpectOp(")"); } }
-                        else if (Accept("CONSTRAINT")) Name();
+                        else if (Accept("IDENTITY")) col.Identity = true;
                         else if (Accept("DEFAULT")) col.Default = Primary();
-                        else if (Accept("PRIMARY")) { Expect("KEY"); Accept("CLUSTERED"); Accept("NONCLUSTERED"); col.PrimaryKey = true; }
-                        else if (Accept("UNIQUE")) { Accept("CLUSTERED"); Accept("NONCLUSTERED"); col.Unique = true; }
-                        else if (Accept("COLLATE")) Name();
-                        else if (Is("CHECK") || Is("REFERENCES") || Is("FOREIGN")) SkipConstraint();
                         else break;
                     }
                     c.Cols.Add(col);
                 }
-                if (AcceptOp(",")) { if (IsOp(")")) break; continue; }
-                break;
-            }
+            } while (AcceptOp(","));
             ExpectOp(")");
-            SkipWithOn();
             return c;
-        }
-
-        void SkipConstraint()
-        {
-            int d = 0;
-            while (!AtEnd)
-            {
-                if (IsOp("(")) d++;
-                else if (IsOp(")")) { if (d == 0) return; d--; }
-                else if (IsOp(",") && d == 0) return;
-                p++;
-            }
-        }
-
-        List<string> NameList()
-        {
-            ExpectOp("("); var l = new List<string>();
-            do { l.Add(Name()); if (!Accept("ASC")) Accept("DESC"); } while (AcceptOp(","));
-            ExpectOp(")"); return l;
         }
 
         SqlType TypeName()
@@ -331,133 +216,68 @@ namespace SqlServerStandIn
         {
             p++; Accept("INTO");
             var s = new InsertStmt { Target = TableName() };
-            if (Accept("WITH")) { ExpectOp("("); while (!AcceptOp(")")) p++; }
-            if (IsOp("(") && !(Peek().Is("SELECT")))
+            if (AcceptOp("("))
             {
-                p++; s.Cols = new List<string>();
+                s.Cols = new List<string>();
                 do s.Cols.Add(Name()); while (AcceptOp(","));
                 ExpectOp(")");
             }
-            if (Is("OUTPUT")) throw new SqlError(102, "OUTPUT clauses are not supported by this server.", 15);
-            if (Accept("VALUES"))
-            {
-                s.Rows = new List<List<Expr>>();
-                do { ExpectOp("("); var row = new List<Expr>(); do row.Add(Accept("DEFAULT") ? null : Expr()); while (AcceptOp(",")); ExpectOp(")"); s.Rows.Add(row); } while (AcceptOp(","));
-            }
-            else if (Accept("DEFAULT")) { Expect("VALUES"); s.DefaultValues = true; }
-            else if (Is("EXEC") || Is("EXECUTE")) s.ExecSource = (ExecStmt)Exec();
-            else s.Source = SelectFull();
+            Expect("VALUES");
+            do { ExpectOp("("); var row = new List<Expr>(); do row.Add(Expr()); while (AcceptOp(",")); ExpectOp(")"); s.Rows.Add(row); } while (AcceptOp(","));
             return s;
         }
 
         Stmt Update()
         {
-            p++; var u = new UpdateStmt();
-            if (Accept("TOP")) { ExpectOp("("); u.Top = Expr(); ExpectOp(")"); }
-            u.Target = TableName(); TableHints();
+            p++; var u = new UpdateStmt { Target = TableName() };
             Expect("SET");
             do
             {
-                var sc = new SetClause();
-                if (Cur.Kind == Tok.Var)
-                {
-                    sc.Var = t[p++].Text; ExpectOp("=");
-                    if (IsName && Peek().IsOp("=")) { sc.Col = (ColRef)ColumnRef(); ExpectOp("="); }   // SET @v = col = expr
-                }
-                else
-                {
-                    sc.Col = (ColRef)ColumnRef();
-                    if (Cur.Kind == Tok.Op && (Cur.Text == "=" || Cur.Text == "+=" || Cur.Text == "-=" || Cur.Text == "*=" || Cur.Text == "/=")) sc.Op = t[p++].Text; else throw Err();
-                }
-                sc.E = Accept("DEFAULT") ? new Lit { Value = null, Type = SqlType.NullType } : Expr();
+                var sc = new SetClause { Col = (ColRef)ColumnRef() };
+                ExpectOp("="); sc.E = Expr();
                 u.Sets.Add(sc);
             } while (AcceptOp(","));
             if (Accept("FROM")) u.From = FromList();
             if (Accept("WHERE")) u.Where = Condition();
-            Option();
             return u;
         }
 
         Stmt Delete()
         {
-            p++; var d = new DeleteStmt();
-            if (Accept("TOP")) { ExpectOp("("); d.Top = Expr(); ExpectOp(")"); }
-            Accept("FROM");
-            d.Target = TableName(); TableHints();
-            if (IsName && !Is("WHERE")) d.Target.Alias = Name();
-            if (Accept("FROM")) d.From = FromList();
+            p++; Accept("FROM");
+            var d = new DeleteStmt { Target = TableName() };
             if (Accept("WHERE")) d.Where = Condition();
-            Option();
             return d;
         }
-
-        void Option() { if (Accept("OPTION")) { ExpectOp("("); int d = 1; while (d > 0 && !AtEnd) { if (IsOp("(")) d++; if (IsOp(")")) d--; p++; } } }
 
         // ---------------- SELECT ----------------
 
         public SelectStmt SelectFull()
         {
-            var s = SelectTerm();
-            var cur = s;
-            while (Is("UNION") || Is("EXCEPT") || Is("INTERSECT"))
-            {
-                string op = t[p++].Text.ToUpperInvariant();
-                if (Accept("ALL")) op += " ALL";
-                cur.SetOp = op; cur.Next = SelectTerm(); cur = cur.Next;
-            }
-            if (Accept("ORDER"))
-            {
-                Expect("BY");
-                s.OrderBy = OrderList();   // after a UNION chain it orders the whole result
-                if (Accept("OFFSET")) { s.Offset = Expr(); if (!Accept("ROWS")) Accept("ROW"); if (Accept("FETCH")) { if (!Accept("NEXT")) Accept("FIRST"); s.Fetch = Expr(); if (!Accept("ROWS")) Accept("ROW"); Expect("ONLY"); } }
-            }
-            Option();
-            if (Is("FOR") && (Peek().Is("XML") || Peek().Is("BROWSE"))) throw new SqlError(102, "FOR XML is not supported by this server.", 15);
-            return s;
-        }
-
-        SelectStmt SelectTerm()
-        {
-            if (AcceptOp("(")) { var inner = SelectFull(); ExpectOp(")"); return inner; }
             Expect("SELECT");
             var s = new SelectStmt();
-            if (Accept("DISTINCT")) s.Distinct = true; else Accept("ALL");
             if (Accept("TOP"))
             {
                 if (AcceptOp("(")) { s.Top = Expr(); ExpectOp(")"); } else s.Top = Primary();
-                if (Accept("PERCENT")) s.TopPercent = true;
-                if (Accept("WITH")) Expect("TIES");
             }
             do s.Items.Add(SelectItem()); while (AcceptOp(","));
-            if (Accept("INTO")) throw new SqlError(102, "SELECT INTO is not supported by this server.", 15);
             if (Accept("FROM")) s.From = FromList();
             if (Accept("WHERE")) s.Where = Condition();
-            if (Accept("GROUP")) { Expect("BY"); do s.GroupBy.Add(Expr()); while (AcceptOp(",")); }
-            if (Accept("HAVING")) s.Having = Condition();
+            if (Accept("ORDER")) { Expect("BY"); do s.OrderBy.Add(Expr()); while (AcceptOp(",")); }
             return s;
         }
 
         SelItem SelectItem()
         {
             var it = new SelItem();
-            if (Cur.Kind == Tok.Var && Peek().Kind == Tok.Op && (Peek().Text == "=" || Peek().Text == "+=" || Peek().Text == "-="))
+            if (Cur.Kind == Tok.Var && Peek().IsOp("="))
             {
-                it.AssignVar = t[p++].Text; it.AssignOp = t[p++].Text; it.E = Expr(); return it;
+                it.AssignVar = t[p].Text; p += 2; it.E = Expr(); return it;
             }
-            if (IsOp("*")) { p++; it.E = new StarExpr(); return it; }
-            if ((Cur.Kind == Tok.Ident || Cur.Kind == Tok.QuotedIdent) && Peek().IsOp(".") && Peek(2).IsOp("*")) { it.E = new StarExpr { Qualifier = Name() }; p += 2; return it; }
-            if ((Cur.Kind == Tok.QuotedIdent || (Cur.Kind == Tok.Ident && !Reserved.Contains(Cur.Text))) && Peek().IsOp("=") ) { it.Alias = Name(); p++; it.E = Expr(); return it; }
+            if (AcceptOp("*")) { it.E = new StarExpr(); return it; }
             it.E = Expr();
-            if (Accept("AS")) it.Alias = Cur.Kind == Tok.Str ? t[p++].Text : Name();
-            else if (IsName || Cur.Kind == Tok.Str) it.Alias = t[p++].Text;
+            if (Accept("AS")) it.Alias = Name();
             return it;
-        }
-
-        List<OrderItem> OrderList()
-        {
-            var l = new List<OrderItem>();
-            do { var o = new OrderItem { E = Expr() }; if (Accept("DESC")) o.Desc = true; else Accept("ASC"); l.Add(o); } while (AcceptOp(","));
-            return l;
         }
 
         List<TableSrc> FromList()
@@ -470,16 +290,11 @@ namespace SqlServerStandIn
         TableSrc JoinedTable()
         {
             var left = TablePrimary();
-            while (true)
+            while (Is("JOIN") || Is("INNER"))
             {
-                string type = null;
-                if (Is("JOIN") || Is("INNER")) { Accept("INNER"); Expect("JOIN"); type = "INNER"; }
-                else if (Is("LEFT") || Is("RIGHT") || Is("FULL")) { type = t[p++].Text.ToUpperInvariant(); Accept("OUTER"); Expect("JOIN"); }
-                else if (Is("CROSS")) { p++; if (Accept("APPLY")) type = "CROSS APPLY"; else { Expect("JOIN"); type = "CROSS"; } }
-                else if (Is("OUTER") && Peek().Is("APPLY")) { p += 2; type = "OUTER APPLY"; }
-                else break;
-                var j = new JoinSrc { L = left, Type = type, R = TablePrimary() };
-                if (type == "INNER" || type == "LEFT" || type == "RIGHT" || type == "FULL") { Expect("ON"); j.On = Condition(); }
+                Accept("INNER"); Expect("JOIN");
+                var j = new JoinSrc { L = left, R = TablePrimary() };
+                Expect("ON"); j.On = Condition();
                 left = j;
             }
             return left;
@@ -488,32 +303,15 @@ namespace SqlServerStandIn
         TableSrc TablePrimary()
         {
             TableSrc ts;
-            if (IsOp("("))
+            if (AcceptOp("("))
             {
-                if (Peek().Is("SELECT") || Peek().IsOp("("))
-                {
-                    p++; var sub = SelectFull(); ExpectOp(")"); ts = new DerivedTable { Sub = sub };
-                }
-                else if (Peek().Is("VALUES"))
-                {
-                    p += 2; var vt = new ValuesTable { Rows = new List<List<Expr>>() };
-                    do { ExpectOp("("); var row = new List<Expr>(); do row.Add(Expr()); while (AcceptOp(",")); ExpectOp(")"); vt.Rows.Add(row); } while (AcceptOp(","));
-                    ExpectOp(")"); ts = vt;
-                }
-                else { p++; var inner = JoinedTable(); ExpectOp(")"); return inner; }
+                if (!Is("SELECT")) { var inner = JoinedTable(); ExpectOp(")"); return inner; }
+                ts = new DerivedTable { Sub = SelectFull() }; ExpectOp(")");
             }
             else ts = TableName();
             Accept("AS");
             if (IsName) ts.Alias = Name();
-            if (ts is ValuesTable v2 && AcceptOp("(")) { v2.Cols = new List<string>(); do v2.Cols.Add(Name()); while (AcceptOp(",")); ExpectOp(")"); }
-            else if (ts is DerivedTable && IsOp("(") ) { throw Err(); }
-            TableHints();
             return ts;
-        }
-
-        void TableHints()
-        {
-            if (Is("WITH") && Peek().IsOp("(")) { p += 2; while (!AcceptOp(")")) { if (AtEnd) throw Err(); p++; } }
         }
 
         // ---------------- expressions ----------------
@@ -544,25 +342,21 @@ namespace SqlServerStandIn
 
         Expr Predicate()
         {
-            if (Accept("EXISTS")) { ExpectOp("("); var sub = SelectFull(); ExpectOp(")"); return new ExistsExpr { Sub = sub }; }
             var l = Additive();
             while (true)
             {
-                if (Cur.Kind == Tok.Op && (Cur.Text is "=" or "<>" or "!=" or "<" or ">" or "<=" or ">=" or "!<" or "!>"))
+                if (Cur.Kind == Tok.Op && (Cur.Text is "=" or "<>" or "<" or ">" or "<=" or ">="))
                 {
-                    string op = t[p++].Text; if (op == "!=") op = "<>"; if (op == "!<") op = ">="; if (op == "!>") op = "<=";
-                    l = new BinaryExpr { Op = op, L = l, R = Additive() }; continue;
+                    l = new BinaryExpr { Op = t[p++].Text, L = l, R = Additive() }; continue;
                 }
                 bool not = false; int save = p;
                 if (Accept("NOT")) not = true;
-                if (Accept("LIKE")) { var b = new BinaryExpr { Op = not ? "NOT LIKE" : "LIKE", L = l, R = Additive() }; if (Accept("ESCAPE")) b.Escape = Additive(); l = b; continue; }
                 if (Accept("IN"))
                 {
-                    ExpectOp("("); var ie = new InExpr { E = l, Not = not };
-                    if (Is("SELECT")) ie.Sub = SelectFull(); else { ie.List = new List<Expr>(); do ie.List.Add(Expr()); while (AcceptOp(",")); }
+                    ExpectOp("("); var ie = new InExpr { E = l, Not = not, List = new List<Expr>() };
+                    do ie.List.Add(Expr()); while (AcceptOp(","));
                     ExpectOp(")"); l = ie; continue;
                 }
-                if (Accept("BETWEEN")) { var be = new BetweenExpr { E = l, Not = not, Lo = Additive() }; Expect("AND"); be.Hi = Additive(); l = be; continue; }
                 if (!not && Accept("IS")) { bool n2 = Accept("NOT"); Expect("NULL"); l = new IsNullExpr { E = l, Not = n2 }; continue; }
                 p = save;
                 return l;
@@ -572,7 +366,7 @@ namespace SqlServerStandIn
         Expr Additive()
         {
             var l = Multiplicative();
-            while (Cur.Kind == Tok.Op && (Cur.Text is "+" or "-" or "&" or "|" or "^"))
+            while (Cur.Kind == Tok.Op && (Cur.Text is "+" or "-"))
                 l = new BinaryExpr { Op = t[p++].Text, L = l, R = Multiplicative() };
             return l;
         }
@@ -587,16 +381,14 @@ namespace SqlServerStandIn
 
         Expr Unary()
         {
-            if (IsOp("-") || IsOp("+") || IsOp("~"))
+            if (IsOp("-") || IsOp("+"))
             {
                 string op = t[p++].Text; var e = Unary();
                 if (op == "-" && e is Lit lit && lit.Value != null)
                     return new Lit { Type = lit.Type, Value = lit.Value switch { long l => -l, decimal d => -d, double d => -d, _ => lit.Value } };
                 return op == "+" ? e : new UnaryExpr { Op = op, E = e };
             }
-            var x = Primary();
-            if (Accept("COLLATE")) Name();
-            return x;
+            return Primary();
         }
 
         Expr Primary()
@@ -634,24 +426,17 @@ namespace SqlServerStandIn
                         if (Peek().Is("SELECT")) { p++; var sub = SelectFull(); ExpectOp(")"); return new SubqueryExpr { Sub = sub }; }
                         p++; var e = Expr(); ExpectOp(")"); return e;
                     }
-                    if (c.Text == "{") throw Err();
                     throw Err();
                 case Tok.Ident:
                 case Tok.QuotedIdent:
                     if (c.Kind == Tok.Ident)
                     {
                         if (c.Is("NULL")) { p++; return new Lit { Value = null, Type = SqlType.NullType }; }
-                        if (c.Is("CASE")) return Case();
-                        if (c.Is("CURRENT_TIMESTAMP")) { p++; return new FuncCall { Name = "GETDATE" }; }
-                        if (c.Is("CAST") && Peek().IsOp("("))
-                        {
-                            p += 2; var ce = new CastExpr { E = Expr() }; Expect("AS"); ce.Type = TypeName(); ExpectOp(")"); return ce;
-                        }
-                        if ((c.Is("CONVERT") || c.Is("TRY_CONVERT")) && Peek().IsOp("("))
+                        if (c.Is("CONVERT") && Peek().IsOp("("))
                         {
                             p += 2; var ce = new CastExpr { Type = TypeName() }; ExpectOp(","); ce.E = Expr(); if (AcceptOp(",")) ce.Style = Expr(); ExpectOp(")"); return ce;
                         }
-                        if (Reserved.Contains(c.Text) && !(Peek().IsOp("(") && (c.Is("LEFT") || c.Is("RIGHT")))) throw Err();
+                        if (Reserved.Contains(c.Text)) throw Err();
                     }
                     if (Peek().IsOp("(") && c.Kind == Tok.Ident) return Function();
                     return ColumnRef();
@@ -659,26 +444,12 @@ namespace SqlServerStandIn
             throw Err();
         }
 
-        static readonly HashSet<string> DateFuncs = new(StringComparer.OrdinalIgnoreCase) { "DATEADD", "DATEDIFF", "DATEPART", "DATENAME", "DATEDIFF_BIG" };
-
         Expr Function()
         {
             var f = new FuncCall { Name = t[p].Text.ToUpperInvariant() }; p += 2;
-            if (DateFuncs.Contains(f.Name)) { f.DatePart = Name().ToLowerInvariant(); ExpectOp(","); }
             if (AcceptOp("*")) f.Star = true;
-            else if (!IsOp(")"))
-            {
-                if (Accept("DISTINCT")) f.Distinct = true; else Accept("ALL");
-                do f.Args.Add(Expr()); while (AcceptOp(","));
-            }
+            else if (!IsOp(")")) { do f.Args.Add(Expr()); while (AcceptOp(",")); }
             ExpectOp(")");
-            if (Accept("OVER"))
-            {
-                ExpectOp("("); f.Over = new Over();
-                if (Accept("PARTITION")) { Expect("BY"); do f.Over.PartitionBy.Add(Expr()); while (AcceptOp(",")); }
-                if (Accept("ORDER")) { Expect("BY"); f.Over.OrderBy = OrderList(); }
-                ExpectOp(")");
-            }
             return f;
         }
 
@@ -692,16 +463,6 @@ namespace SqlServerStandIn
                 parts.Add(Name());
             }
             return new ColRef { Parts = parts.ToArray() };
-        }
-
-        Expr Case()
-        {
-            p++; var ce = new CaseExpr();
-            if (!Is("WHEN")) ce.Operand = Expr();
-            while (Accept("WHEN")) { var w = Expr(); Expect("THEN"); ce.Whens.Add((w, Expr())); }
-            if (Accept("ELSE")) ce.Else = Expr();
-            Expect("END");
-            return ce;
         }
     }
 }

@@ -15,7 +15,6 @@ namespace SqlServerStandIn
 {
     sealed class Server
     {
-        public const string VersionText = "Microsoft SQL Server stand-in (TDS 7.4 on SQLite) 11.0.3128";
         public readonly Catalog Catalog;
         readonly Dictionary<string, string> logins;
         TcpListener listener;
@@ -183,7 +182,6 @@ namespace SqlServerStandIn
             int packetSize = BitConverter.ToInt32(d, 8);
             bool integrated = (d[25] & 0x80) != 0;
             string user = Field(40), pwd = Field(44, true), db = Field(68);
-            s.HostName = Field(36); s.AppName = Field(48);
             if (integrated || !logins.TryGetValue(user, out var want) || want != pwd)
             {
                 w.Message(true, 18456, 1, 14, integrated ? "Login failed. The login is from an untrusted domain and cannot be used with Integrated authentication." : $"Login failed for user '{user}'.", "", 1);
@@ -326,7 +324,6 @@ namespace SqlServerStandIn
         public void Done(byte curCmd, long? count, bool inProc) { }
         public void EnvDatabase(string newDb, string oldDb) { }
         public void EnvTransaction(byte type, ulong newId, ulong oldId) { }
-        public void Info(int number, string msg) { }
     }
 
     /// <summary>Writes results as TDS tokens; the last DONE of a batch goes out without DONE_MORE.</summary>
@@ -368,8 +365,6 @@ namespace SqlServerStandIn
             byte[] id(ulong v) => TdsWriter.BBytes(BitConverter.GetBytes(v));
             W.EnvChange(type, type == 8 ? id(newId) : new byte[] { 0 }, type == 8 ? new byte[] { 0 } : id(oldId));
         }
-
-        public void Info(int number, string msg) { FlushPending(true); W.Message(false, number, 1, 0, msg, ProcName ?? "", 1); }
 
         /// <summary>Ends the response: the final DONE (or DONEPROC for an RPC).</summary>
         public void Finish(bool error, bool proc = false)

@@ -1,5 +1,5 @@
 // Stand-in for Microsoft SQL Server: one client session — its database, transaction and the T-SQL interpreter
-// (batches, sp_executesql, stored procedures: DECLARE, SET, SELECT @v =, IF/ELSE, WHILE, BEGIN/END, RETURN, OUTPUT parameters).
+// (batches, sp_executesql, stored procedures: DECLARE, SET, SELECT @v =, IF/ELSE, BEGIN/END, RETURN, OUTPUT parameters).
 using System;
 using System.Collections.Generic;
 using System.Linq;
@@ -24,23 +24,18 @@ namespace SqlServerStandIn
         void Done(byte curCmd, long? count, bool inProc);
         void EnvDatabase(string newDb, string oldDb);
         void EnvTransaction(byte type, ulong newId, ulong oldId);
-        void Info(int number, string msg);
     }
 
     sealed class ReturnSignal : Exception { public int Value; public ReturnSignal(int v) { Value = v; } }
-
-    enum Flow { Normal, Break, Continue }
 
     sealed class Session : IDisposable
     {
         public readonly Server Server;
         public readonly int Spid;
-        public string User, HostName, AppName, Db, LoginDb;
+        public string User, Db, LoginDb;
         public long RowCount;
-        public object LastIdentity;
         public int TranCount;
         public ulong TranId;
-        public bool NoCount;
         public ISink Sink;
         SqliteConnection conn;
         int attachedVersion = -1;
@@ -132,11 +127,6 @@ namespace SqlServerStandIn
         {
             var d = Server.Catalog.Get(name.Db ?? Db);
             if (d != null) lock (Server.Catalog.Lock) if (d.Procs.TryGetValue(name.Name, out var pi)) return pi;
-            if (name.Db == null && (name.Name.StartsWith("sp_", StringComparison.OrdinalIgnoreCase)))
-            {
-                var m = Server.Catalog.Get("master");
-                lock (Server.Catalog.Lock) if (m.Procs.TryGetValue(name.Name, out var pi2)) return pi2;
-            }
             throw new SqlError(2812, $"Could not find stored procedure '{name.Name}'.");
         }
 
@@ -167,7 +157,6 @@ namespace SqlServerStandIn
             {
                 object v;
                 if (bound.TryGetValue(pp.Name, out var a) && !a.IsDefault) v = pp.Type.FromStorage(pp.Type.ToStorage(a.Value));
-                else if (pp.Default != null) v = Eval(pp.Default, f, pp.Type);
                 else throw new SqlError(201, $"Procedure or function '{pi.Name}' expects parameter '{pp.Name}', which was not supplied.");
                 f.Vars[pp.Name] = new Var { Type = pp.Type, Value = v };
             }
@@ -181,14 +170,9 @@ namespace SqlServerStandIn
 
         // ---------------- the interpreter ----------------
 
-        Flow Run(List<Stmt> stmts, Frame f)
+        void Run(List<Stmt> stmts, Frame f)
         {
-            foreach (var s in stmts)
-            {
-                var fl = Run(s, f);
-                if (fl != Flow.Normal) return fl;
-            }
-            return Flow.Normal;
+            foreach (var s in stmts) Run(s, f);
         }
 
         object Eval(Expr e, Frame f, SqlType to)
@@ -206,115 +190,65 @@ namespace SqlServerStandIn
             return Convert.ToInt64(Scalar("SELECT CASE WHEN " + sql + " THEN 1 ELSE 0 END", tr.Params)) == 1;
         }
 
-        void Done(byte cmd, long? count, Frame f) => Sink.Done(cmd, NoCount ? null : count, f.Depth > 0);
+        void Done(byte cmd, long? count, Frame f) => Sink.Done(cmd, count, f.Depth > 0);
 
-        Flow Run(Stmt s, Frame f)
+        void Run(Stmt s, Frame f)
         {
-            try { return RunCore(s, f); }
+            try { RunCore(s, f); }
             catch (SqliteException ex) { throw Map(ex); }
             catch (SqlError e) { if (e.LineNo == 1 && s.Line > 1) e.LineNo = s.Line; throw; }
         }
 
-        Flow RunCore(Stmt s, Frame f)
+        void RunCore(Stmt s, Frame f)
         {
             switch (s)
             {
                 case SelectStmt sel: Select(sel, f); break;
                 case InsertStmt ins:
                     {
-                        if (ins.ExecSource != null) throw new SqlError(102, "INSERT … EXEC is not supported by this server.", 15);
                         var tr = new Translator(this, f);
-                        string sql = tr.Insert(ins, out var ti);
-                        long n = Exec(sql, tr.Params);
-                        if (ti.Identity != null && n > 0) LastIdentity = Convert.ToDecimal(Scalar("SELECT last_insert_rowid()", new()));
+                        long n = Exec(tr.Insert(ins), tr.Params);
                         RowCount = n; Done(0xC3, n, f);
                         break;
                     }
                 case UpdateStmt up:
                     {
                         var tr = new Translator(this, f);
-                        long n = Exec(tr.Update(up, out _), tr.Params);
+                        long n = Exec(tr.Update(up), tr.Params);
                         RowCount = n; Done(0xC5, n, f);
                         break;
                     }
                 case DeleteStmt del:
                     {
                         var tr = new Translator(this, f);
-                        long n = Exec(tr.Delete(del, out _), tr.Params);
+                        long n = Exec(tr.Delete(del), tr.Params);
                         RowCount = n; Done(0xC4, n, f);
                         break;
                     }
-                case TruncateStmt trn:
-                    {
-                        var tr = new Translator(this, f); var ti = tr.Table(trn.Table, false);
-                        Exec($"DELETE FROM \"{ti.Db}\".\"{ti.Name}\"");
-                        break;
-                    }
                 case DeclareStmt dec:
-                    foreach (var (name, type, init) in dec.Vars)
-                        f.Vars[name] = new Var { Type = type, Value = init == null ? null : Eval(init, f, type) };
+                    foreach (var (name, type) in dec.Vars) f.Vars[name] = new Var { Type = type };
                     break;
                 case SetVarStmt sv:
                     {
                         if (!f.Vars.TryGetValue(sv.Name, out var v)) throw new SqlError(137, $"Must declare the scalar variable \"{sv.Name}\".", 15);
-                        Expr e = sv.Op == "=" ? sv.E : new BinaryExpr { Op = sv.Op.Substring(0, 1), L = new VarRef { Name = sv.Name }, R = sv.E };
-                        v.Value = Eval(e, f, v.Type);
+                        v.Value = Eval(sv.E, f, v.Type);
                         RowCount = 1;
                         break;
                     }
-                case SetOptionStmt so:
-                    if (so.Name == "NOCOUNT") NoCount = so.Value == "ON";
-                    break;
-                case NoopStmt: break;
                 case IfStmt ifs:
-                    if (Cond(ifs.Cond, f)) return Run(ifs.Then, f);
-                    if (ifs.Else != null) return Run(ifs.Else, f);
+                    if (Cond(ifs.Cond, f)) Run(ifs.Then, f);
+                    else if (ifs.Else != null) Run(ifs.Else, f);
                     break;
-                case WhileStmt ws:
-                    {
-                        int guard = 0;
-                        while (Cond(ws.Cond, f))
-                        {
-                            if (++guard > 1000000) throw new SqlError(50000, "WHILE loop ran too long.");
-                            var fl = Run(ws.Body, f);
-                            if (fl == Flow.Break) break;
-                        }
-                        break;
-                    }
-                case BreakStmt bs: return bs.Continue ? Flow.Continue : Flow.Break;
-                case BlockStmt b: return Run(b.Body, f);
+                case BlockStmt b: Run(b.Body, f); break;
                 case ReturnStmt r: throw new ReturnSignal(r.E == null ? 0 : Convert.ToInt32(Eval(r.E, f, SqlType.Int) ?? 0));
                 case ExecStmt ex: ExecProc(ex, f); break;
                 case UseStmt u:
                     if (f.Depth > 0) throw new SqlError(154, "a USE database statement is not allowed in a procedure, function or trigger.", 15);
                     ChangeDatabase(u.Db); f.Db = Db; break;
-                case TranStmt t:
-                    if (t.Kind == "BEGIN") Begin(); else if (t.Kind == "COMMIT") Commit(); else Rollback();
-                    break;
-                case PrintStmt p: Sink.Info(0, Convert.ToString(Eval(p.E, f, SqlType.NVarCharMax))); break;
-                case RaiserrorStmt re:
-                    {
-                        string msg = Convert.ToString(Eval(re.Msg, f, SqlType.NVarCharMax));
-                        int sev = Convert.ToInt32(Eval(re.Severity, f, SqlType.Int));
-                        if (sev > 10) throw new SqlError(50000, msg, (byte)sev);
-                        Sink.Info(50000, msg); break;
-                    }
-                case CreateDbStmt cd: Server.Catalog.Create(cd.Name); break;
                 case CreateTableStmt ct: Ddl(ct, ct.Name, f, d => new Translator(this, f).CreateTable(ct, d)); break;
-                case CreateViewStmt cv:
-                    Ddl(cv, cv.Name, f, d => { var tr = new Translator(this, new Frame { Db = d.Name }); tr.Select(cv.Select, null, out _); return null; });
-                    break;
                 case CreateProcStmt cp: Ddl(cp, cp.Name, f, d => null); break;
-                case CreateIndexStmt ci:
-                    {
-                        var tr = new Translator(this, f); var ti = tr.Table(ci.Table, false);
-                        Exec($"CREATE {(ci.Unique ? "UNIQUE " : "")}INDEX \"{ti.Db}\".\"{ci.Name}\" ON \"{ti.Name}\" ({string.Join(", ", ci.Cols.Select(c => "\"" + c + "\""))})");
-                        break;
-                    }
-                case DropStmt dr: Drop(dr, f); break;
                 default: throw new SqlError(102, "Unsupported statement.", 15);
             }
-            return Flow.Normal;
         }
 
         void Select(SelectStmt sel, Frame f)
@@ -340,11 +274,6 @@ namespace SqlServerStandIn
                             var it = sel.Items[i];
                             if (!f.Vars.TryGetValue(it.AssignVar, out var v)) throw new SqlError(137, $"Must declare the scalar variable \"{it.AssignVar}\".", 15);
                             object val = r.IsDBNull(i) ? null : r.GetValue(i);
-                            if (it.AssignOp != "=")
-                            {
-                                var cur = v.Value == null ? null : v.Type.ToStorage(v.Value);
-                                val = cur == null || val == null ? null : it.AssignOp == "+=" && v.Type.IsString ? (object)(Convert.ToString(cur) + Convert.ToString(val)) : Convert.ToDouble(cur) + (it.AssignOp == "+=" ? 1 : -1) * Convert.ToDouble(val);
-                            }
                             v.Value = v.Type.FromStorage(cols[i].Type.Kind == TypeKind.Null ? null : val);
                         }
                         continue;
@@ -358,47 +287,15 @@ namespace SqlServerStandIn
             Done(0xC1, n, f);
         }
 
+        /// <summary>EXEC sp_executesql N'statement', N'@p type, …', @p = value, … (as SqlClient's GetSchema sends it).</summary>
         void ExecProc(ExecStmt ex, Frame f)
         {
-            if (ex.Dynamic != null)
-            {
-                string sql = Convert.ToString(Eval(ex.Dynamic, f, SqlType.NVarCharMax));
-                var inner = new Frame { Db = f.Db, Depth = f.Depth };
-                try { Run(new Parser(sql).ParseBatch(), inner); } catch (ReturnSignal) { }
-                return;
-            }
-            if (string.Equals(ex.Proc.Name, "sp_executesql", StringComparison.OrdinalIgnoreCase))
-            {
-                // EXEC sp_executesql N'statement', N'@p type, …', @p = value, … (as SqlClient's GetSchema sends it)
-                string Text(int i) => Convert.ToString(Eval(ex.Args[i].E, f, SqlType.NVarCharMax));
-                var decl = (DeclareStmt)new Parser("DECLARE " + Text(1)).ParseBatch()[0];
-                ExecuteSql(Text(0), decl.Vars.Select(v => new RpcParam { Name = v.Name, Type = v.Type,
-                    Value = Eval(ex.Args.First(a => string.Equals(a.Name, v.Name, StringComparison.OrdinalIgnoreCase)).E, f, v.Type) }).ToList());
-                return;
-            }
-            var pi = FindProc(ex.Proc);
-            var args = new List<RpcParam>();
-            foreach (var a in ex.Args)
-            {
-                var rp = new RpcParam { Name = a.Name, Output = a.Output, IsDefault = a.Default };
-                if (!a.Default)
-                {
-                    var tr = new Translator(this, f);
-                    string sql = tr.E(a.E, new Scope(), out var t);
-                    rp.Type = t.Kind == TypeKind.Null ? SqlType.Int : t;
-                    rp.Value = t.Kind == TypeKind.Null ? null : rp.Type.FromStorage(Scalar("SELECT " + sql, tr.Params));
-                }
-                args.Add(rp);
-            }
-            int ret = CallProc(pi, args, f.Depth);
-            for (int i = 0; i < ex.Args.Count; i++)
-                if (ex.Args[i].Output && ex.Args[i].E is VarRef vr && f.Vars.TryGetValue(vr.Name, out var v))
-                    v.Value = v.Type.FromStorage(args[i].Type.ToStorage(args[i].Value));
-            if (ex.ReturnVar != null)
-            {
-                if (!f.Vars.TryGetValue(ex.ReturnVar, out var rv)) throw new SqlError(137, $"Must declare the scalar variable \"{ex.ReturnVar}\".", 15);
-                rv.Value = rv.Type.FromStorage((long)ret);
-            }
+            if (!string.Equals(ex.Proc.Name, "sp_executesql", StringComparison.OrdinalIgnoreCase))
+                throw new SqlError(102, "EXEC of a procedure inside T-SQL is not supported by this server.", 15);
+            string Text(int i) => Convert.ToString(Eval(ex.Args[i].E, f, SqlType.NVarCharMax));
+            var decl = (DeclareStmt)new Parser("DECLARE " + Text(1)).ParseBatch()[0];
+            ExecuteSql(Text(0), decl.Vars.Select(v => new RpcParam { Name = v.Name, Type = v.Type,
+                Value = Eval(ex.Args.First(a => string.Equals(a.Name, v.Name, StringComparison.OrdinalIgnoreCase)).E, f, v.Type) }).ToList());
         }
 
         void Ddl(Stmt s, NamedTable name, Frame f, Func<DbInfo, string> sqlOf)
@@ -406,36 +303,13 @@ namespace SqlServerStandIn
             var d = Server.Catalog.Get(name.Db ?? f.Db) ?? throw new SqlError(2702, $"Database '{name.Db}' does not exist.");
             lock (Server.Catalog.Lock)
                 if (d.Tables.ContainsKey(name.Name) || d.Procs.ContainsKey(name.Name))
-                {
-                    if (s is CreateProcStmt || s is CreateViewStmt) { if (s.Text.TrimStart().StartsWith("ALTER", StringComparison.OrdinalIgnoreCase)) Server.Catalog.Unregister(d, s is CreateProcStmt ? "PROCEDURE" : "VIEW", name.Name); else throw Exists(name); }
-                    else throw Exists(name);
-                }
+                    throw new SqlError(2714, $"There is already an object named '{name.Name}' in the database.");
             string sql = sqlOf(d);
             _ = Conn;
             if (sql != null) Exec(sql);
-            Exec($"DELETE FROM \"{d.Name}\".__catalog WHERE name = @n; INSERT INTO \"{d.Name}\".__catalog(kind, name, text) VALUES (@k, @n, @t)",
-                new() { ["@k"] = s.GetType().Name, ["@n"] = name.Name, ["@t"] = "CREATE" + s.Text.TrimStart().Substring(s.Text.TrimStart().IndexOf(' ')) });
+            Exec($"INSERT INTO \"{d.Name}\".__catalog(kind, name, text) VALUES (@k, @n, @t)",
+                new() { ["@k"] = s.GetType().Name, ["@n"] = name.Name, ["@t"] = s.Text });
             Server.Catalog.Register(d, s);
-        }
-
-        static SqlError Exists(NamedTable n) => new SqlError(2714, $"There is already an object named '{n.Name}' in the database.");
-
-        void Drop(DropStmt dr, Frame f)
-        {
-            var d = Server.Catalog.Get(dr.Name.Db ?? f.Db);
-            if (dr.Kind == "DATABASE") throw new SqlError(102, "DROP DATABASE is not supported by this server.", 15);
-            bool has;
-            lock (Server.Catalog.Lock)
-                has = d != null && (dr.Kind == "PROCEDURE" ? d.Procs.ContainsKey(dr.Name.Name) : d.Tables.TryGetValue(dr.Name.Name, out var ti) && (ti.View != null) == (dr.Kind == "VIEW"));
-            if (!has)
-            {
-                if (dr.IfExists) return;
-                throw new SqlError(3701, $"Cannot drop the {dr.Kind.ToLowerInvariant()} '{dr.Name.Name}', because it does not exist or you do not have permission.");
-            }
-            if (dr.Kind == "TABLE") Exec($"DROP TABLE \"{d.Name}\".\"{dr.Name.Name}\"");
-            if (dr.Kind == "INDEX") Exec($"DROP INDEX \"{d.Name}\".\"{dr.Name.Name}\"");
-            Exec($"DELETE FROM \"{d.Name}\".__catalog WHERE name = @n", new() { ["@n"] = dr.Name.Name });
-            Server.Catalog.Unregister(d, dr.Kind, dr.Name.Name);
         }
 
         // ---------------- transactions ----------------
@@ -474,7 +348,7 @@ namespace SqlServerStandIn
         public void Reset()
         {
             if (TranCount > 0) { TranCount = 0; try { Exec("ROLLBACK"); } catch { } }
-            NoCount = false; Db = LoginDb; LastIdentity = null; RowCount = 0;
+            Db = LoginDb; RowCount = 0;
         }
 
         /// <summary>SQLite errors as SQL Server reports them.</summary>
