@@ -24,7 +24,7 @@ Partial Class Login
     Private Sub InitializeComponent()
         Dim Connection1 As TWO.Connection.Connection = New TWO.Connection.Connection
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(Login))
-        Me.DravonixLogin2 = New CustomToolsDravonix.DravonixLogin
+        Me.DravonixLogin2 = New EvtaNex.CustomControls.DravonixLogin
         Me.SuspendLayout()
         '
         'DravonixLogin2
@@ -80,5 +80,5 @@ Partial Class Login
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents DravonixLogin2 As CustomToolsDravonix.DravonixLogin
+    Friend WithEvents DravonixLogin2 As EvtaNex.CustomControls.DravonixLogin
 End Class

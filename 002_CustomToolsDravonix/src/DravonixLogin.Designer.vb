@@ -1,3 +1,4 @@
+Namespace Global.TWO.CustomControls
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class DravonixLogin
     Inherits System.Windows.Forms.UserControl
@@ -161,3 +162,4 @@ Partial Class DravonixLogin
     Public WithEvents pbLogin As DevComponents.DotNetBar.ButtonX
     Public WithEvents pbCancel As DevComponents.DotNetBar.ButtonX
 End Class
+End Namespace

@@ -8,6 +8,7 @@ Imports TWO.Data
 ''' list from the system database (SY01500) and raises LoginButton_Clicked with Connected and the
 ''' connection; a refused login raises it with Connected = False and shows why.
 ''' </summary>
+Namespace Global.TWO.CustomControls
 Public Class DravonixLogin
 
     Private _companies As New List(Of String)
@@ -177,3 +178,4 @@ Public Class DravonixLogin
     End Sub
 
 End Class
+End Namespace
