@@ -33,8 +33,8 @@ Namespace Global.TWO.EzBankRec.RAL.Controllers
     ''' <summary>
     ''' Runs one bank report of TWO_Crystal_Documents_MSTRs (card "*") for a reconciliation: loads
     ''' its Crystal source file (or, without one, the report compiled into this program under the
-    ''' report's name), logs it on to the connection's database, gives the report's parameters and
-    ''' formulas named like the reconciliation's members their values, and exports it to the
+    ''' report's name), logs it on to the connection's database, gives the report's parameters
+    ''' named like the reconciliation's members their values, and exports it to the
     ''' destination file with its [@…] tokens replaced, in the record's output format.
     ''' </summary>
     Public Class ReportController
@@ -64,16 +64,6 @@ Namespace Global.TWO.EzBankRec.RAL.Controllers
                 For Each p As ParameterFieldDefinition In report.DataDefinition.ParameterFields
                     Dim value = ReconciliationValue(p.Name)
                     If value IsNot Nothing Then report.SetParameterValue(p.Name, value)
-                Next
-                For Each f As FormulaFieldDefinition In report.DataDefinition.FormulaFields
-                    Dim value = ReconciliationValue(f.Name)
-                    If TypeOf value Is Date Then
-                        f.Text = String.Format("Date({0:yyyy}, {0:%M}, {0:%d})", value)
-                    ElseIf TypeOf value Is String Then
-                        f.Text = """" & CStr(value).Replace("""", """""") & """"
-                    ElseIf value IsNot Nothing Then
-                        f.Text = Convert.ToString(value, Globalization.CultureInfo.InvariantCulture)
-                    End If
                 Next
 
                 ' The tokens are in the file name; the folder is taken as it is written.
