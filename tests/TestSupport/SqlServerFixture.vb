@@ -1,5 +1,4 @@
 Imports System.Data.SqlClient
-Imports System.Diagnostics
 Imports System.IO
 Imports System.Net
 Imports System.Net.Sockets
