@@ -3,7 +3,7 @@
 ''' sender address, the values the caller keeps in its e-mail setup (TWO04900). SmtpPort is text,
 ''' as stored there, and is converted when the mail is sent.
 ''' </summary>
-<ComClass()> Public Class Smtp
+Public Class Smtp
     Public Property SmtpServer As String
     Public Property SmtpPort As String
     Public Property SmtpUser As String

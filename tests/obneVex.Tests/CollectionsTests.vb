@@ -10,8 +10,8 @@ Public Class CollectionsTests
         Assert.Equal(2, list.FindIndex("fig"))
         Assert.Equal(-1, list.FindIndex("kiwi"))
         list.Sort()
-        Assert.Equal("apple", list.Item(0))
-        Assert.Equal("pear", list.Item(2))
+        Assert.Equal("apple", CStr(list.Item(0)))
+        Assert.Equal("pear", CStr(list.Item(2)))
     End Sub
 
     <Fact>

@@ -55,9 +55,9 @@ Public Class SharedTests
 
     <Fact>
     Public Sub Bits_SetTestAndClear()
-        Dim flags As Integer = 0
+        Dim flags As Object = 0
         dravonixShared.BitSet(flags, 3)
-        Assert.Equal(4, flags)
+        Assert.Equal(4, CInt(flags))
         Assert.True(dravonixShared.BitTest(flags, 3))
         dravonixShared.BitClear(flags, 3)
         Assert.False(dravonixShared.BitTest(flags, 3))
