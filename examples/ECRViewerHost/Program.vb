@@ -9,18 +9,12 @@ Imports TWO.Authentication
 ''' finds the document's report (E5), loads, logs on, saves, prints and previews it (E1), lists its
 ''' parameters and tables (E2), exports it to every format (E3), and mails it with the message of
 ''' its e-mail template by SMTP and by Outlook, then opens the e-mail viewer window (E4).
-''' With --unattended the host also plays the user: it opens the message editor, saves it, sends
-''' the report as PDF from the Email menu and closes each window after a pause (default 3 s).
 ''' </summary>
 Module Program
     Private ReadOnly S As Specialized.NameValueCollection = ConfigurationManager.AppSettings
-    Private pause As Integer = 0
 
     <STAThread>
-    Sub Main(ByVal args As String())
-        For Each a In args
-            If a.StartsWith("--unattended") Then pause = If(a.Contains("="), CInt(a.Split("="c)(1)), 3) * 1000
-        Next
+    Sub Main()
         ' As the ERP does, errors in its windows' events are reported and the window stays.
         AddHandler Application.ThreadException, Sub(o, e) Console.WriteLine("(window error: {0})", e.Exception.Message)
         Dim outDir = Path.GetFullPath(S("OutputFolder"))
@@ -102,7 +96,7 @@ Module Program
             mail.EmailLogLocation = Path.Combine(outDir, "email.log")
             mail.Filename = Path.Combine(outDir, "mail-" & client.ToString() & "-[@ID].pdf")
             mail.Init()
-            WhileDialogs(Sub() mail.openFile(conn, smtp))
+            mail.openFile(conn, smtp)
             Console.WriteLine("E4 mailed {0} by {1}", mail.Filename, client)
         Next
 
@@ -118,7 +112,6 @@ Module Program
         window.Init()
         window.openFile(conn, smtp)
 
-        If pause > 0 Then PlayTheUser()
         Do While Application.OpenForms.Count > 0
             Application.DoEvents()
             Threading.Thread.Sleep(20)
@@ -147,64 +140,4 @@ Module Program
             End Using
         End Using
     End Function
-
-    ''' <summary>Runs work that may show message boxes; with --unattended each is closed after the pause.</summary>
-    Private Sub WhileDialogs(ByVal work As Action)
-        Dim t As New Timer With {.Interval = Math.Max(pause, 100)}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms
-                                   If pause > 0 AndAlso f.Modal AndAlso Not TypeOf f Is MessageForm Then
-                                       Console.WriteLine("(dialog ""{0}"" closed)", f.Text)
-                                       f.Close()
-                                       Exit For
-                                   End If
-                               Next
-                           End Sub
-        t.Start()
-        Try
-            work()
-        Finally
-            t.Stop()
-        End Try
-    End Sub
-
-    ''' <summary>--unattended: the user's clicks in the e-mail viewer window.</summary>
-    Private Sub PlayTheUser()
-        Wait()
-        Dim window = Application.OpenForms.Cast(Of Form)().Last(Function(f) TypeOf f Is frmViewerEmail)
-        Dim menu = Function(text As String) window.MainMenuStrip.Items.Cast(Of ToolStripMenuItem)().SelectMany(Function(i) {i}.Concat(i.DropDownItems.OfType(Of ToolStripMenuItem)())).First(Function(i) i.Text = text)
-        Dim t As New Timer With {.Interval = pause}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms
-                                   If TypeOf f Is MessageForm Then
-                                       Console.WriteLine("(message editor: To {0}, Subject {1}; Save)", f.Controls.Find("txtSendTo", True)(0).Text, f.Controls.Find("txtSubject", True)(0).Text)
-                                       CType(f.Controls.Find("btnSave", True)(0), Button).PerformClick()
-                                       Exit Sub
-                                   End If
-                               Next
-                               For Each f As Form In Application.OpenForms
-                                   If f.Modal Then
-                                       Console.WriteLine("(dialog ""{0}"" closed)", f.Text)
-                                       f.Close()
-                                       Exit Sub
-                                   End If
-                               Next
-                           End Sub
-        t.Start()
-        menu("Message").PerformClick()
-        menu("PDF").PerformClick()
-        Wait()
-        t.Stop()
-        For Each f In Application.OpenForms.Cast(Of Form)().ToList()
-            f.Close()
-        Next
-    End Sub
-
-    Private Sub Wait()
-        Dim until = Now.AddMilliseconds(pause)
-        Do While Now < until
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop
-    End Sub
 End Module
