@@ -7,9 +7,9 @@ Friend Module MainWindowDriver
 
     ''' <summary>
     ''' Starts the program's main form (its default instance, which the bank list reads its filter
-    ''' from) on a UI thread: a timer plays the user on Login and the company list as the form loads,
-    ''' and then, with a checkbook to pick, goes on playing the user through play (the forms and
-    ''' questions the program shows later); test runs on the loaded window.
+    ''' from) on a UI thread: a timer plays the test's user (play: the forms and questions the program
+    ''' shows) and, where play closed no dialog in that tick, logs in and takes the first company, as
+    ''' the form loads and, with a checkbook to pick, after; test runs on the loaded window.
     ''' </summary>
     Friend Sub OnMainWindow(sql As SqlServerFixture, checkbook As String, play As Action, test As Action(Of frmBankRec))
         Dim failure As Exception = Nothing
@@ -17,8 +17,9 @@ Friend Module MainWindowDriver
                                  Try
                                      Using timer As New Windows.Forms.Timer With {.Interval = 200}
                                          AddHandler timer.Tick, Sub(s, e)
-                                                                    PlayLogin(sql)
+                                                                    Dim open = Application.OpenForms.Cast(Of Form)().Where(Function(f) f.DialogResult = DialogResult.None).ToList()
                                                                     If play IsNot Nothing Then play()
+                                                                    If open.All(Function(f) f.DialogResult = DialogResult.None) Then PlayLogin(sql)
                                                                 End Sub
                                          timer.Start()
                                          Dim frm = BankReconciliation.My.MyProject.Forms.frmBankRec
