@@ -141,7 +141,6 @@ Public Class CheckbookTests
                              frm.OpenWindow(frmBankRec.LoadProcessSettings(xml), "XXX-XXXX-XX")
                              Assert.Equal(9, frm.Window.ProcessSettings.DepositDaysWarning)
                              Assert.Equal(21, frm.Window.ProcessSettings.CheckDaysWarning)
-                             Assert.Equal(21, frm.Window.ProcessSettings.ChecksDaysWarning)
 
                              frm.ddlCheckbookID.SelectedItem = "FIRSTBANK"
                              For Each list In {frm.DragNDropListViewGP, frm.DragAndDropListViewBank}
