@@ -1,7 +1,6 @@
 using System;
 using System.IO;
 using System.Xml.Linq;
-using TWO.Logging;
 using TWO.Xml;
 using Xunit;
 
@@ -42,16 +41,13 @@ namespace TWO.Tests
         }
 
         [Fact]
-        public void Logger_AppendsLinesToItsFile_CreatingTheFolder()
+        public void LogMessage_AppendsMarkedLines_CreatingTheFolder()
         {
-            Logger.LogFile = Path.Combine(_dir, "logs", "app.log");
-            Logger.WriteLine("starting {0}", "Load");
-            Logger.WriteLineException(new InvalidOperationException("boom"));
+            var file = Path.Combine(_dir, "logs", "app.log");
+            Logging.Logging.LogMessage(file, "starting Load");
+            Logging.Logging.LogMessage(file, "done");
 
-            var lines = File.ReadAllLines(Logger.LogFile);
-            Assert.StartsWith("===> ", lines[0]);
-            Assert.EndsWith("starting Load", lines[0]);
-            Assert.Contains("InvalidOperationException: boom", lines[1]);
+            Assert.Equal(new[] { "===>  starting Load", "===>  done" }, File.ReadAllLines(file));
         }
     }
 }

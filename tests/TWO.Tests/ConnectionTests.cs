@@ -10,15 +10,12 @@ namespace TWO.Tests
     public class ConnectionTests
     {
         [Fact]
-        public void Init_BuildsConnectionStringsFromServerAndCredentials()
+        public void SecuredConnectionString_HoldsTheCredentials_TheUnsecuredOneNoPassword()
         {
-            var conn = new Conn { Server = "127.0.0.1,14330", User = "sa", Password = "pw1".ConvertToSecureString(), Database = "TWO05" };
-            conn.Init("ezBankRec");
+            var secured = new Conn { Server = "127.0.0.1,14330", User = "sa", Password = "pw1".ConvertToSecureString() }.CreateSecuredConnectionString("TWO05");
 
-            Assert.True(conn.IsInitialized);
-            Assert.Equal("Data Source=127.0.0.1,14330;Initial Catalog=TWO05;Integrated Security=False;User ID=sa;Password=pw1;Application Name=ezBankRec",
-                         conn.SecuredConnectionString.ConvertToUnsecureString());
-            Assert.DoesNotContain("pw1", conn.ConnStr);
+            Assert.Equal("Data Source=127.0.0.1,14330;Initial Catalog=TWO05;Integrated Security=False;User ID=sa;Password=pw1", secured.ConvertToUnsecureString());
+            Assert.DoesNotContain("pw1", secured.CreateUnsecureConnectionString());
         }
 
         [Fact]
