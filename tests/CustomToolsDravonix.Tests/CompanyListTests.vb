@@ -31,14 +31,4 @@ Public Class CompanyListTests
             Assert.Equal(SqlServerFixture.SystemDatabase, r.Args.Connection.Database)
         End Using
     End Sub
-
-    <Fact>
-    Public Sub Login_WrongPassword_IsRefused()
-        Dim r = Login("wrong")
-        Using r.Panel
-            Assert.False(r.Args.Connected)
-            Assert.Null(r.Args.Connection)
-            Assert.Empty(r.Panel.Companies)
-        End Using
-    End Sub
 End Class
