@@ -153,10 +153,6 @@ Public Class CheckbookTests
         End Try
     End Sub
 
-    Private Shared Function Cells(list As ListView, column As String) As String()
-        Return list.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(column).Text.Trim()).ToArray()
-    End Function
-
     Private Sub OnMainWindow(test As Action(Of frmBankRec))
         MainWindowDriver.OnMainWindow(_sql, Nothing, Nothing, test)
     End Sub

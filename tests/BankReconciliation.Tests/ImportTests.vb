@@ -44,11 +44,11 @@ Public Class ImportTests
                          Assert.Equal(2D, frm.txtSelectedItemCountDepBK.Value)
                          Assert.Equal(1501.25D, frm.txtSelectedItemTotalsDepBK.Value)
                      End Sub)
-        Assert.Equal({"1|DEP|2026-11-05|1500.00000|0.00000", "2|CHK|2026-11-06|0.00000|250.00000", "3|INC|2026-11-30|1.25000|0.00000"},
-                     Rows("SELECT SEQNUMBR, TRXTYPESTRING, TRXDATE, DepAmt, TRXAMNT FROM TWO_BankTrxImports_WORK ORDER BY SEQNUMBR"))
+        Assert.Equal({"1|DEP|2026-11-05|1500|0", "2|CHK|2026-11-06|0|250", "3|INC|2026-11-30|1.25|0"},
+                     _sql.Rows("SELECT SEQNUMBR, TRXTYPESTRING, TRXDATE, DepAmt, TRXAMNT FROM TWO_BankTrxImports_WORK ORDER BY SEQNUMBR"))
         ' The history holds the same lines under the same Import ID.
-        Assert.Equal(Rows("SELECT Import_ID, SEQNUMBR, DOCNUMBR FROM TWO_BankTrxImports_WORK ORDER BY SEQNUMBR"),
-                     Rows("SELECT Import_ID, SEQNUMBR, DOCNUMBR FROM TWO_BankTrxImports_HIST ORDER BY SEQNUMBR"))
+        Assert.Equal(_sql.Rows("SELECT Import_ID, SEQNUMBR, DOCNUMBR FROM TWO_BankTrxImports_WORK ORDER BY SEQNUMBR"),
+                     _sql.Rows("SELECT Import_ID, SEQNUMBR, DOCNUMBR FROM TWO_BankTrxImports_HIST ORDER BY SEQNUMBR"))
     End Sub
 
     <Fact>
@@ -68,10 +68,10 @@ Public Class ImportTests
                          Assert.Equal({"ACME SUPPLIES", "DEPOSIT", "MONTHLY FEE & CHARGES"}, Cells(frm.DragAndDropListViewBank, "TrxDescription"))
                          Assert.Equal({"11/06/2026", "11/05/2026", "11/30/2026"}, Cells(frm.DragAndDropListViewBank, "TrxDate"))
                      End Sub)
-        Assert.Equal({"1|CHK|0.00000|250.00000", "2|DEP|1500.00000|0.00000", "3|DEC|0.00000|12.50000"},
-                     Rows("SELECT SEQNUMBR, TRXTYPESTRING, DepAmt, TRXAMNT FROM TWO_BankTrxImports_WORK ORDER BY SEQNUMBR"))
+        Assert.Equal({"1|CHK|0|250", "2|DEP|1500|0", "3|DEC|0|12.5"},
+                     _sql.Rows("SELECT SEQNUMBR, TRXTYPESTRING, DepAmt, TRXAMNT FROM TWO_BankTrxImports_WORK ORDER BY SEQNUMBR"))
         ' Its history lines carry the open reconciliation's number.
-        Assert.Equal({"7.00000", "7.00000", "7.00000"}, Rows("SELECT RECONUM FROM TWO_BankTrxImports_HIST"))
+        Assert.Equal({"7", "7", "7"}, _sql.Rows("SELECT RECONUM FROM TWO_BankTrxImports_HIST"))
     End Sub
 
     <Fact>
@@ -81,23 +81,23 @@ Public Class ImportTests
                           String.Join(vbTab, "WDL", "ATM7", "11/20/2026 10:15", "", "40.00", "Cash"))
         OnMainWindow(Sub(frm)
                          frm.ImportFile(tab, 1)
-                         Assert.Equal({"1|CHK|1900-01-01|0.00000|0.00000", "2|WDL|2026-11-20|0.00000|40.00000"},
-                                      Rows("SELECT SEQNUMBR, TRXTYPESTRING, TRXDATE, DepAmt, TRXAMNT FROM TWO_BankTrxImports_WORK ORDER BY SEQNUMBR"))
+                         Assert.Equal({"1|CHK|1900-01-01|0|0", "2|WDL|2026-11-20|0|40"},
+                                      _sql.Rows("SELECT SEQNUMBR, TRXTYPESTRING, TRXDATE, DepAmt, TRXAMNT FROM TWO_BankTrxImports_WORK ORDER BY SEQNUMBR"))
 
                          ' The checkbook has lines now: the user is asked to delete, cancel or append.
                          Answer("Append")
                          frm.ImportFile(tab, 1)
-                         Assert.Equal({"1", "2", "3", "4"}, Rows("SELECT SEQNUMBR FROM TWO_BankTrxImports_WORK ORDER BY SEQNUMBR"))
+                         Assert.Equal({"1", "2", "3", "4"}, _sql.Rows("SELECT SEQNUMBR FROM TWO_BankTrxImports_WORK ORDER BY SEQNUMBR"))
                          Assert.Equal(4, frm.DragAndDropListViewBank.Items.Count)
 
                          Answer("Cancel")
                          frm.ImportFile(tab, 1)
                          Assert.Equal("Operation cancelled at user request", frm.StatusBarBank.Text)
-                         Assert.Equal(4, Rows("SELECT SEQNUMBR FROM TWO_BankTrxImports_WORK").Length)
+                         Assert.Equal(4, _sql.Rows("SELECT SEQNUMBR FROM TWO_BankTrxImports_WORK").Length)
 
                          Answer("Delete")
                          frm.ImportFile(tab, 1)
-                         Assert.Equal({"1", "2"}, Rows("SELECT SEQNUMBR FROM TWO_BankTrxImports_WORK ORDER BY SEQNUMBR"))
+                         Assert.Equal({"1", "2"}, _sql.Rows("SELECT SEQNUMBR FROM TWO_BankTrxImports_WORK ORDER BY SEQNUMBR"))
                      End Sub)
     End Sub
 
@@ -122,12 +122,12 @@ Public Class ImportTests
                              Answer("OK")
                              ClickButton(history, "btnReloadImport")
                              Assert.Equal({"D0901", "0977"}, Cells(frm.DragAndDropListViewBank, "TrxDocNumber"))
-                             Assert.Equal({"1|D0901", "2|0977"}, Rows("SELECT SEQNUMBR, DOCNUMBR FROM TWO_BankTrxImports_WORK ORDER BY SEQNUMBR"))
+                             Assert.Equal({"1|D0901", "2|0977"}, _sql.Rows("SELECT SEQNUMBR, DOCNUMBR FROM TWO_BankTrxImports_WORK ORDER BY SEQNUMBR"))
 
                              tree.SelectedNode = tree.Nodes(0).Nodes(1)
                              ClickButton(history, "btnDeleteImport")
                              Assert.Equal({"1001202610000"}, tree.Nodes(0).Nodes.Cast(Of Node)().Select(Function(n) CStr(n.Tag)))
-                             Assert.Equal({"1001202610000", "1001202610000"}, Rows("SELECT Import_ID FROM TWO_BankTrxImports_HIST"))
+                             Assert.Equal({"1001202610000", "1001202610000"}, _sql.Rows("SELECT Import_ID FROM TWO_BankTrxImports_HIST"))
 
                              ' The root is no import: nothing is deleted.
                              tree.SelectedNode = tree.Nodes(0)
@@ -142,28 +142,6 @@ Public Class ImportTests
         File.WriteAllLines(name, lines)
         _files.Add(name)
         Return name
-    End Function
-
-    Private Function Rows(query As String) As String()
-        Dim result As New List(Of String)
-        Using cn As New Data.SqlClient.SqlConnection(_sql.ConnectionString()), cmd As New Data.SqlClient.SqlCommand(query, cn)
-            cn.Open()
-            Using r = cmd.ExecuteReader()
-                While r.Read()
-                    result.Add(String.Join("|", Enumerable.Range(0, r.FieldCount).Select(Function(i) Text(r.GetValue(i)))))
-                End While
-            End Using
-        End Using
-        Return result.ToArray()
-    End Function
-
-    Private Shared Function Text(value As Object) As String
-        If TypeOf value Is Date Then Return CDate(value).ToString("yyyy-MM-dd")
-        Return Convert.ToString(value, Globalization.CultureInfo.InvariantCulture).Trim()
-    End Function
-
-    Private Shared Function Cells(list As ListView, column As String) As String()
-        Return list.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(column).Text.Trim()).ToArray()
     End Function
 
     Private Shared Sub ClickButton(form As Form, name As String)

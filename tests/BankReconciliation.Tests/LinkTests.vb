@@ -1,4 +1,3 @@
-Imports System.Data.SqlClient
 Imports BankReconciliation
 Imports TestSupport
 
@@ -42,9 +41,9 @@ Public Class LinkTests
                          Dim linkID = Link(frm, {"DEP0001"}, {"DEP0001"})
 
                          Assert.Equal(1, linkID)
-                         Assert.Equal({"1|7|0|1|1"}, Rows("SELECT LinkID, RECONUM, RCRDTYPE, GPSequenceNumber, BankSequenceNumber FROM TWO_BankTrxMatching_TEMP"))
-                         Assert.Equal({"1|1000|5"}, Rows("SELECT LinkID, ClrdAmt, RANKINGVALUE FROM TWO_BankTrxRec_WORK WHERE CMRECNUM = 1"))
-                         Assert.Equal({"1|1"}, Rows("SELECT LinkID, ReconStat FROM TWO_BankTrxImports_WORK WHERE SEQNUMBR = 1"))
+                         Assert.Equal({"1|7|0|1|1"}, _sql.Rows("SELECT LinkID, RECONUM, RCRDTYPE, GPSequenceNumber, BankSequenceNumber FROM TWO_BankTrxMatching_TEMP"))
+                         Assert.Equal({"1|1000|5"}, _sql.Rows("SELECT LinkID, ClrdAmt, RANKINGVALUE FROM TWO_BankTrxRec_WORK WHERE CMRECNUM = 1"))
+                         Assert.Equal({"1|1"}, _sql.Rows("SELECT LinkID, ReconStat FROM TWO_BankTrxImports_WORK WHERE SEQNUMBR = 1"))
                          Assert.True(Line(frm.DragNDropListViewGP, "DEP0001").Checked)
                          Assert.True(Line(frm.DragAndDropListViewBank, "DEP0001").Checked)
                          Assert.Equal(1000D, frm.txtClearedTotalsDepGP.Value)
@@ -58,8 +57,8 @@ Public Class LinkTests
         OnMainWindow(Sub(frm)
                          Dim linkID = Link(frm, {"CHK1001", "CHK1002"}, {"1001"})
 
-                         Assert.Equal({"1|2|2", "1|3|2"}, Rows("SELECT LinkID, GPSequenceNumber, BankSequenceNumber FROM TWO_BankTrxMatching_TEMP ORDER BY GPSequenceNumber"))
-                         Assert.Equal({"1|120", "1|80"}, Rows("SELECT LinkID, ClrdAmt FROM TWO_BankTrxRec_WORK WHERE CMRECNUM IN (2, 3) ORDER BY CMRECNUM"))
+                         Assert.Equal({"1|2|2", "1|3|2"}, _sql.Rows("SELECT LinkID, GPSequenceNumber, BankSequenceNumber FROM TWO_BankTrxMatching_TEMP ORDER BY GPSequenceNumber"))
+                         Assert.Equal({"1|120", "1|80"}, _sql.Rows("SELECT LinkID, ClrdAmt FROM TWO_BankTrxRec_WORK WHERE CMRECNUM IN (2, 3) ORDER BY CMRECNUM"))
                          Assert.Equal(200D, frm.txtClearedTotalsPmtsGP.Value)
                          Assert.Equal(200D, frm.txtClearedTotalsPmtBK.Value)
                          ' Selecting one of the linked lines colours the others of its link.
@@ -79,12 +78,12 @@ Public Class LinkTests
                          Dim linkID = Link(frm, {"DEP0002"}, {"DEP0002"})
 
                          ' 300 in the ERP, 295 at the bank: an other-expense adjustment of 5 in the link.
-                         Assert.Equal({"103|0|5|1|5|OEX000000001"}, Rows("SELECT TRXTYPE, DepAmt, TRXAMNT, LinkID, ClrdAmt, DOCNUMBR FROM TWO_BankTrxRec_WORK WHERE TRXTYPE > 100"))
+                         Assert.Equal({"103|0|5|1|5|OEX000000001"}, _sql.Rows("SELECT TRXTYPE, DepAmt, TRXAMNT, LinkID, ClrdAmt, DOCNUMBR FROM TWO_BankTrxRec_WORK WHERE TRXTYPE > 100"))
                          Assert.True(Line(frm.DragNDropListViewGP, "OEX000000001").Checked)
                          Assert.Equal("ODec", Line(frm.DragNDropListViewGP, "OEX000000001").SubItems("TrxType").Text)
                          Assert.True(Line(frm.DragNDropListViewGP, "DEP0002").Checked)
                          Assert.True(Line(frm.DragAndDropListViewBank, "DEP0002").Checked)
-                         Assert.Equal({"1"}, Rows("SELECT ReconStat FROM TWO_BankTrxImports_WORK WHERE SEQNUMBR = 3"))
+                         Assert.Equal({"1"}, _sql.Rows("SELECT ReconStat FROM TWO_BankTrxImports_WORK WHERE SEQNUMBR = 3"))
                      End Sub)
     End Sub
 
@@ -96,9 +95,9 @@ Public Class LinkTests
                          frm.DragNDropListViewGP.Focus()
                          frm.RunPopUpOption(PopUp.Options.Unlink)
 
-                         Assert.Empty(Rows("SELECT LinkID FROM TWO_BankTrxMatching_TEMP"))
-                         Assert.Equal({"0|0"}, Rows("SELECT LinkID, ClrdAmt FROM TWO_BankTrxRec_WORK WHERE CMRECNUM = 1"))
-                         Assert.Equal({"0|0"}, Rows("SELECT LinkID, ReconStat FROM TWO_BankTrxImports_WORK WHERE SEQNUMBR = 1"))
+                         Assert.Empty(_sql.Rows("SELECT LinkID FROM TWO_BankTrxMatching_TEMP"))
+                         Assert.Equal({"0|0"}, _sql.Rows("SELECT LinkID, ClrdAmt FROM TWO_BankTrxRec_WORK WHERE CMRECNUM = 1"))
+                         Assert.Equal({"0|0"}, _sql.Rows("SELECT LinkID, ReconStat FROM TWO_BankTrxImports_WORK WHERE SEQNUMBR = 1"))
                          Assert.False(Line(frm.DragNDropListViewGP, "DEP0001").Checked)
                          Assert.Equal("0", Line(frm.DragAndDropListViewBank, "DEP0001").SubItems("TrxLinkID").Text)
                          Assert.Equal(0D, frm.txtClearedTotalsDepGP.Value)
@@ -117,16 +116,16 @@ Public Class LinkTests
                          Assert.False(Line(frm.DragAndDropListViewBank, "DEP0001").Checked)
                          Assert.Equal(0D, frm.txtClearedTotalsDepGP.Value)
                          Assert.Equal(0D, frm.txtClearedTotalsDepBK.Value)
-                         Assert.Equal({"1|0"}, Rows("SELECT LinkID, ISNULL(ClrdAmt, 0) FROM TWO_BankTrxRec_WORK WHERE CMRECNUM = 1"))
-                         Assert.Equal({"1|0"}, Rows("SELECT LinkID, ReconStat FROM TWO_BankTrxImports_WORK WHERE SEQNUMBR = 1"))
+                         Assert.Equal({"1|0"}, _sql.Rows("SELECT LinkID, ISNULL(ClrdAmt, 0) FROM TWO_BankTrxRec_WORK WHERE CMRECNUM = 1"))
+                         Assert.Equal({"1|0"}, _sql.Rows("SELECT LinkID, ReconStat FROM TWO_BankTrxImports_WORK WHERE SEQNUMBR = 1"))
 
                          frm.btnMatch.PerformClick()
                          Assert.True(Line(frm.DragNDropListViewGP, "DEP0001").Checked)
                          Assert.True(Line(frm.DragAndDropListViewBank, "DEP0001").Checked)
                          Assert.Equal(1000D, frm.txtClearedTotalsDepGP.Value)
                          Assert.Equal(1000D, frm.txtClearedTotalsDepBK.Value)
-                         Assert.Equal({"1000"}, Rows("SELECT ClrdAmt FROM TWO_BankTrxRec_WORK WHERE CMRECNUM = 1"))
-                         Assert.Equal({"1"}, Rows("SELECT ReconStat FROM TWO_BankTrxImports_WORK WHERE SEQNUMBR = 1"))
+                         Assert.Equal({"1000"}, _sql.Rows("SELECT ClrdAmt FROM TWO_BankTrxRec_WORK WHERE CMRECNUM = 1"))
+                         Assert.Equal({"1"}, _sql.Rows("SELECT ReconStat FROM TWO_BankTrxImports_WORK WHERE SEQNUMBR = 1"))
 
                          ' The deposit of link 1 with the bank line of link 2.
                          SelectLines(frm, {"DEP0001"}, {"1001"})
@@ -152,8 +151,8 @@ Public Class LinkTests
                          Assert.False(gp.Checked)
                          Assert.False(Line(frm.DragAndDropListViewBank, "DEP0002").Checked)
                          Assert.Contains("do not match", frm.StatusBarGP.Text)
-                         Assert.Equal({"0"}, Rows("SELECT ClrdAmt FROM TWO_BankTrxRec_WORK WHERE CMRECNUM = 4"))
-                         Assert.Equal({"0"}, Rows("SELECT ReconStat FROM TWO_BankTrxImports_WORK WHERE SEQNUMBR = 3"))
+                         Assert.Equal({"0"}, _sql.Rows("SELECT ClrdAmt FROM TWO_BankTrxRec_WORK WHERE CMRECNUM = 4"))
+                         Assert.Equal({"0"}, _sql.Rows("SELECT ReconStat FROM TWO_BankTrxImports_WORK WHERE SEQNUMBR = 3"))
                      End Sub)
     End Sub
 
@@ -169,7 +168,7 @@ Public Class LinkTests
         OnMainWindow(Sub(frm)
                          frm.RunPopUpOption(PopUp.Options.AdjustmentAdd)
 
-                         Assert.Equal({"101|12.5|0|12.5"}, Rows("SELECT TRXTYPE, DepAmt, TRXAMNT, ClrdAmt FROM TWO_BankTrxRec_WORK WHERE DOCNUMBR = 'INT-NOV'"))
+                         Assert.Equal({"101|12.5|0|12.5"}, _sql.Rows("SELECT TRXTYPE, DepAmt, TRXAMNT, ClrdAmt FROM TWO_BankTrxRec_WORK WHERE DOCNUMBR = 'INT-NOV'"))
                          Dim row = Line(frm.DragNDropListViewGP, "INT-NOV")
                          Assert.Equal("12.50", row.SubItems("TrxDepositAmount").Text)
                          Assert.Equal(12.5D, frm.txtClearedTotalsDepGP.Value)
@@ -183,7 +182,7 @@ Public Class LinkTests
                          row.Selected = True
                          frm.RunPopUpOption(PopUp.Options.AdjustmentEdit)
 
-                         Assert.Equal({"101|15"}, Rows("SELECT TRXTYPE, DepAmt FROM TWO_BankTrxRec_WORK WHERE DOCNUMBR = 'INT-NOV'"))
+                         Assert.Equal({"101|15"}, _sql.Rows("SELECT TRXTYPE, DepAmt FROM TWO_BankTrxRec_WORK WHERE DOCNUMBR = 'INT-NOV'"))
                          Assert.Equal("15.00", Line(frm.DragNDropListViewGP, "INT-NOV").SubItems("TrxDepositAmount").Text)
                          Assert.Equal(15D, frm.txtClearedTotalsDepGP.Value)
                      End Sub)
@@ -205,25 +204,6 @@ Public Class LinkTests
 
     Private Shared Function Line(list As ListView, docNumber As String) As ListViewItem
         Return list.Items.Cast(Of ListViewItem)().Single(Function(i) i.SubItems("TrxDocNumber").Text.Trim() = docNumber)
-    End Function
-
-    ''' <summary>The rows of a query, each as its values joined by |, decimals without trailing zeros.</summary>
-    Private Function Rows(sql As String) As String()
-        Dim result As New List(Of String)
-        Using cn As New SqlConnection(_sql.ConnectionString()), cmd As New SqlCommand(sql, cn)
-            cn.Open()
-            Using r = cmd.ExecuteReader()
-                While r.Read()
-                    Dim values As New List(Of String)
-                    For i = 0 To r.FieldCount - 1
-                        Dim v = r.GetValue(i)
-                        values.Add(If(TypeOf v Is Decimal, CDec(v).ToString("0.#####", Globalization.CultureInfo.InvariantCulture), CStr(v).Trim()))
-                    Next
-                    result.Add(String.Join("|", values))
-                End While
-            End Using
-        End Using
-        Return result.ToArray()
     End Function
 
     ''' <summary>The main window with checkbook FIRSTBANK picked; the user is played on the adjustment form.</summary>

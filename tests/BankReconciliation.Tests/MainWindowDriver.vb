@@ -54,4 +54,36 @@ Friend Module MainWindowDriver
         Dim popup = Application.OpenForms.OfType(Of CompaniesSelectPopup)().FirstOrDefault(Function(f) f.Visible)
         If popup IsNot Nothing Then popup.pbSelect.PerformClick()
     End Sub
+
+    ''' <summary>
+    ''' The rows of a query on the company database (values as its parameters @p0, @p1 …), each as its
+    ''' columns joined by |: decimals without trailing zeros, dates as yyyy-MM-dd.
+    ''' </summary>
+    <Runtime.CompilerServices.Extension>
+    Friend Function Rows(sql As SqlServerFixture, query As String, ParamArray values As Object()) As String()
+        Dim result As New List(Of String)
+        Using cn As New Data.SqlClient.SqlConnection(sql.ConnectionString()), cmd As New Data.SqlClient.SqlCommand(query, cn)
+            For n = 0 To values.Length - 1
+                cmd.Parameters.AddWithValue("@p" & n, values(n))
+            Next
+            cn.Open()
+            Using r = cmd.ExecuteReader()
+                While r.Read()
+                    result.Add(String.Join("|", Enumerable.Range(0, r.FieldCount).Select(Function(i) Text(r.GetValue(i)))))
+                End While
+            End Using
+        End Using
+        Return result.ToArray()
+    End Function
+
+    Private Function Text(value As Object) As String
+        If TypeOf value Is Date Then Return CDate(value).ToString("yyyy-MM-dd")
+        If TypeOf value Is Decimal Then Return CDec(value).ToString("0.#####", Globalization.CultureInfo.InvariantCulture)
+        Return Convert.ToString(value, Globalization.CultureInfo.InvariantCulture).Trim()
+    End Function
+
+    ''' <summary>The texts of a list's column, line by line.</summary>
+    Friend Function Cells(list As ListView, column As String) As String()
+        Return list.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(column).Text.Trim()).ToArray()
+    End Function
 End Module

@@ -1,8 +1,6 @@
-Imports System.Data.SqlClient
 Imports System.IO
 Imports BankReconciliation
 Imports TestSupport
-Imports TWO.Authentication
 Imports TWO.EzBankRec.DataModel.Models
 
 ''' <summary>
@@ -34,15 +32,15 @@ Public Class ReconcileTests
                          Assert.Equal("Checkbook FIRST: the reconciliation was posted.", frm.StatusBarGP.Text)
                      End Sub)
 
-        Assert.Equal("101:500:5:1|102:300:5:1|103:0:0:0", Rows("SELECT CMRECNUM, ClrdAmt, RECONUM, Recond FROM CM20200 WHERE CHEKBKID = 'FIRST' ORDER BY CMRECNUM"))
-        Assert.Equal("1:104:20:7:41", Rows("SELECT DSTSQNUM, CMTrxType, TRXAMNT, DSTINDX, NOTEINDX FROM CM20501 WHERE CHEKBKID = 'FIRST' AND RECONUM = 5"))
-        Assert.Equal("42", Rows("SELECT NOTEINDX FROM DYNAMICS..SY01500 WHERE INTERID = 'TWO'"))
-        Assert.Equal("1:1:500:1:300:75:20", Rows("SELECT Recond, ClrdDep, ClrdDepAmt, ClrdPay, ClrePayAmt, OUTPAYTOT, DECADJTOT FROM CM20500 WHERE CHEKBKID = 'FIRST'"))
-        Assert.Equal("1180:2024-01-31", Rows("SELECT Last_Reconciled_Balance, CONVERT(char(10), Last_Reconciled_Date, 120) FROM CM00100 WHERE CHEKBKID = 'FIRST'"))
-        Assert.Equal("0:5|101:5|102:5", Rows("SELECT CMRECNUM, RECONUM FROM TWO_BankTrxRec_HIST WHERE CHEKBKID = 'FIRST' ORDER BY CMRECNUM"))
-        Assert.Equal("1:5|2:5|3:5", Rows("SELECT SEQNUMBR, RECONUM FROM TWO_BankTrxImports_HIST WHERE CHEKBKID = 'FIRST' ORDER BY SEQNUMBR"))
-        Assert.Equal("0:0:0", Counts("FIRST", 5))
-        Assert.Equal("1:1:1", Counts("SECOND", 6))
+        Assert.Equal({"101|500|5|1", "102|300|5|1", "103|0|0|0"}, _sql.Rows("SELECT CMRECNUM, ClrdAmt, RECONUM, Recond FROM CM20200 WHERE CHEKBKID = 'FIRST' ORDER BY CMRECNUM"))
+        Assert.Equal({"1|104|20|7|41"}, _sql.Rows("SELECT DSTSQNUM, CMTrxType, TRXAMNT, DSTINDX, NOTEINDX FROM CM20501 WHERE CHEKBKID = 'FIRST' AND RECONUM = 5"))
+        Assert.Equal({"42"}, _sql.Rows("SELECT NOTEINDX FROM DYNAMICS..SY01500 WHERE INTERID = 'TWO'"))
+        Assert.Equal({"1|1|500|1|300|75|20"}, _sql.Rows("SELECT Recond, ClrdDep, ClrdDepAmt, ClrdPay, ClrePayAmt, OUTPAYTOT, DECADJTOT FROM CM20500 WHERE CHEKBKID = 'FIRST'"))
+        Assert.Equal({"1180|2024-01-31"}, _sql.Rows("SELECT Last_Reconciled_Balance, CONVERT(char(10), Last_Reconciled_Date, 120) FROM CM00100 WHERE CHEKBKID = 'FIRST'"))
+        Assert.Equal({"0|5", "101|5", "102|5"}, _sql.Rows("SELECT CMRECNUM, RECONUM FROM TWO_BankTrxRec_HIST WHERE CHEKBKID = 'FIRST' ORDER BY CMRECNUM"))
+        Assert.Equal({"1|5", "2|5", "3|5"}, _sql.Rows("SELECT SEQNUMBR, RECONUM FROM TWO_BankTrxImports_HIST WHERE CHEKBKID = 'FIRST' ORDER BY SEQNUMBR"))
+        Assert.Equal("0|0|0", Counts("FIRST", 5))
+        Assert.Equal("1|1|1", Counts("SECOND", 6))
 
         Dim report = File.ReadAllText(Directory.GetFiles(_folder).Single())
         Assert.Contains("Report: DepositsOverShort", report)
@@ -61,10 +59,10 @@ Public Class ReconcileTests
                          Assert.Equal(0, frm.DragNDropListViewGP.Items.Count)
                      End Sub)
 
-        Assert.Equal("0:0:0", Counts("SECOND", 6))
-        Assert.Equal("", Rows("SELECT RECONUM FROM CM20500 WHERE CHEKBKID = 'SECOND'"))
-        Assert.Equal("4:3:3", Counts("FIRST", 5))
-        Assert.Equal("5:0", Rows("SELECT RECONUM, Recond FROM CM20500 WHERE CHEKBKID = 'FIRST'"))
+        Assert.Equal("0|0|0", Counts("SECOND", 6))
+        Assert.Empty(_sql.Rows("SELECT RECONUM FROM CM20500 WHERE CHEKBKID = 'SECOND'"))
+        Assert.Equal("4|3|3", Counts("FIRST", 5))
+        Assert.Equal({"5|0"}, _sql.Rows("SELECT RECONUM, Recond FROM CM20500 WHERE CHEKBKID = 'FIRST'"))
     End Sub
 
     ''' <summary>Each of the three balance rules refuses with the code's message and changes nothing.</summary>
@@ -88,38 +86,18 @@ Public Class ReconcileTests
     End Sub
 
     Private Function Snapshot() As String
-        Return Rows("SELECT CMRECNUM, ClrdAmt, Recond FROM CM20200 ORDER BY CMRECNUM") & "/" &
-               Rows("SELECT CHEKBKID, Recond, ClrdDepAmt FROM CM20500 ORDER BY CHEKBKID") & "/" &
-               Rows("SELECT (SELECT COUNT(*) FROM CM20501), (SELECT COUNT(*) FROM TWO_BankTrxRec_WORK), (SELECT COUNT(*) FROM TWO_BankTrxRec_HIST), (SELECT COUNT(*) FROM TWO_BankTrxImports_WORK), (SELECT COUNT(*) FROM TWO_BankTrxImports_HIST), (SELECT COUNT(*) FROM TWO_BankTrxMatching_TEMP)")
+        Return String.Join("/", _sql.Rows("SELECT CMRECNUM, ClrdAmt, Recond FROM CM20200 ORDER BY CMRECNUM").Concat(
+               _sql.Rows("SELECT CHEKBKID, Recond, ClrdDepAmt FROM CM20500 ORDER BY CHEKBKID")).Concat(
+               _sql.Rows("SELECT (SELECT COUNT(*) FROM CM20501), (SELECT COUNT(*) FROM TWO_BankTrxRec_WORK), (SELECT COUNT(*) FROM TWO_BankTrxRec_HIST), (SELECT COUNT(*) FROM TWO_BankTrxImports_WORK), (SELECT COUNT(*) FROM TWO_BankTrxImports_HIST), (SELECT COUNT(*) FROM TWO_BankTrxMatching_TEMP)")))
     End Function
 
     ''' <summary>The checkbook's work rows, import rows and its reconciliation's link rows.</summary>
     Private Function Counts(checkbookID As String, reconum As Integer) As String
-        Return Rows(String.Format("SELECT (SELECT COUNT(*) FROM TWO_BankTrxRec_WORK WHERE CHEKBKID = '{0}'), (SELECT COUNT(*) FROM TWO_BankTrxImports_WORK WHERE CHEKBKID = '{0}'), (SELECT COUNT(*) FROM TWO_BankTrxMatching_TEMP WHERE RECONUM = {1})", checkbookID, reconum))
+        Return _sql.Rows("SELECT (SELECT COUNT(*) FROM TWO_BankTrxRec_WORK WHERE CHEKBKID = @p0), (SELECT COUNT(*) FROM TWO_BankTrxImports_WORK WHERE CHEKBKID = @p0), (SELECT COUNT(*) FROM TWO_BankTrxMatching_TEMP WHERE RECONUM = @p1)", checkbookID, reconum).Single()
     End Function
 
     Private Function Window() As ReconcileWindow
-        Return New ReconcileWindow With {.ConnCls = Connect()}
-    End Function
-
-    Private Function Connect() As TWO.Connection.Connection
-        Return New TWO.Connection.Connection With {.Server = _sql.DataSource, .User = _sql.User,
-            .Password = Security.ConvertToSecureString(_sql.Password), .Database = SqlServerFixture.CompanyDatabase,
-            .SysDatabase = SqlServerFixture.SystemDatabase}
-    End Function
-
-    ''' <summary>The rows of a query, columns joined by ":" and rows by "|".</summary>
-    Private Function Rows(query As String) As String
-        Dim lines As New List(Of String)
-        Using cn As New SqlConnection(_sql.ConnectionString()), cmd As New SqlCommand(query, cn)
-            cn.Open()
-            Using r = cmd.ExecuteReader()
-                Do While r.Read()
-                    lines.Add(String.Join(":", Enumerable.Range(0, r.FieldCount).Select(Function(i) If(TypeOf r.GetValue(i) Is Decimal, CDec(r.GetValue(i)).ToString("0.##", Globalization.CultureInfo.InvariantCulture), CStr(r.GetValue(i)).Trim()))))
-                Loop
-            End Using
-        End Using
-        Return String.Join("|", lines)
+        Return New ReconcileWindow With {.ConnCls = _sql.Connect()}
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose

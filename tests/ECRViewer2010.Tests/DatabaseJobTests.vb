@@ -26,14 +26,8 @@ Public Class DatabaseJobTests
         Directory.Delete(dir, True)
     End Sub
 
-    ''' <summary>The caller's connection; the server is the stand-in's address (no DSN of that name).</summary>
-    Private Function Conn() As TWO.Connection.Connection
-        Return New TWO.Connection.Connection With {.Server = db.DataSource, .User = db.User,
-            .Password = TWO.Authentication.Security.ConvertToSecureString(db.Password), .Database = SqlServerFixture.CompanyDatabase}
-    End Function
-
     Private Function Template(ByVal controlID As String) As MessageHelper
-        Dim message As New MessageHelper With {.ConnCls = Conn()}
+        Dim message As New MessageHelper With {.ConnCls = db.Connect()}
         Assert.Equal(0, message.getMessage("SOPINVOICE"))
         message.DicID = 1
         message.OpenDocument = True
@@ -43,7 +37,7 @@ Public Class DatabaseJobTests
 
     <Fact>
     Public Sub E5_ReportSourceFoundForTheDocument()
-        Dim finder As New CrystalInvoiceHelper With {.ConnCls = Conn(), .ControlID = "AARONFIT0001", .ReportName = "SOPINVOICE",
+        Dim finder As New CrystalInvoiceHelper With {.ConnCls = db.Connect(), .ControlID = "AARONFIT0001", .ReportName = "SOPINVOICE",
             .ReportType = 1, .DictID = 1, .UseDefaultReport = 1}
         Assert.Equal("reports/SOPInvoice.rpt", finder.getReportSource())
         Assert.Equal("SOPINVOICE", finder.MessageID.Trim())
@@ -72,7 +66,7 @@ Public Class DatabaseJobTests
                 .EmailLogLocation = Path.Combine(dir, "email.log")}
             mail.Filename = Path.Combine(dir, "[@ID].pdf")
             mail.Init()
-            ReportJobTests.DismissingDialogs(Sub() mail.openFile(Conn(), New Smtp With {.SmtpServer = "127.0.0.1", .SmtpPort = CStr(sink.Port),
+            ReportJobTests.DismissingDialogs(Sub() mail.openFile(db.Connect(), New Smtp With {.SmtpServer = "127.0.0.1", .SmtpPort = CStr(sink.Port),
                 .SentFromAddress = "billing@fabrikam.example", .SmtpUser = "", .SmtpPassword = ""}))
             Dim received = sink.Messages.Single()
             Assert.Contains("Subject: Invoice STDINV2001 for Aaron Fitz Electrical", received)

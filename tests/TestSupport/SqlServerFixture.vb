@@ -76,6 +76,13 @@ Public Class SqlServerFixture
         Return New SqlConnectionStringBuilder With {.DataSource = DataSource, .InitialCatalog = database, .UserID = User, .Password = Password}.ConnectionString
     End Function
 
+    ''' <summary>006's connection to the company database of the stand-in, as the program's login leaves it.</summary>
+    Public Function Connect() As TWO.Connection.Connection
+        Return New TWO.Connection.Connection With {.Server = DataSource, .User = User,
+            .Password = TWO.Authentication.Security.ConvertToSecureString(Password), .Database = CompanyDatabase,
+            .SysDatabase = SystemDatabase}
+    End Function
+
     ''' <summary>Runs a T-SQL script (batches separated by lines holding GO) in a database.</summary>
     Public Sub RunSql(sql As String, Optional database As String = CompanyDatabase)
         Using cn As New SqlConnection(ConnectionString(database))
