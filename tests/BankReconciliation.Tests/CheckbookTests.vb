@@ -141,7 +141,6 @@ Public Class CheckbookTests
                              frm.OpenWindow(frmBankRec.LoadProcessSettings(xml), "XXX-XXXX-XX")
                              Assert.Equal(9, frm.Window.ProcessSettings.DepositDaysWarning)
                              Assert.Equal(21, frm.Window.ProcessSettings.CheckDaysWarning)
-                             Assert.Equal(21, frm.Window.ProcessSettings.ChecksDaysWarning)
 
                              frm.ddlCheckbookID.SelectedItem = "FIRSTBANK"
                              For Each list In {frm.DragNDropListViewGP, frm.DragAndDropListViewBank}
@@ -153,10 +152,6 @@ Public Class CheckbookTests
             File.Delete(xml)
         End Try
     End Sub
-
-    Private Shared Function Cells(list As ListView, column As String) As String()
-        Return list.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(column).Text.Trim()).ToArray()
-    End Function
 
     Private Sub OnMainWindow(test As Action(Of frmBankRec))
         MainWindowDriver.OnMainWindow(_sql, Nothing, Nothing, test)

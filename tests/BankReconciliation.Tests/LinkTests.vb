@@ -1,4 +1,3 @@
-Imports System.Data.SqlClient
 Imports BankReconciliation
 Imports TestSupport
 
@@ -44,9 +43,9 @@ Public Class LinkTests
                          Dim linkID = Link(frm, {"DEP0001"}, {"DEP0001"})
 
                          Assert.Equal(1, linkID)
-                         Assert.Equal({"1|7|0|1|1"}, Rows("SELECT LinkID, RECONUM, RCRDTYPE, GPSequenceNumber, BankSequenceNumber FROM TWO_BankTrxMatching_TEMP"))
-                         Assert.Equal({"1|1000|5"}, Rows("SELECT LinkID, ClrdAmt, RANKINGVALUE FROM TWO_BankTrxRec_WORK WHERE CMRECNUM = 1"))
-                         Assert.Equal({"1|1"}, Rows("SELECT LinkID, ReconStat FROM TWO_BankTrxImports_WORK WHERE SEQNUMBR = 1"))
+                         Assert.Equal({"1|7|0|1|1"}, _sql.Rows("SELECT LinkID, RECONUM, RCRDTYPE, GPSequenceNumber, BankSequenceNumber FROM TWO_BankTrxMatching_TEMP"))
+                         Assert.Equal({"1|1000|5"}, _sql.Rows("SELECT LinkID, ClrdAmt, RANKINGVALUE FROM TWO_BankTrxRec_WORK WHERE CMRECNUM = 1"))
+                         Assert.Equal({"1|1"}, _sql.Rows("SELECT LinkID, ReconStat FROM TWO_BankTrxImports_WORK WHERE SEQNUMBR = 1"))
                          Assert.True(Line(frm.DragNDropListViewGP, "DEP0001").Checked)
                          Assert.True(Line(frm.DragAndDropListViewBank, "DEP0001").Checked)
                          Assert.Equal(1000D, frm.txtClearedTotalsDepGP.Value)
@@ -62,8 +61,8 @@ Public Class LinkTests
 
                          frm.DDLGPFilter.SelectedItem = "Unlinked"
                          Assert.DoesNotContain(frm.DragNDropListViewGP.Items.Cast(Of ListViewItem)(), Function(i) i.SubItems("TrxDocNumber").Text.Trim() = "DEP0001")
-                         Assert.Equal({"1|1000|5"}, Rows("SELECT LinkID, ClrdAmt, RANKINGVALUE FROM TWO_BankTrxRec_WORK WHERE CMRECNUM = 1"))
-                         Assert.Equal({"1|1"}, Rows("SELECT LinkID, ReconStat FROM TWO_BankTrxImports_WORK WHERE SEQNUMBR = 1"))
+                         Assert.Equal({"1|1000|5"}, _sql.Rows("SELECT LinkID, ClrdAmt, RANKINGVALUE FROM TWO_BankTrxRec_WORK WHERE CMRECNUM = 1"))
+                         Assert.Equal({"1|1"}, _sql.Rows("SELECT LinkID, ReconStat FROM TWO_BankTrxImports_WORK WHERE SEQNUMBR = 1"))
 
                          frm.DDLGPFilter.SelectedItem = "None"
                          Assert.Equal("1", Line(frm.DragNDropListViewGP, "DEP0001").SubItems("TrxLinkID").Text)
@@ -83,8 +82,8 @@ Public Class LinkTests
 
                          frm.DDLGPFilter.SelectedItem = "Unlinked"
                          Assert.Equal("0", Line(frm.DragNDropListViewGP, "DEP0001").SubItems("TrxLinkID").Text)
-                         Assert.Equal({"0|0"}, Rows("SELECT LinkID, ClrdAmt FROM TWO_BankTrxRec_WORK WHERE CMRECNUM = 1"))
-                         Assert.Equal({"0|0"}, Rows("SELECT LinkID, ReconStat FROM TWO_BankTrxImports_WORK WHERE SEQNUMBR = 1"))
+                         Assert.Equal({"0|0"}, _sql.Rows("SELECT LinkID, ClrdAmt FROM TWO_BankTrxRec_WORK WHERE CMRECNUM = 1"))
+                         Assert.Equal({"0|0"}, _sql.Rows("SELECT LinkID, ReconStat FROM TWO_BankTrxImports_WORK WHERE SEQNUMBR = 1"))
                      End Sub)
     End Sub
 
@@ -95,12 +94,12 @@ Public Class LinkTests
                          Dim linkID = Link(frm, {"DEP0002"}, {"DEP0002"})
 
                          ' 300 in the ERP, 295 at the bank: an other-expense adjustment of 5 in the link.
-                         Assert.Equal({"103|0|5|1|5|OEX000000001"}, Rows("SELECT TRXTYPE, DepAmt, TRXAMNT, LinkID, ClrdAmt, DOCNUMBR FROM TWO_BankTrxRec_WORK WHERE TRXTYPE > 100"))
+                         Assert.Equal({"103|0|5|1|5|OEX000000001"}, _sql.Rows("SELECT TRXTYPE, DepAmt, TRXAMNT, LinkID, ClrdAmt, DOCNUMBR FROM TWO_BankTrxRec_WORK WHERE TRXTYPE > 100"))
                          Assert.True(Line(frm.DragNDropListViewGP, "OEX000000001").Checked)
                          Assert.Equal("ODec", Line(frm.DragNDropListViewGP, "OEX000000001").SubItems("TrxType").Text)
                          Assert.True(Line(frm.DragNDropListViewGP, "DEP0002").Checked)
                          Assert.True(Line(frm.DragAndDropListViewBank, "DEP0002").Checked)
-                         Assert.Equal({"1"}, Rows("SELECT ReconStat FROM TWO_BankTrxImports_WORK WHERE SEQNUMBR = 3"))
+                         Assert.Equal({"1"}, _sql.Rows("SELECT ReconStat FROM TWO_BankTrxImports_WORK WHERE SEQNUMBR = 3"))
                      End Sub)
     End Sub
 
@@ -117,9 +116,9 @@ Public Class LinkTests
                          GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
                              .Invoke(frm.DragNDropListViewGP, {New MouseEventArgs(MouseButtons.Right, 1, 10, 10, 0)})
 
-                         Assert.Equal({"2", "2"}, Rows("SELECT LinkID FROM TWO_BankTrxMatching_TEMP"))
-                         Assert.Equal({"0|0"}, Rows("SELECT LinkID, ClrdAmt FROM TWO_BankTrxRec_WORK WHERE CMRECNUM = 1"))
-                         Assert.Equal({"0|0"}, Rows("SELECT LinkID, ReconStat FROM TWO_BankTrxImports_WORK WHERE SEQNUMBR = 1"))
+                         Assert.Equal({"2", "2"}, _sql.Rows("SELECT LinkID FROM TWO_BankTrxMatching_TEMP"))
+                         Assert.Equal({"0|0"}, _sql.Rows("SELECT LinkID, ClrdAmt FROM TWO_BankTrxRec_WORK WHERE CMRECNUM = 1"))
+                         Assert.Equal({"0|0"}, _sql.Rows("SELECT LinkID, ReconStat FROM TWO_BankTrxImports_WORK WHERE SEQNUMBR = 1"))
                          Assert.False(Line(frm.DragNDropListViewGP, "DEP0001").Checked)
                          Assert.Equal("0", Line(frm.DragAndDropListViewBank, "DEP0001").SubItems("TrxLinkID").Text)
                          Assert.Equal(0D, frm.txtClearedTotalsDepGP.Value)
@@ -139,16 +138,16 @@ Public Class LinkTests
                          Assert.False(Line(frm.DragAndDropListViewBank, "DEP0001").Checked)
                          Assert.Equal(0D, frm.txtClearedTotalsDepGP.Value)
                          Assert.Equal(0D, frm.txtClearedTotalsDepBK.Value)
-                         Assert.Equal({"1|0"}, Rows("SELECT LinkID, ISNULL(ClrdAmt, 0) FROM TWO_BankTrxRec_WORK WHERE CMRECNUM = 1"))
-                         Assert.Equal({"1|0"}, Rows("SELECT LinkID, ReconStat FROM TWO_BankTrxImports_WORK WHERE SEQNUMBR = 1"))
+                         Assert.Equal({"1|0"}, _sql.Rows("SELECT LinkID, ISNULL(ClrdAmt, 0) FROM TWO_BankTrxRec_WORK WHERE CMRECNUM = 1"))
+                         Assert.Equal({"1|0"}, _sql.Rows("SELECT LinkID, ReconStat FROM TWO_BankTrxImports_WORK WHERE SEQNUMBR = 1"))
 
                          frm.btnMatch.PerformClick()
                          Assert.True(Line(frm.DragNDropListViewGP, "DEP0001").Checked)
                          Assert.True(Line(frm.DragAndDropListViewBank, "DEP0001").Checked)
                          Assert.Equal(1000D, frm.txtClearedTotalsDepGP.Value)
                          Assert.Equal(1000D, frm.txtClearedTotalsDepBK.Value)
-                         Assert.Equal({"1000"}, Rows("SELECT ClrdAmt FROM TWO_BankTrxRec_WORK WHERE CMRECNUM = 1"))
-                         Assert.Equal({"1"}, Rows("SELECT ReconStat FROM TWO_BankTrxImports_WORK WHERE SEQNUMBR = 1"))
+                         Assert.Equal({"1000"}, _sql.Rows("SELECT ClrdAmt FROM TWO_BankTrxRec_WORK WHERE CMRECNUM = 1"))
+                         Assert.Equal({"1"}, _sql.Rows("SELECT ReconStat FROM TWO_BankTrxImports_WORK WHERE SEQNUMBR = 1"))
 
                          ' The deposit of link 1 with the bank line of link 2.
                          SelectLines(frm, {"DEP0001"}, {"1001"})
@@ -174,8 +173,8 @@ Public Class LinkTests
                          Assert.False(gp.Checked)
                          Assert.False(Line(frm.DragAndDropListViewBank, "DEP0002").Checked)
                          Assert.Contains("do not match", frm.StatusBarGP.Text)
-                         Assert.Equal({"0"}, Rows("SELECT ClrdAmt FROM TWO_BankTrxRec_WORK WHERE CMRECNUM = 4"))
-                         Assert.Equal({"0"}, Rows("SELECT ReconStat FROM TWO_BankTrxImports_WORK WHERE SEQNUMBR = 3"))
+                         Assert.Equal({"0"}, _sql.Rows("SELECT ClrdAmt FROM TWO_BankTrxRec_WORK WHERE CMRECNUM = 4"))
+                         Assert.Equal({"0"}, _sql.Rows("SELECT ReconStat FROM TWO_BankTrxImports_WORK WHERE SEQNUMBR = 3"))
                      End Sub)
     End Sub
 
@@ -191,7 +190,7 @@ Public Class LinkTests
         OnMainWindow(Sub(frm)
                          frm.RunPopUpOption(PopUp.Options.AdjustmentAdd)
 
-                         Assert.Equal({"101|12.5|0|12.5"}, Rows("SELECT TRXTYPE, DepAmt, TRXAMNT, ClrdAmt FROM TWO_BankTrxRec_WORK WHERE DOCNUMBR = 'INT-NOV'"))
+                         Assert.Equal({"101|12.5|0|12.5"}, _sql.Rows("SELECT TRXTYPE, DepAmt, TRXAMNT, ClrdAmt FROM TWO_BankTrxRec_WORK WHERE DOCNUMBR = 'INT-NOV'"))
                          Dim row = Line(frm.DragNDropListViewGP, "INT-NOV")
                          Assert.Equal("12.50", row.SubItems("TrxDepositAmount").Text)
                          Assert.Equal(12.5D, frm.txtClearedTotalsDepGP.Value)
@@ -205,7 +204,7 @@ Public Class LinkTests
                          row.Selected = True
                          frm.RunPopUpOption(PopUp.Options.AdjustmentEdit)
 
-                         Assert.Equal({"101|15"}, Rows("SELECT TRXTYPE, DepAmt FROM TWO_BankTrxRec_WORK WHERE DOCNUMBR = 'INT-NOV'"))
+                         Assert.Equal({"101|15"}, _sql.Rows("SELECT TRXTYPE, DepAmt FROM TWO_BankTrxRec_WORK WHERE DOCNUMBR = 'INT-NOV'"))
                          Assert.Equal("15.00", Line(frm.DragNDropListViewGP, "INT-NOV").SubItems("TrxDepositAmount").Text)
                          Assert.Equal(15D, frm.txtClearedTotalsDepGP.Value)
                      End Sub)
@@ -227,25 +226,6 @@ Public Class LinkTests
 
     Private Shared Function Line(list As ListView, docNumber As String) As ListViewItem
         Return list.Items.Cast(Of ListViewItem)().Single(Function(i) i.SubItems("TrxDocNumber").Text.Trim() = docNumber)
-    End Function
-
-    ''' <summary>The rows of a query, each as its values joined by |, decimals without trailing zeros.</summary>
-    Private Function Rows(sql As String) As String()
-        Dim result As New List(Of String)
-        Using cn As New SqlConnection(_sql.ConnectionString()), cmd As New SqlCommand(sql, cn)
-            cn.Open()
-            Using r = cmd.ExecuteReader()
-                While r.Read()
-                    Dim values As New List(Of String)
-                    For i = 0 To r.FieldCount - 1
-                        Dim v = r.GetValue(i)
-                        values.Add(If(TypeOf v Is Decimal, CDec(v).ToString("0.#####", Globalization.CultureInfo.InvariantCulture), CStr(v).Trim()))
-                    Next
-                    result.Add(String.Join("|", values))
-                End While
-            End Using
-        End Using
-        Return result.ToArray()
     End Function
 
     ''' <summary>The main window with checkbook FIRSTBANK picked; the user is played on the adjustment form.</summary>

@@ -1,5 +1,4 @@
 Imports System.Data.SqlClient
-Imports System.Diagnostics
 Imports System.IO
 Imports System.Net
 Imports System.Net.Sockets
@@ -75,6 +74,13 @@ Public Class SqlServerFixture
     ''' <summary>A SqlClient connection string for a database of the stand-in.</summary>
     Public Function ConnectionString(Optional database As String = CompanyDatabase) As String
         Return New SqlConnectionStringBuilder With {.DataSource = DataSource, .InitialCatalog = database, .UserID = User, .Password = Password}.ConnectionString
+    End Function
+
+    ''' <summary>006's connection to the company database of the stand-in, as the program's login leaves it.</summary>
+    Public Function Connect() As TWO.Connection.Connection
+        Return New TWO.Connection.Connection With {.Server = DataSource, .User = User,
+            .Password = TWO.Authentication.Security.ConvertToSecureString(Password), .Database = CompanyDatabase,
+            .SysDatabase = SystemDatabase}
     End Function
 
     ''' <summary>Runs a T-SQL script (batches separated by lines holding GO) in a database.</summary>
