@@ -214,7 +214,6 @@ Public Enum ReconciledState As Int16
     Ongoing = NotReconciled
     Unreconciled = NotReconciled
     Unposted = NotReconciled
-    inProgress = NotReconciled
 
 End Enum
 

@@ -1,6 +1,4 @@
 Imports System.IO
-Imports TWO.EzBankRec.BAL
-Imports TWO.EzBankRec.Descriptor
 
 ''' <summary>
 ''' The checkbook part of the main window: the checkbook list, starting or resuming the checkbook's

@@ -1,4 +1,3 @@
-Imports TWO.EzBankRec.BAL
 Imports BankReconciliation.BNK
 
 ''' <summary>
@@ -17,11 +16,6 @@ Public Class frmBankRec
             MyBase.New(message)
         End Sub
     End Class
-
-    ''' <summary>Import templates; GENERIC is the one without a template of its own.</summary>
-    Public Enum ImportType
-        GENERIC
-    End Enum
 
     Private _connection As TWO.Connection.Connection
     Private _loginCancelled As Boolean
