@@ -33,25 +33,6 @@ Public Class frmBankRec
         End Set
     End Property
 
-    ''' <summary>The logged-in connection; after the company choice its Database is the company's.</summary>
-    Public ReadOnly Property ConnCls As TWO.Connection.Connection
-        Get
-            Return _connection
-        End Get
-    End Property
-
-    Public ReadOnly Property CompanyInfo As Company
-        Get
-            Return _company
-        End Get
-    End Property
-
-    Friend ReadOnly Property Window As MainWindow
-        Get
-            Return _mainWindow
-        End Get
-    End Property
-
     Private Sub frmBankRec_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         If Not LogIn() OrElse Not ChooseCompany() Then
             Me.Close()

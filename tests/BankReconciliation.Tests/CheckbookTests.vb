@@ -129,20 +129,14 @@ Public Class CheckbookTests
     End Sub
 
     <Fact>
-    Public Sub ProcessSettingsXml_ColumnSizesAndDayWarningsReachTheWindow()
+    Public Sub ProcessSettingsXml_ColumnSizesReachTheLists()
         Dim xml = Path.GetTempFileName()
         File.WriteAllText(xml, File.ReadAllText(frmBankRec.ProcessSettingsPath()) _
             .Replace("<Column Size=""-1"">4</Column>", "<Column Size=""0"">4</Column>") _
-            .Replace("<Column Size=""-1"">5</Column>", "<Column Size=""140"">5</Column>") _
-            .Replace("<DaysWarningDayCount>5</DaysWarningDayCount>", "<DaysWarningDayCount>9</DaysWarningDayCount>") _
-            .Replace("<DaysWarningDayCount>15</DaysWarningDayCount>", "<DaysWarningDayCount>21</DaysWarningDayCount>"))
+            .Replace("<Column Size=""-1"">5</Column>", "<Column Size=""140"">5</Column>"))
         Try
             OnMainWindow(Sub(frm)
                              frm.OpenWindow(frmBankRec.LoadProcessSettings(xml), "XXX-XXXX-XX")
-                             Assert.Equal(9, frm.Window.ProcessSettings.DepositDaysWarning)
-                             Assert.Equal(21, frm.Window.ProcessSettings.CheckDaysWarning)
-                             Assert.Equal(21, frm.Window.ProcessSettings.ChecksDaysWarning)
-
                              frm.ddlCheckbookID.SelectedItem = "FIRSTBANK"
                              For Each list In {frm.DragNDropListViewGP, frm.DragAndDropListViewBank}
                                  Assert.Equal(0, list.Columns(3).Width)

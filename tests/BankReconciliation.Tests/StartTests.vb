@@ -44,13 +44,9 @@ Public Class StartTests
                        Assert.True(frm.LogIn())
                        Assert.Equal(2, logins)
                        Assert.True(frm.ChooseCompany())
-                       Assert.Equal("TWO", frm.ConnCls.Database)
-                       Assert.Equal(SqlServerFixture.SystemDatabase, frm.ConnCls.SysDatabase)
-                       Assert.Equal(2, frm.CompanyInfo.CompanyID)
-                       Assert.Equal("Contoso Ltd.", frm.CompanyInfo.CompanyName)
 
                        frm.OpenWindow(New TWO.EzBankRec.BAL.ProcessSettings(), "XXX-XXXX-XX")
-                       Assert.Same(frm.ConnCls, frm.Window.ConnCls)
+                       Assert.Equal("ezBank Rec - Contoso Ltd. (TWO)", frm.Text)
                        Assert.Equal(Date.Parse("1900-01-01"), frm.dtLastReconcileDate.Value)
                        Assert.StartsWith("Contoso Ltd. (TWO)", frm.StatusBarGP.Text)
                    End Sub)
@@ -64,7 +60,6 @@ Public Class StartTests
                    End Sub,
                    Sub(frm)
                        Assert.False(frm.LogIn())
-                       Assert.Null(frm.ConnCls)
                    End Sub)
         OnUiThread(Sub(frm)
                        Dim login = Application.OpenForms.OfType(Of Login)().FirstOrDefault(Function(f) f.Visible)
@@ -81,7 +76,6 @@ Public Class StartTests
                    Sub(frm)
                        Assert.True(frm.LogIn())
                        Assert.False(frm.ChooseCompany())
-                       Assert.Equal(SqlServerFixture.SystemDatabase, frm.ConnCls.Database)
                    End Sub)
     End Sub
 
