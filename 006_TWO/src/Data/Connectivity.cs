@@ -293,13 +293,13 @@ namespace TWO.Data {
         #region ODBCWrapper
         internal static class OdbcWrapper {
             [DllImport("odbc32.dll")]
-            public static extern int SQLDataSources(int EnvHandle, int Direction, StringBuilder ServerName, int ServerNameBufferLenIn, ref int ServerNameBufferLenOut, StringBuilder Driver, int DriverBufferLenIn, ref int DriverBufferLenOut);
+            public static extern int SQLDataSources(IntPtr EnvHandle, int Direction, StringBuilder ServerName, int ServerNameBufferLenIn, ref int ServerNameBufferLenOut, StringBuilder Driver, int DriverBufferLenIn, ref int DriverBufferLenOut);
             [DllImport("odbc32.dll")]
-            public static extern int SQLAllocEnv(ref int EnvHandle);
+            public static extern int SQLAllocEnv(ref IntPtr EnvHandle);
         }
 
         public static Dictionary<string, string> ListODBCsources() {
-            var retval = 0;
+            var retval = IntPtr.Zero;
             var mydsn = new Dictionary<string, string>();
             /* Get an ODBC environment handle*/
             if (OdbcWrapper.SQLAllocEnv(ref retval) != -1) {
