@@ -70,8 +70,7 @@ Partial Public Class frmBankRec
     Friend Function PickCheckbook(ByVal checkbookID As String) As Boolean
         _listsLoaded = False
         _mainWindow.ClearWindow(Me)
-        _mainWindow.SetTotals(DragNDropListViewGP, Me, True)
-        _mainWindow.SetTotals(DragAndDropListViewBank, Me, False)
+        ClearReconciliationPanel()
         Using conn = CType(_connection.Clone(), TWO.Connection.Connection)
             Using db As New CompanyDataDataContext(Security.ConvertToUnsecureString(conn.SecuredConnectionString))
                 conn.dbConnect(db)

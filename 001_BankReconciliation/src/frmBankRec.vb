@@ -192,7 +192,7 @@ Public Class frmBankRec
         Reconciler.PopulateWindow(Me, checkbookID, dtCutoffDate.Value, dtStatementEndDate.Value)
     End Sub
 
-    ''' <summary>Zeroes the reconciliation panel and the list totals once the reconciliation is posted or deleted.</summary>
+    ''' <summary>Zeroes the reconciliation panel and the list totals when a checkbook is picked and once its reconciliation is posted or deleted.</summary>
     Private Sub ClearReconciliationPanel()
         For Each field In PanelExReconciliation.Controls.OfType(Of GPStyleNumericField)()
             field.Text = FormatNumber(0, 2, TriState.UseDefault, TriState.False)
@@ -202,11 +202,12 @@ Public Class frmBankRec
         _mainWindow.SetTotals(DragAndDropListViewBank, Me, False)
     End Sub
 
-    ''' <summary>Posts the checkbook's reconciliation when it balances; otherwise shows why not.</summary>
+    ''' <summary>Saves the header on screen, then posts the checkbook's reconciliation when it balances; otherwise shows why not.</summary>
     Private Sub btnReconcile_Click(sender As Object, e As EventArgs) Handles btnReconcile.Click
         Dim checkbookID = CStr(ddlCheckbookID.SelectedItem)
         If String.IsNullOrEmpty(checkbookID) Then Return
         Try
+            _mainWindow.SaveBankRecHeader(Me)
             Reconciler.Reconcile(checkbookID, ReconciliationInfo)
             _mainWindow.ClearWindow(Me)
             ClearReconciliationPanel()

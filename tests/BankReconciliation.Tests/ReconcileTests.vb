@@ -53,6 +53,22 @@ Public Class ReconcileTests
     End Sub
 
     <Fact>
+    Public Sub Reconcile_EndingBalanceCorrectedInItsField_PostsWithoutLoad()
+        _sql.RunSql("UPDATE CM20500 SET StmntBal = 1200 WHERE CHEKBKID = 'FIRST'")
+        ' A refusal's message box is closed, so the test fails on the status bar.
+        MainWindowDriver.OnMainWindow(_sql, "FIRST", Sub() Application.OpenForms.OfType(Of Form)().FirstOrDefault(Function(f) f.Modal AndAlso f.Text.StartsWith("ezBank Rec"))?.Close(),
+                     Sub(frm)
+                         Assert.Equal(1200D, frm.BankEndingBalance.Value)
+
+                         frm.BankEndingBalance.Text = "1,180.00"
+                         frm.btnReconcile.PerformClick()
+                         Assert.Equal("Checkbook FIRST: the reconciliation was posted.", frm.StatusBarGP.Text)
+                     End Sub)
+
+        Assert.Equal("1180", Rows("SELECT Last_Reconciled_Balance FROM CM00100 WHERE CHEKBKID = 'FIRST'"))
+    End Sub
+
+    <Fact>
     Public Sub DeleteReconciliation_OnTheMainWindow_ClearsOnlyThatCheckbook()
         OnMainWindow(Sub(frm)
                          frm.ddlCheckbookID.SelectedItem = "SECOND"
