@@ -82,11 +82,12 @@ Public Class cmlCrystal
 
     ''' <summary>
     ''' The viewer window's names for the client values in SendMailOptions.EmailClient;
-    ''' eNoActiveClient is 0, the value EmailClient has until it is set.
+    ''' eNoActiveClient is 0, the value EmailClient has until it is set, and eSMTP is
+    ''' TypeEmailClient.SMTP (0), the value the window and handleReport send by SMTP.
     ''' </summary>
     Enum eEmailClientType
         eNoActiveClient
-        eSMTP
+        eSMTP = TypeEmailClient.SMTP
     End Enum
 
     ''' <summary>

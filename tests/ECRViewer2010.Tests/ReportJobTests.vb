@@ -141,4 +141,31 @@ Public Class ReportJobTests
         ' Sent without ExportToFile, the exported file is deleted.
         Assert.False(File.Exists(mail.Filename))
     End Sub
+
+    <Fact>
+    Public Sub E4_ViewerOpenedForSmtp_EmailMenuPdfGoesBySmtp()
+        Environment.SetEnvironmentVariable("OUTLOOK_MAIL_DIR", Path.Combine(dir, "outlook"))
+        Dim sink As New SmtpSink(0, Path.Combine(dir, "sink"))
+        sink.Start()
+        Try
+            Dim mail = NewExport(cmlCrystal.TypeOutput.PDF)
+            mail.DestinationType = cmlCrystal.TypeDestination.eMail
+            mail.EmailClient = cmlCrystal.TypeEmailClient.SMTP
+            mail.EmailRecipientString = "customer@example.com"
+            mail.EmailSubject = "Invoice STDINV2001"
+            mail.EmailLogLocation = Path.Combine(dir, "email.log")
+            mail.Filename = Path.Combine(dir, "[@ID].pdf")
+            mail.Init()
+            mail.openFile(conn, New Smtp With {.SmtpServer = "127.0.0.1", .SmtpPort = CStr(sink.Port), .SentFromAddress = "billing@fabrikam.example", .SmtpUser = "", .SmtpPassword = ""})
+            Dim viewer = Application.OpenForms.OfType(Of frmViewerEmail)().Single()
+            Dim email = viewer.MainMenuStrip.Items.OfType(Of ToolStripMenuItem)().Single(Function(i) i.Text = "Email")
+            DismissingDialogs(Sub() email.DropDownItems.OfType(Of ToolStripMenuItem)().Single(Function(i) i.Text = "PDF").PerformClick())
+            viewer.Close()
+
+            Assert.Contains("filename=STDINV2001.pdf", sink.Messages.Single())
+            Assert.False(Directory.Exists(Path.Combine(dir, "outlook")))
+        Finally
+            sink.Stop()
+        End Try
+    End Sub
 End Class
