@@ -16,7 +16,7 @@ port=14330; data="$root/.data/start"; logins=(); companies=(); files=()
 while [ $# -gt 0 ]; do
     case "$1" in
         --port) port="$2"; shift 2 ;;
-        --data) data="$2"; shift 2 ;;
+        --data) data="$(realpath -m "$2")"; shift 2 ;;
         --login) logins+=("$2"); shift 2 ;;
         --company) companies+=("$2"); shift 2 ;;
         *) files+=("$(cd "$(dirname "$1")" && pwd)/$(basename "$1")"); shift ;;
@@ -46,4 +46,5 @@ echo "Log in to server 127.0.0.1,$port, system database DYNAMICS, as ${logins[0]
 cd "$(dirname "$exe")"
 # The ERP's amounts and dates read as in the US unless the machine names a culture of its own.
 case "${LANG:-C}" in C|C.*|POSIX) export LANG=en_US.UTF-8 ;; esac
-MONO_IOMAP=all mono "$exe"
+# A machine without a display runs the program on a virtual one.
+if [ -n "${DISPLAY:-}" ]; then MONO_IOMAP=all mono "$exe"; else MONO_IOMAP=all xvfb-run -a mono "$exe"; fi
