@@ -1,4 +1,3 @@
-Imports TWO.EzBankRec.BAL
 Imports BankReconciliation.BNK
 
 ''' <summary>
@@ -18,11 +17,6 @@ Public Class frmBankRec
         End Sub
     End Class
 
-    ''' <summary>Import templates; GENERIC is the one without a template of its own.</summary>
-    Public Enum ImportType
-        GENERIC
-    End Enum
-
     Private _connection As TWO.Connection.Connection
     Private _loginCancelled As Boolean
     Private _company As Company
@@ -37,25 +31,6 @@ Public Class frmBankRec
         Set(value As Reconciliation)
             _reconciliation = value
         End Set
-    End Property
-
-    ''' <summary>The logged-in connection; after the company choice its Database is the company's.</summary>
-    Public ReadOnly Property ConnCls As TWO.Connection.Connection
-        Get
-            Return _connection
-        End Get
-    End Property
-
-    Public ReadOnly Property CompanyInfo As Company
-        Get
-            Return _company
-        End Get
-    End Property
-
-    Friend ReadOnly Property Window As MainWindow
-        Get
-            Return _mainWindow
-        End Get
     End Property
 
     Private Sub frmBankRec_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -217,7 +192,7 @@ Public Class frmBankRec
         Reconciler.PopulateWindow(Me, checkbookID, dtCutoffDate.Value, dtStatementEndDate.Value)
     End Sub
 
-    ''' <summary>Zeroes the reconciliation panel and the list totals once the reconciliation is posted or deleted.</summary>
+    ''' <summary>Zeroes the reconciliation panel and the list totals when a checkbook is picked and once its reconciliation is posted or deleted.</summary>
     Private Sub ClearReconciliationPanel()
         For Each field In PanelExReconciliation.Controls.OfType(Of GPStyleNumericField)()
             field.Text = FormatNumber(0, 2, TriState.UseDefault, TriState.False)
@@ -227,11 +202,12 @@ Public Class frmBankRec
         _mainWindow.SetTotals(DragAndDropListViewBank, Me, False)
     End Sub
 
-    ''' <summary>Posts the checkbook's reconciliation when it balances; otherwise shows why not.</summary>
+    ''' <summary>Saves the header on screen, then posts the checkbook's reconciliation when it balances; otherwise shows why not.</summary>
     Private Sub btnReconcile_Click(sender As Object, e As EventArgs) Handles btnReconcile.Click
         Dim checkbookID = CStr(ddlCheckbookID.SelectedItem)
         If String.IsNullOrEmpty(checkbookID) Then Return
         Try
+            _mainWindow.SaveBankRecHeader(Me)
             Reconciler.Reconcile(checkbookID, ReconciliationInfo)
             _mainWindow.ClearWindow(Me)
             ClearReconciliationPanel()
