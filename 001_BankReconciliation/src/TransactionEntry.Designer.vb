@@ -34,14 +34,17 @@ Partial Class TransactionEntry
         Me.txtDescription = New DevComponents.DotNetBar.Controls.TextBoxX()
         Me.lblTrxamnt = New System.Windows.Forms.Label()
         Me.txtTrxamnt = New BankReconciliation.GPStyleNumericField()
+        Me.lblAccountNumber = New System.Windows.Forms.Label()
+        Me.txtAccountNumber = New CustomToolsDravonix.AccountNumber()
+        Me.pbAccountLookup = New DevComponents.DotNetBar.ButtonX()
         Me.pbSave = New DevComponents.DotNetBar.ButtonX()
         Me.pbCancel = New DevComponents.DotNetBar.ButtonX()
         Me.SuperValidator1 = New DevComponents.DotNetBar.Validator.SuperValidator(Me.components)
         Me.SuspendLayout()
-        Dim labels() As Label = {Me.lblChekbkid, Me.lblReconum, Me.lblCmrecnum, Me.lblTrxType, Me.lblTrxDate, Me.lblDocNumber, Me.lblDescription, Me.lblTrxamnt}
-        Dim texts() As String = {"Checkbook ID", "Reconciliation", "CM Record No.", "Type", "Date", "Document No.", "Description", "Amount"}
-        Dim fields() As Control = {Me.txtChekbkid, Me.txtReconum, Me.txtCmrecnum, Me.ddlTrxType, Me.dtTrxDate, Me.txtDocNumber, Me.txtDescription, Me.txtTrxamnt}
-        Dim names() As String = {"txtChekbkid", "txtReconum", "txtCmrecnum", "ddlTrxType", "dtTrxDate", "txtDocNumber", "txtDescription", "txtTrxamnt"}
+        Dim labels() As Label = {Me.lblChekbkid, Me.lblReconum, Me.lblCmrecnum, Me.lblTrxType, Me.lblTrxDate, Me.lblDocNumber, Me.lblDescription, Me.lblTrxamnt, Me.lblAccountNumber}
+        Dim texts() As String = {"Checkbook ID", "Reconciliation", "CM Record No.", "Type", "Date", "Document No.", "Description", "Amount", "Account"}
+        Dim fields() As Control = {Me.txtChekbkid, Me.txtReconum, Me.txtCmrecnum, Me.ddlTrxType, Me.dtTrxDate, Me.txtDocNumber, Me.txtDescription, Me.txtTrxamnt, Me.txtAccountNumber}
+        Dim names() As String = {"txtChekbkid", "txtReconum", "txtCmrecnum", "ddlTrxType", "dtTrxDate", "txtDocNumber", "txtDescription", "txtTrxamnt", "txtAccountNumber"}
         For i As Integer = 0 To labels.Length - 1
             labels(i).AutoSize = True
             labels(i).Location = New System.Drawing.Point(12, 15 + i * 28)
@@ -63,31 +66,42 @@ Partial Class TransactionEntry
         Me.dtTrxDate.Format = System.Windows.Forms.DateTimePickerFormat.Short
         Me.txtDocNumber.MaxLength = 21
         Me.txtDescription.MaxLength = 31
+        Me.txtAccountNumber.Size = New System.Drawing.Size(170, 20)
+        Me.txtAccountNumber.AccountNumberX1.ReadOnly = True
+        '
+        'pbAccountLookup
+        '
+        Me.pbAccountLookup.Location = New System.Drawing.Point(284, 236)
+        Me.pbAccountLookup.Name = "pbAccountLookup"
+        Me.pbAccountLookup.Size = New System.Drawing.Size(26, 20)
+        Me.pbAccountLookup.TabIndex = 9
+        Me.pbAccountLookup.Text = "..."
         Me.SuperValidator1.SetValidator1(Me.ddlTrxType, New DevComponents.DotNetBar.Validator.RequiredFieldValidator("Choose the adjustment type."))
         Me.SuperValidator1.SetValidator1(Me.txtDocNumber, New DevComponents.DotNetBar.Validator.RequiredFieldValidator("Enter the document number."))
         '
         'pbSave
         '
-        Me.pbSave.Location = New System.Drawing.Point(154, 246)
+        Me.pbSave.Location = New System.Drawing.Point(154, 274)
         Me.pbSave.Name = "pbSave"
         Me.pbSave.Size = New System.Drawing.Size(75, 25)
-        Me.pbSave.TabIndex = 8
+        Me.pbSave.TabIndex = 10
         Me.pbSave.Text = "Save"
         '
         'pbCancel
         '
         Me.pbCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
-        Me.pbCancel.Location = New System.Drawing.Point(235, 246)
+        Me.pbCancel.Location = New System.Drawing.Point(235, 274)
         Me.pbCancel.Name = "pbCancel"
         Me.pbCancel.Size = New System.Drawing.Size(75, 25)
-        Me.pbCancel.TabIndex = 9
+        Me.pbCancel.TabIndex = 11
         Me.pbCancel.Text = "Cancel"
         '
         'TransactionEntry
         '
         Me.AcceptButton = Me.pbSave
         Me.CancelButton = Me.pbCancel
-        Me.ClientSize = New System.Drawing.Size(326, 283)
+        Me.ClientSize = New System.Drawing.Size(326, 311)
+        Me.Controls.Add(Me.pbAccountLookup)
         Me.Controls.Add(Me.pbSave)
         Me.Controls.Add(Me.pbCancel)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
@@ -117,6 +131,9 @@ Partial Class TransactionEntry
     Friend WithEvents txtDescription As DevComponents.DotNetBar.Controls.TextBoxX
     Friend WithEvents lblTrxamnt As System.Windows.Forms.Label
     Friend WithEvents txtTrxamnt As BankReconciliation.GPStyleNumericField
+    Friend WithEvents lblAccountNumber As System.Windows.Forms.Label
+    Friend WithEvents txtAccountNumber As CustomToolsDravonix.AccountNumber
+    Friend WithEvents pbAccountLookup As DevComponents.DotNetBar.ButtonX
     Friend WithEvents pbSave As DevComponents.DotNetBar.ButtonX
     Friend WithEvents pbCancel As DevComponents.DotNetBar.ButtonX
     Friend WithEvents SuperValidator1 As DevComponents.DotNetBar.Validator.SuperValidator

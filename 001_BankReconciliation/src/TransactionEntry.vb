@@ -2,16 +2,15 @@
 ''' Enter or edit one reconciliation adjustment (types 101-104) of a checkbook's reconciliation in
 ''' TWO_BankTrxRec_WORK. A CM record number of 0 enters a new one; another edits that record. With
 ''' autoAdjust the amount and type are those that make up the difference of the link (linkID),
-''' and the adjustment joins that link. TransactionEntryWindow validates and saves it.
+''' and the adjustment joins that link. Its GL account (ACTINDX) is the one chosen in AccountLookup,
+''' shown by its number in the company's account format. TransactionEntryWindow validates and saves it.
 ''' </summary>
 Public Class TransactionEntry
 
     Private ReadOnly _connection As TWO.Connection.Connection
     Private ReadOnly _linkID As Integer
     Private ReadOnly _autoAdjust As Boolean
-    Private ReadOnly _reconInfo As Reconciliation
     Private ReadOnly _accountFormat As String
-    Private ReadOnly _bankSeqNumber As Integer
     Private _autoAdjustmentType As CMTrxType
     Private _windowBuffer As New TWO_BankTrxRec_WORK
 
@@ -35,9 +34,9 @@ Public Class TransactionEntry
         _connection = connection
         _linkID = linkID
         _autoAdjust = autoAdjust
-        _reconInfo = reconInfo
         _accountFormat = accountFormat
-        _bankSeqNumber = bankSeqNumber
+        txtAccountNumber.MaxNumberOfChars = _accountFormat.Length
+        txtAccountNumber.SeparatorChar = Strings.Left(_accountFormat.Trim("X"c), 1)
         Using gl As New GPListView
             ddlTrxType.Items.AddRange(gl.createListOfAdjustmentTypes().ToArray)
         End Using
@@ -59,6 +58,7 @@ Public Class TransactionEntry
                     txtDocNumber.Text = _windowBuffer.DOCNUMBR.Trim
                     txtDescription.Text = _windowBuffer.DSCRIPTN.Trim
                     txtTrxamnt.Value = _windowBuffer.DepAmt + _windowBuffer.TRXAMNT
+                    ShowAccount(db)
                 End If
                 db.Connection.Close()
             End Using
@@ -76,6 +76,30 @@ Public Class TransactionEntry
             End If
             txtDescription.Text = String.Format("Link {0} adjustment", _linkID)
         End If
+    End Sub
+
+    ''' <summary>The GL account lookup on the form's connection; the account chosen there becomes the adjustment's.</summary>
+    Private Sub pbAccountLookup_Click(sender As Object, e As EventArgs) Handles pbAccountLookup.Click
+        Using lookup As New AccountLookup
+            AddHandler lookup.ReturnVariable, AddressOf AccountLookup_ReturnVariable
+            lookup.openForm(_connection)
+            lookup.ShowDialog(Me)
+        End Using
+    End Sub
+
+    Private Sub AccountLookup_ReturnVariable(sender As Object, e As AccountLookup.ReturnVariableUpdatedEventArgs)
+        _windowBuffer.ACTINDX = e.CallbackParm
+        Using cn As TWO.Connection.Connection = DirectCast(_connection.Clone, TWO.Connection.Connection),
+              db As New CompanyDataDataContext(Security.ConvertToUnsecureString(cn.SecuredConnectionString))
+            cn.dbConnect(db)
+            ShowAccount(db)
+            db.Connection.Close()
+        End Using
+    End Sub
+
+    ''' <summary>The account number (GL00105) of the buffer's account index in the account field.</summary>
+    Private Sub ShowAccount(ByVal db As CompanyDataDataContext)
+        txtAccountNumber.Text = If(db.existsAccountIndex(_windowBuffer.ACTINDX), db.getAccountNumber(_windowBuffer.ACTINDX), String.Empty)
     End Sub
 
     Private Sub pbSave_Click(sender As Object, e As EventArgs) Handles pbSave.Click
@@ -114,11 +138,8 @@ Public Class TransactionEntry
                     .CHEKBKID = txtChekbkid.Text
                     .RECONUM = txtReconum.Value
                     .LinkID = _linkID
-                    If String.IsNullOrEmpty(txtDocNumber.Text) Then
-                        Try
-                            txtDocNumber.Text = db.getNextReconDocumentNumber(CShort(trxType))
-                        Catch
-                        End Try
+                    If String.IsNullOrEmpty(txtDocNumber.Text) AndAlso db.existsCMTrxType(CShort(trxType)) Then
+                        txtDocNumber.Text = db.getNextReconDocumentNumber(CShort(trxType))
                     End If
                 End If
                 Dim amount As Decimal = Math.Abs(txtTrxamnt.Value)
