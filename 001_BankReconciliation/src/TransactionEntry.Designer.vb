@@ -66,14 +66,14 @@ Partial Class TransactionEntry
         Me.dtTrxDate.Format = System.Windows.Forms.DateTimePickerFormat.Short
         Me.txtDocNumber.MaxLength = 21
         Me.txtDescription.MaxLength = 31
-        Me.txtAccountNumber.Size = New System.Drawing.Size(170, 20)
+        Me.txtAccountNumber.Size = New System.Drawing.Size(166, 20)
         Me.txtAccountNumber.AccountNumberX1.ReadOnly = True
         '
         'pbAccountLookup
         '
-        Me.pbAccountLookup.Location = New System.Drawing.Point(284, 236)
+        Me.pbAccountLookup.Location = New System.Drawing.Point(282, 235)
         Me.pbAccountLookup.Name = "pbAccountLookup"
-        Me.pbAccountLookup.Size = New System.Drawing.Size(26, 20)
+        Me.pbAccountLookup.Size = New System.Drawing.Size(28, 23)
         Me.pbAccountLookup.TabIndex = 9
         Me.pbAccountLookup.Text = "..."
         Me.SuperValidator1.SetValidator1(Me.ddlTrxType, New DevComponents.DotNetBar.Validator.RequiredFieldValidator("Choose the adjustment type."))
