@@ -60,7 +60,7 @@ Public Class AccountLookupTests
         Assert.Equal({"000-1100-00 Cash", "000-6100-00 Bank Service Charges"}, listed)
         Assert.Equal({"000-6100-00", "000-6100-00", "000-6100-00"}, shown)
         Using db As New CompanyDataDataContext(_sql.ConnectionString())
-            Assert.Equal({"SVC0124 7"}, db.CM20501s.Select(Function(c) c.CMTrxNum.Trim() & " " & c.DSTINDX).ToArray())
+            Assert.Equal({"SVC0124 7"}, db.CM20501s.AsEnumerable().Select(Function(c) c.CMTrxNum.Trim() & " " & c.DSTINDX).ToArray())
         End Using
     End Sub
 

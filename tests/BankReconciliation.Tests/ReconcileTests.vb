@@ -54,7 +54,7 @@ Public Class ReconcileTests
     Public Sub Reconcile_EndingBalanceCorrectedInItsField_PostsWithoutLoad()
         _sql.RunSql("UPDATE CM20500 SET StmntBal = 1200 WHERE CHEKBKID = 'FIRST'")
         ' A refusal's message box is closed, so the test fails on the status bar.
-        MainWindowDriver.OnMainWindow(_sql, "FIRST", Sub() Application.OpenForms.OfType(Of Form)().FirstOrDefault(Function(f) f.Modal AndAlso f.Text.StartsWith("ezBank Rec"))?.Close(),
+        MainWindowDriver.OnMainWindow(_sql, "FIRST", Sub() Application.OpenForms.OfType(Of Form)().FirstOrDefault(Function(f) f.Modal AndAlso f.Text.StartsWith("ezBank Rec -"))?.Close(),
                      Sub(frm)
                          Assert.Equal(1200D, frm.BankEndingBalance.Value)
 

@@ -1,3 +1,6 @@
+' The tests show windows and close each other's dialogs: one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>E1–E3 and the mail paths of E4, through the library as its COM caller drives it.</summary>
 Public Class ReportJobTests
     Implements IDisposable
