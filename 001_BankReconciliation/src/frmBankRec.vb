@@ -209,6 +209,7 @@ Public Class frmBankRec
         Try
             _mainWindow.SaveBankRecHeader(Me)
             Reconciler.Reconcile(checkbookID, ReconciliationInfo)
+            _openReconciliation = False
             _mainWindow.ClearWindow(Me)
             ClearReconciliationPanel()
             StatusBarGP.Text = String.Format("Checkbook {0}: the reconciliation was posted.", checkbookID.Trim())
@@ -224,6 +225,7 @@ Public Class frmBankRec
         Try
             _mainWindow.DeleteBankReconciliation(checkbookID)
             _mainWindow.DeleteGPReconciliation(checkbookID, Me)
+            _openReconciliation = False
             _mainWindow.ClearWindow(Me)
             ClearReconciliationPanel()
             StatusBarGP.Text = String.Format("Checkbook {0}: the reconciliation was deleted.", checkbookID.Trim())

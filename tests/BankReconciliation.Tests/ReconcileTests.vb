@@ -73,10 +73,14 @@ Public Class ReconcileTests
                          frm.btnDeleteReconciliation.PerformClick()
                          Assert.Equal("Checkbook SECOND: the reconciliation was deleted.", frm.StatusBarGP.Text)
                          Assert.Equal(0, frm.DragNDropListViewGP.Items.Count)
+                         Assert.Equal("0|0|0", Counts("SECOND", 6))
+                         Assert.Empty(_sql.Rows("SELECT RECONUM FROM CM20500 WHERE CHEKBKID = 'SECOND'"))
+
+                         ' Load then starts the checkbook's next reconciliation.
+                         frm.btnLoadReconciliation.PerformClick()
+                         Assert.Equal({"0"}, _sql.Rows("SELECT Recond FROM CM20500 WHERE CHEKBKID = 'SECOND'"))
                      End Sub)
 
-        Assert.Equal("0|0|0", Counts("SECOND", 6))
-        Assert.Empty(_sql.Rows("SELECT RECONUM FROM CM20500 WHERE CHEKBKID = 'SECOND'"))
         Assert.Equal("4|3|3", Counts("FIRST", 5))
         Assert.Equal({"5|0"}, _sql.Rows("SELECT RECONUM, Recond FROM CM20500 WHERE CHEKBKID = 'FIRST'"))
     End Sub
