@@ -24,20 +24,21 @@ Partial Friend Class MainWindow
     ''' <summary>
     ''' Checks that the checked ledger rows and checked bank rows carrying the given link number
     ''' have equal net totals, and records the four column sums in results under that link number.
+    ''' With checkedOnly False (Match) the link's rows count whether checked or not.
     ''' </summary>
-    Friend Function ValidateMatchTotals(ByVal gplistview As DragAndDropListView, ByVal bklistview As DragAndDropListView, ByVal linkidnum As Integer, ByVal itemindex As Integer, ByRef results As Dictionary(Of Integer, Dictionary(Of String, Decimal)), ByVal e As System.EventArgs) As Boolean
+    Friend Function ValidateMatchTotals(ByVal gplistview As DragAndDropListView, ByVal bklistview As DragAndDropListView, ByVal linkidnum As Integer, ByVal itemindex As Integer, ByRef results As Dictionary(Of Integer, Dictionary(Of String, Decimal)), ByVal e As System.EventArgs, Optional ByVal checkedOnly As Boolean = True) As Boolean
         Try
             Dim _linkIDnum As Integer = linkidnum
-            ' Only checked rows whose link ID text parses as an integer equal to the link number
-            ' are taken. Other rows are skipped, but non-numeric sequence or amount text in a
-            ' taken row throws.
+            ' Only checked rows (any rows when not checkedOnly) whose link ID text parses as an
+            ' integer equal to the link number are taken. Other rows are skipped, but non-numeric
+            ' sequence or amount text in a taken row throws.
             Dim _gpSelectedItems = From items In gplistview.Items.Cast(Of ListViewItem)() _
-                                 Where items.Checked.Equals(True) AndAlso Integer.TryParse(items.SubItems(MainWindow.ColumnHeaderNames.TrxLinkID.ToString()).Text, 0) AndAlso Integer.Parse(items.SubItems(ColumnHeaderNames.TrxLinkID.ToString()).Text).Equals(_linkIDnum) _
+                                 Where (items.Checked.Equals(True) OrElse Not checkedOnly) AndAlso Integer.TryParse(items.SubItems(MainWindow.ColumnHeaderNames.TrxLinkID.ToString()).Text, 0) AndAlso Integer.Parse(items.SubItems(ColumnHeaderNames.TrxLinkID.ToString()).Text).Equals(_linkIDnum) _
                                  Select items.Index, LinkID = CInt(items.SubItems(MainWindow.ColumnHeaderNames.TrxLinkID.ToString()).Text), SequenceNumber = CInt(items.SubItems(ColumnHeaderNames.TrxSeqNumber.ToString()).Text), DepAmount = CDec(items.SubItems(ColumnHeaderNames.TrxDepositAmount.ToString()).Text), PmtAmount = CDec(items.SubItems(ColumnHeaderNames.TrxPmtAmount.ToString()).Text)
 
             Dim gpList = _gpSelectedItems.ToList()
             Dim _bkSelectedItems = From items In bklistview.Items.Cast(Of ListViewItem)() _
-                                 Where items.Checked.Equals(True) AndAlso Integer.TryParse(items.SubItems(MainWindow.ColumnHeaderNames.TrxLinkID.ToString()).Text, 0) AndAlso Integer.Parse(items.SubItems(ColumnHeaderNames.TrxLinkID.ToString()).Text).Equals(_linkIDnum) _
+                                 Where (items.Checked.Equals(True) OrElse Not checkedOnly) AndAlso Integer.TryParse(items.SubItems(MainWindow.ColumnHeaderNames.TrxLinkID.ToString()).Text, 0) AndAlso Integer.Parse(items.SubItems(ColumnHeaderNames.TrxLinkID.ToString()).Text).Equals(_linkIDnum) _
                                  Select items.Index, LinkID = CInt(items.SubItems(MainWindow.ColumnHeaderNames.TrxLinkID.ToString()).Text), SequenceNumber = CInt(items.SubItems(ColumnHeaderNames.TrxSeqNumber.ToString()).Text), DepAmount = CDec(items.SubItems(ColumnHeaderNames.TrxDepositAmount.ToString()).Text), PmtAmount = CDec(items.SubItems(ColumnHeaderNames.TrxPmtAmount.ToString()).Text)
 
             Dim bkList = _bkSelectedItems.ToList()
@@ -128,7 +129,7 @@ Partial Friend Class MainWindow
 
                     ' The IDs were just shown to match, so Max yields that shared ID.
                     ' SingleOrDefault gives 0 for an empty side.
-                    If ValidateMatchTotals(gpList, bankList, Math.Max(lnkidGP.Take(1).SingleOrDefault(), lnkidBK.Take(1).SingleOrDefault()), itemindex, results:=resultsValidate, e:=New EventArgs) Then '<---valid, and do it...
+                    If ValidateMatchTotals(gpList, bankList, Math.Max(lnkidGP.Take(1).SingleOrDefault(), lnkidBK.Take(1).SingleOrDefault()), itemindex, results:=resultsValidate, e:=New EventArgs, checkedOnly:=False) Then '<---valid, and do it...
 
                         ' The check handlers are detached so the programmatic marking and checking
                         ' below do not raise them.

@@ -10,7 +10,6 @@ Public Class TransactionEntry
     Private ReadOnly _connection As TWO.Connection.Connection
     Private ReadOnly _linkID As Integer
     Private ReadOnly _autoAdjust As Boolean
-    Private ReadOnly _accountFormat As String
     Private _autoAdjustmentType As CMTrxType
     Private _windowBuffer As New TWO_BankTrxRec_WORK
 
@@ -34,9 +33,8 @@ Public Class TransactionEntry
         _connection = connection
         _linkID = linkID
         _autoAdjust = autoAdjust
-        _accountFormat = accountFormat
-        txtAccountNumber.MaxNumberOfChars = _accountFormat.Length
-        txtAccountNumber.SeparatorChar = Strings.Left(_accountFormat.Trim("X"c), 1)
+        txtAccountNumber.MaxNumberOfChars = accountFormat.Length
+        txtAccountNumber.SeparatorChar = Strings.Left(accountFormat.Trim("X"c), 1)
         Using gl As New GPListView
             ddlTrxType.Items.AddRange(gl.createListOfAdjustmentTypes().ToArray)
         End Using

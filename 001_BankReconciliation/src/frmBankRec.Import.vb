@@ -77,10 +77,6 @@ Partial Public Class frmBankRec
                                                        Dim n = selectedImport()
                                                        If n Is Nothing OrElse n.Tag Is Nothing Then Throw New ApplicationException("You must select an Import ID from below.")
                                                        NewImportWindow().GetHistoricalBankData(checkbookID, CStr(n.Tag), Me)
-                                                       If _listsLoaded Then
-                                                           FillBankList()
-                                                           PopulateReconciliation()
-                                                       End If
                                                        status.Text = String.Format("Import {0} reloaded.", n.Tag)
                                                    End Sub, status)
         AddHandler delete.Click, Sub(s, e) Attempt(Sub()
@@ -110,6 +106,7 @@ Partial Public Class frmBankRec
         Using history
             history.ShowDialog(Me)
         End Using
+        If _listsLoaded Then FillLists()
     End Sub
 #End Region
 

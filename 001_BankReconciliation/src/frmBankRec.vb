@@ -209,9 +209,7 @@ Public Class frmBankRec
         Try
             _mainWindow.SaveBankRecHeader(Me)
             Reconciler.Reconcile(checkbookID, ReconciliationInfo)
-            _openReconciliation = False
-            _mainWindow.ClearWindow(Me)
-            ClearReconciliationPanel()
+            PickCheckbook(checkbookID)
             StatusBarGP.Text = String.Format("Checkbook {0}: the reconciliation was posted.", checkbookID.Trim())
         Catch ex As Exception
             MessageBox.Show(ex.Message, Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -225,9 +223,7 @@ Public Class frmBankRec
         Try
             _mainWindow.DeleteBankReconciliation(checkbookID)
             _mainWindow.DeleteGPReconciliation(checkbookID, Me)
-            _openReconciliation = False
-            _mainWindow.ClearWindow(Me)
-            ClearReconciliationPanel()
+            PickCheckbook(checkbookID)
             StatusBarGP.Text = String.Format("Checkbook {0}: the reconciliation was deleted.", checkbookID.Trim())
         Catch ex As Exception
             MessageBox.Show(ex.Message, Text, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)

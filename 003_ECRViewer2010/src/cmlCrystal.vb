@@ -345,7 +345,7 @@ End Property
                     normString = normString.ToUpper.Replace("@YYYY", nDate.Year.ToString)
                 End If
                 If normString.ToUpper.Contains("@YY") Then
-                    normString = normString.ToUpper.Replace("@YY", nDate.Year.ToString.Substring(0, 2)).PadLeft(2, "0")
+                    normString = normString.ToUpper.Replace("@YY", nDate.Year.ToString.Substring(2, 2)).PadLeft(2, "0")
                 End If
                 If normString.ToUpper.Contains("@MM") Then
                     normString = normString.ToUpper.Replace("@MM", nDate.Month.ToString.PadLeft(2, "0"c))

@@ -82,14 +82,7 @@ Public Class CheckbookTests
 
                          Assert.Equal({"DEP9001"}, Cells(frm.DragNDropListViewGP, "TrxDocNumber"))
                          Assert.NotEqual(0D, frm.ReconciliationInfo.Reconum)
-                         Using cn As New Data.SqlClient.SqlConnection(_sql.ConnectionString()), cmd As New Data.SqlClient.SqlCommand("SELECT StmntBal, CUTOFDAT FROM CM20500 WHERE CHEKBKID = 'NEWBANK' AND Recond = 0", cn)
-                             cn.Open()
-                             Using r = cmd.ExecuteReader()
-                                 Assert.True(r.Read())
-                                 Assert.Equal(75D, r.GetDecimal(0))
-                                 Assert.Equal(#11/30/2026#, r.GetDateTime(1))
-                             End Using
-                         End Using
+                         Assert.Equal({"75|2026-11-30"}, _sql.Rows("SELECT StmntBal, CUTOFDAT FROM CM20500 WHERE CHEKBKID = 'NEWBANK' AND Recond = 0"))
                      End Sub)
     End Sub
 

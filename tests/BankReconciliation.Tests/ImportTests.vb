@@ -108,37 +108,54 @@ Public Class ImportTests
               ('1001202610000', 'FIRSTBANK', 2, 0, 'CHK', '0977', '2026-10-20', 0, 95, 'October check', 0, 0),
               ('1101202610000', 'FIRSTBANK', 1, 0, 'CHK', '0990', '2026-11-03', 0, 120, 'November check', 0, 0)")
         OnMainWindow(Sub(frm)
-                         Using history = frm.NewImportHistory("FIRSTBANK")
-                             history.Show()
-                             Dim tree = CType(history.Controls("AdvTreeImports"), AdvTree)
-                             Dim importNodes = tree.Nodes(0).Nodes.Cast(Of Node)().ToList()
-                             Assert.Equal({"1001202610000    10/02/2026    10/20/2026", "1101202610000    11/03/2026    11/03/2026"}, importNodes.Select(Function(n) n.Text))
+                         ' The user works the History dialog that the button shows, then closes it.
+                         Dim failure As Exception = Nothing
+                         frm.BeginInvoke(New MethodInvoker(Sub()
+                                                               Dim history = Application.OpenForms("ImportHistory")
+                                                               Try
+                                                                   WorkHistory(history)
+                                                               Catch ex As Exception
+                                                                   failure = ex
+                                                               Finally
+                                                                   history.Close()
+                                                               End Try
+                                                           End Sub))
+                         frm.btnImportHistory.PerformClick()
+                         If failure IsNot Nothing Then Throw failure
 
-                             ' Selecting an import lists its lines.
-                             tree.SelectedNode = importNodes(0)
-                             Assert.Equal(2, importNodes(0).Nodes.Count)
-                             Assert.StartsWith("FIRSTBANK    DEP    D0901    October deposit", importNodes(0).Nodes(0).Text)
-
-                             Answer("OK")
-                             ClickButton(history, "btnReloadImport")
-                             Assert.Equal({"D0901", "0977"}, Cells(frm.DragAndDropListViewBank, "TrxDocNumber"))
-                             Assert.Equal({"1|D0901", "2|0977"}, _sql.Rows("SELECT SEQNUMBR, DOCNUMBR FROM TWO_BankTrxImports_WORK ORDER BY SEQNUMBR"))
-
-                             tree.SelectedNode = tree.Nodes(0).Nodes(1)
-                             ClickButton(history, "btnDeleteImport")
-                             Assert.Equal({"1001202610000"}, tree.Nodes(0).Nodes.Cast(Of Node)().Select(Function(n) CStr(n.Tag)))
-                             Assert.Equal({"1001202610000", "1001202610000"}, _sql.Rows("SELECT Import_ID FROM TWO_BankTrxImports_HIST"))
-                             ' The rebuilt tree has no import selected: Reload asks for one.
-                             Assert.Null(tree.SelectedNode)
-                             ClickButton(history, "btnReloadImport")
-                             Assert.Equal("You must select an Import ID from below.", history.Controls("StatusBarImports").Text)
-
-                             ' The root is no import: nothing is deleted.
-                             tree.SelectedNode = tree.Nodes(0)
-                             ClickButton(history, "btnDeleteImport")
-                             Assert.Equal("You must select an Import ID from below.", history.Controls("StatusBarImports").Text)
-                         End Using
+                         ' Once History is closed both lists are filled again, and no other window stays open.
+                         Assert.Equal({"D0901", "0977"}, Cells(frm.DragAndDropListViewBank, "TrxDocNumber"))
+                         Assert.Equal({frm}, Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible))
                      End Sub)
+    End Sub
+
+    Private Sub WorkHistory(history As Form)
+        Dim tree = CType(history.Controls("AdvTreeImports"), AdvTree)
+        Dim importNodes = tree.Nodes(0).Nodes.Cast(Of Node)().ToList()
+        Assert.Equal({"1001202610000    10/02/2026    10/20/2026", "1101202610000    11/03/2026    11/03/2026"}, importNodes.Select(Function(n) n.Text))
+
+        ' Selecting an import lists its lines.
+        tree.SelectedNode = importNodes(0)
+        Assert.Equal(2, importNodes(0).Nodes.Count)
+        Assert.StartsWith("FIRSTBANK    DEP    D0901    October deposit", importNodes(0).Nodes(0).Text)
+
+        Answer("OK")
+        ClickButton(history, "btnReloadImport")
+        Assert.Equal({"1|D0901", "2|0977"}, _sql.Rows("SELECT SEQNUMBR, DOCNUMBR FROM TWO_BankTrxImports_WORK ORDER BY SEQNUMBR"))
+
+        tree.SelectedNode = tree.Nodes(0).Nodes(1)
+        ClickButton(history, "btnDeleteImport")
+        Assert.Equal({"1001202610000"}, tree.Nodes(0).Nodes.Cast(Of Node)().Select(Function(n) CStr(n.Tag)))
+        Assert.Equal({"1001202610000", "1001202610000"}, _sql.Rows("SELECT Import_ID FROM TWO_BankTrxImports_HIST"))
+        ' The rebuilt tree has no import selected: Reload asks for one.
+        Assert.Null(tree.SelectedNode)
+        ClickButton(history, "btnReloadImport")
+        Assert.Equal("You must select an Import ID from below.", history.Controls("StatusBarImports").Text)
+
+        ' The root is no import: nothing is deleted.
+        tree.SelectedNode = tree.Nodes(0)
+        ClickButton(history, "btnDeleteImport")
+        Assert.Equal("You must select an Import ID from below.", history.Controls("StatusBarImports").Text)
     End Sub
 
     Private Function NewFile(extension As String, ParamArray lines As String()) As String

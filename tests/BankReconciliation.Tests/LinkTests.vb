@@ -4,8 +4,8 @@ Imports TestSupport
 ''' <summary>
 ''' Linking GP lines with bank lines on the main window as the user does it through the pop-up
 ''' menu, against the SQL Server stand-in: the link rows and link IDs written, the linked lines
-''' cleared, a difference made up by an adjustment, unlinking, a refused check, and adjustments
-''' entered and edited by hand.
+''' cleared, a difference made up by an adjustment, unlinking, a refused check or Match, and
+''' adjustments entered (their GL account chosen in the lookup) and edited by hand.
 ''' </summary>
 Public Class LinkTests
     Implements IClassFixture(Of SqlServerFixture)
@@ -20,7 +20,9 @@ Public Class LinkTests
         _sql = sql
         _sql.RunSql("DELETE FROM SY01500; INSERT INTO SY01500 (CMPANYID, CMPNYNAM, INTERID) VALUES (1, 'Fabrikam, Inc.', 'TWO')", SqlServerFixture.SystemDatabase)
         _sql.RunSql("DELETE FROM SY00300; DELETE FROM CM00100; DELETE FROM CM20200; DELETE FROM CM20500; DELETE FROM CM40100; DELETE FROM CM40101;
-            DELETE FROM TWO_BankTrxImports_WORK; DELETE FROM TWO_BankTrxRec_WORK; DELETE FROM TWO_BankTrxMatching_TEMP;
+            DELETE FROM TWO_BankTrxImports_WORK; DELETE FROM TWO_BankTrxRec_WORK; DELETE FROM TWO_BankTrxMatching_TEMP; DELETE FROM GL00100; DELETE FROM GL00105;
+            INSERT INTO GL00100 (ACTINDX, ACTDESCR) VALUES (7, 'Interest Income'), (3, 'Cash');
+            INSERT INTO GL00105 (ACTINDX, ACTNUMST) VALUES (7, '000-4100'), (3, '000-1100');
             INSERT INTO SY00300 (SGMTNUMB, SGMTNAME, LOFSGMNT, MXLENSEG) VALUES (1, 'Division', 3, 3), (2, 'Account', 4, 4);
             INSERT INTO CM00100 (CHEKBKID, DSCRIPTN) VALUES ('FIRSTBANK', 'First Bank operating');
             INSERT INTO CM40100 (CMRECNUM, NXTNUM) VALUES (0, 1);
@@ -159,7 +161,7 @@ Public Class LinkTests
     End Sub
 
     <Fact>
-    Public Sub Check_ALinkWhoseTotalsDiffer_IsRefused()
+    Public Sub CheckOrMatch_ALinkWhoseTotalsDiffer_IsRefused()
         _onEntry = Sub(f) f.pbCancel.PerformClick()
         OnMainWindow(Sub(frm)
                          Link(frm, {"DEP0002"}, {"DEP0002"})
@@ -175,6 +177,12 @@ Public Class LinkTests
                          Assert.Contains("do not match", frm.StatusBarGP.Text)
                          Assert.Equal({"0"}, _sql.Rows("SELECT ClrdAmt FROM TWO_BankTrxRec_WORK WHERE CMRECNUM = 4"))
                          Assert.Equal({"0"}, _sql.Rows("SELECT ReconStat FROM TWO_BankTrxImports_WORK WHERE SEQNUMBR = 3"))
+
+                         SelectLines(frm, {"DEP0002"}, {"DEP0002"})
+                         Dim ex = Assert.Throws(Of MainWindow.MatchingException)(Sub() frm.MatchSelectedLink(True))
+                         Assert.Equal(BNK.Messages.MatchError, ex.Message)
+                         Assert.False(gp.Checked)
+                         Assert.Equal({"0"}, _sql.Rows("SELECT ClrdAmt FROM TWO_BankTrxRec_WORK WHERE CMRECNUM = 4"))
                      End Sub)
     End Sub
 
@@ -185,18 +193,23 @@ Public Class LinkTests
                        f.txtDocNumber.Text = "INT-NOV"
                        f.txtDescription.Text = "November interest"
                        f.txtTrxamnt.Value = 12.5D
-                       f.pbSave.PerformClick()
+                       ' The account is chosen in the lookup; the form is saved once the lookup closes.
+                       _onEntry = Sub(e)
+                                      Assert.Equal("000-4100", e.txtAccountNumber.Text)
+                                      e.pbSave.PerformClick()
+                                  End Sub
+                       f.BeginInvoke(New MethodInvoker(AddressOf f.pbAccountLookup.PerformClick))
                    End Sub
         OnMainWindow(Sub(frm)
                          frm.RunPopUpOption(PopUp.Options.AdjustmentAdd)
 
-                         Assert.Equal({"101|12.5|0|12.5"}, _sql.Rows("SELECT TRXTYPE, DepAmt, TRXAMNT, ClrdAmt FROM TWO_BankTrxRec_WORK WHERE DOCNUMBR = 'INT-NOV'"))
+                         Assert.Equal({"101|12.5|0|12.5|7"}, _sql.Rows("SELECT TRXTYPE, DepAmt, TRXAMNT, ClrdAmt, ACTINDX FROM TWO_BankTrxRec_WORK WHERE DOCNUMBR = 'INT-NOV'"))
                          Dim row = Line(frm.DragNDropListViewGP, "INT-NOV")
                          Assert.Equal("12.50", row.SubItems("TrxDepositAmount").Text)
                          Assert.Equal(12.5D, frm.txtClearedTotalsDepGP.Value)
 
                          _onEntry = Sub(f)
-                                        Assert.Equal("November interest", f.txtDescription.Text)
+                                        Assert.Equal({"November interest", "000-4100"}, {f.txtDescription.Text, f.txtAccountNumber.Text})
                                         f.txtTrxamnt.Value = 15D
                                         f.pbSave.PerformClick()
                                     End Sub
@@ -204,7 +217,7 @@ Public Class LinkTests
                          row.Selected = True
                          frm.RunPopUpOption(PopUp.Options.AdjustmentEdit)
 
-                         Assert.Equal({"101|15"}, _sql.Rows("SELECT TRXTYPE, DepAmt FROM TWO_BankTrxRec_WORK WHERE DOCNUMBR = 'INT-NOV'"))
+                         Assert.Equal({"101|15|7"}, _sql.Rows("SELECT TRXTYPE, DepAmt, ACTINDX FROM TWO_BankTrxRec_WORK WHERE DOCNUMBR = 'INT-NOV'"))
                          Assert.Equal("15.00", Line(frm.DragNDropListViewGP, "INT-NOV").SubItems("TrxDepositAmount").Text)
                          Assert.Equal(15D, frm.txtClearedTotalsDepGP.Value)
                      End Sub)
@@ -239,6 +252,13 @@ Public Class LinkTests
             menu.SelectedOption = _popUpChoice.Value
             _popUpChoice = Nothing
             menu.Close()
+        End If
+        Dim lookup = Application.OpenForms.OfType(Of AccountLookup)().FirstOrDefault(Function(f) f.Visible)
+        If lookup IsNot Nothing Then
+            ' The user selects the lookup's second account (by number).
+            lookup.DataGridView1.Rows(1).Selected = True
+            lookup.pbSelect.PerformClick()
+            Return
         End If
         Dim entry = Application.OpenForms.OfType(Of TransactionEntry)().FirstOrDefault(Function(f) f.Visible)
         If entry IsNot Nothing AndAlso _onEntry IsNot Nothing Then

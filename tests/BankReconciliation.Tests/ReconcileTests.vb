@@ -30,6 +30,9 @@ Public Class ReconcileTests
 
                          frm.btnReconcile.PerformClick()
                          Assert.Equal("Checkbook FIRST: the reconciliation was posted.", frm.StatusBarGP.Text)
+                         ' The checkbook is read again: its account and the reconciliation just posted.
+                         Assert.Equal({"000-1100-00", "2024-01-31"}, {frm.txtAccountNumber.Text, frm.dtLastReconcileDate.Value.ToString("yyyy-MM-dd")})
+                         Assert.Equal(1180D, frm.txtReconPriorBalance.Value)
                      End Sub)
 
         Assert.Equal({"101|500|5|1", "102|300|5|1", "103|0|0|0"}, _sql.Rows("SELECT CMRECNUM, ClrdAmt, RECONUM, Recond FROM CM20200 WHERE CHEKBKID = 'FIRST' ORDER BY CMRECNUM"))
@@ -79,6 +82,7 @@ Public Class ReconcileTests
                          ' Load then starts the checkbook's next reconciliation.
                          frm.btnLoadReconciliation.PerformClick()
                          Assert.Equal({"0"}, _sql.Rows("SELECT Recond FROM CM20500 WHERE CHEKBKID = 'SECOND'"))
+                         Assert.Equal("000-1200-00", frm.ReconciliationInfo.CheckbookAccountNumber)
                      End Sub)
 
         Assert.Equal("4|3|3", Counts("FIRST", 5))

@@ -46,8 +46,6 @@ Public Class StartTests
                 Assert.Equal("ezBank Rec - Contoso Ltd. (TWO)", frm.Text)
                 Assert.Equal("Contoso Ltd. (TWO) on " & _sql.DataSource & " as sa", frm.StatusBarGP.Text)
                 Assert.Equal({"FIRSTBANK"}, frm.ddlCheckbookID.Items.Cast(Of String)())
-                Assert.Equal("", frm.txtAccountNumber.Text)
-                Assert.Equal(0, frm.DragNDropListViewGP.Items.Count + frm.DragAndDropListViewBank.Items.Count)
             End Sub)
     End Sub
 

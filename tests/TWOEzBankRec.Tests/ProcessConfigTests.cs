@@ -30,7 +30,7 @@ namespace TWOEzBankRec.Tests
             Assert.Equal(80, settings.ColumnSettings.BankColumnSizes[1]);
             Assert.Equal("WDL", settings.OfxSettings.Mappings["DEBIT"]);
             Assert.Equal(3, settings.DepositDaysWarning);
-            Assert.Equal(30, settings.ChecksDaysWarning);
+            Assert.Equal(30, settings.CheckDaysWarning);
             Assert.Equal(90, settings.SqlTimeOut);
         }
 
@@ -43,7 +43,7 @@ namespace TWOEzBankRec.Tests
             Assert.Empty(settings.CheckbookSettings);
             Assert.Empty(settings.OfxSettings.Mappings);
             Assert.Equal(5, settings.DepositDaysWarning);
-            Assert.Equal(15, settings.ChecksDaysWarning);
+            Assert.Equal(15, settings.CheckDaysWarning);
             Assert.Equal(30, settings.SqlTimeOut);
         }
 

@@ -14,7 +14,7 @@ namespace TWO.EzBankRec.BAL
         public OfxSettings OfxSettings { get; set; }
 
         public int DepositDaysWarning { get; set; }
-        public int ChecksDaysWarning { get { return CheckDaysWarning; } set { CheckDaysWarning = value; } }
+        public int ChecksDaysWarning { get; set; }
         public int CheckDaysWarning { get; set; }
         /// <summary>
         /// Timeout for commands in seconds
