@@ -19,7 +19,8 @@ Partial Public Class frmBankRec
 
     ''' <summary>
     ''' Imports the file into the selected checkbook's bank lines as the dialog's filter (1 tab,
-    ''' 2 comma, 3 OFX) says, then shows them and the reconciliation panel; a failure shows on the bank status bar.
+    ''' 2 comma, 3 OFX) says, then shows them and the reconciliation panel whatever the outcome (a failed
+    ''' import may have deleted the lines first); a failure shows on the bank status bar.
     ''' </summary>
     Friend Sub ImportFile(ByVal fileName As String, ByVal filterIndex As Integer)
         Attempt(Sub()
@@ -31,12 +32,12 @@ Partial Public Class frmBankRec
                         Case Else
                             NewImportWindow().ImportDelimitedFile(fileName, Me, {vbTab})
                     End Select
-                    If _listsLoaded Then
-                        FillBankList()
-                        PopulateReconciliation()
-                    End If
                     StatusBarBank.Text = String.Format("Imported {0}.", Path.GetFileName(fileName))
                 End Sub, StatusBarBank)
+        If _listsLoaded Then Attempt(Sub()
+                                        FillBankList()
+                                        PopulateReconciliation()
+                                    End Sub, StatusBarBank)
     End Sub
 
     ''' <summary>

@@ -98,6 +98,13 @@ Public Class ImportTests
                          Answer("Delete")
                          frm.ImportFile(tab, 1)
                          Assert.Equal({"1", "2"}, _sql.Rows("SELECT SEQNUMBR FROM TWO_BankTrxImports_WORK ORDER BY SEQNUMBR"))
+
+                         ' A comma file read as tab-delimited fails after the lines are deleted: the bank list shows none.
+                         Answer("Delete")
+                         frm.ImportFile(NewFile(".csv", Header, "DEP,D1001,11/05/2026,1500.00,0,Customer deposit"), 1)
+                         Assert.Equal("Index was outside the bounds of the array.", frm.StatusBarBank.Text)
+                         Assert.Empty(_sql.Rows("SELECT SEQNUMBR FROM TWO_BankTrxImports_WORK"))
+                         Assert.Equal(0, frm.DragAndDropListViewBank.Items.Count)
                      End Sub)
     End Sub
 
@@ -107,7 +114,24 @@ Public Class ImportTests
               ('1001202610000', 'FIRSTBANK', 1, 0, 'DEP', 'D0901', '2026-10-02', 800, 0, 'October deposit', 0, 0),
               ('1001202610000', 'FIRSTBANK', 2, 0, 'CHK', '0977', '2026-10-20', 0, 95, 'October check', 0, 0),
               ('1101202610000', 'FIRSTBANK', 1, 0, 'CHK', '0990', '2026-11-03', 0, 120, 'November check', 0, 0)")
+        ' The current bank lines: line 3 is linked to two ledger deposits (link 1, cleared); ledger check 303 has a one-sided link 2.
+        _sql.RunSql("DELETE FROM CM20200; DELETE FROM TWO_BankTrxRec_WORK; DELETE FROM TWO_BankTrxMatching_TEMP;
+            INSERT INTO CM20200 (CMRECNUM, CHEKBKID, CMTrxNum, CMTrxType, TRXDATE, TRXAMNT, paidtorcvdfrom, DSCRIPTN) VALUES
+              (301, 'FIRSTBANK', 'D1101', 1, '2026-11-02', 300, 'Customer', 'Deposit'), (302, 'FIRSTBANK', 'D1102', 1, '2026-11-02', 200, 'Customer', 'Deposit'),
+              (303, 'FIRSTBANK', '0991', 3, '2026-11-04', 40, 'Supplier', 'Check');
+            INSERT INTO TWO_BankTrxRec_WORK (Import_ID, RECONUM, CMRECNUM, SEQNUMBR, CHEKBKID, TRXTYPE, DOCNUMBR, TRXDATE, DepAmt, TRXAMNT, DSCRIPTN, ClrdAmt, clearedate, RANKINGVALUE, LinkID, ACTINDX) VALUES
+              ('', 7, 301, 301, 'FIRSTBANK', 1, 'D1101', '2026-11-02', 300, 0, 'Deposit', 300, '1900-01-01', 1, 1, 0),
+              ('', 7, 302, 302, 'FIRSTBANK', 1, 'D1102', '2026-11-02', 200, 0, 'Deposit', 200, '1900-01-01', 1, 1, 0),
+              ('', 7, 303, 303, 'FIRSTBANK', 3, '0991', '2026-11-04', 0, 40, 'Check', 0, '1900-01-01', 0, 2, 0);
+            INSERT INTO TWO_BankTrxImports_WORK (Import_ID, CHEKBKID, SEQNUMBR, TRXTYPESTRING, DOCNUMBR, TRXDATE, DepAmt, TRXAMNT, DSCRIPTN, LinkID, ReconStat, RANKINGVALUE) VALUES
+              ('CUR', 'FIRSTBANK', 1, 'CHK', '0990', '2026-11-03', 0, 120, 'Check', 0, 0, 0), ('CUR', 'FIRSTBANK', 2, 'CHK', '0977', '2026-11-03', 0, 95, 'Check', 0, 0, 0),
+              ('CUR', 'FIRSTBANK', 3, 'DEP', 'D1101', '2026-11-02', 500, 0, 'Deposit', 1, 1, 1);
+            INSERT INTO TWO_BankTrxMatching_TEMP (LinkID, RECONUM, RCRDTYPE, GPSequenceNumber, BankSequenceNumber) VALUES
+              (1, 7, 0, 301, 3), (1, 7, 0, 302, 3), (2, 7, 1, 303, 0)")
+        Const ledgerLinks As String = "SELECT CMRECNUM, LinkID, ClrdAmt FROM TWO_BankTrxRec_WORK ORDER BY CMRECNUM"
         OnMainWindow(Sub(frm)
+                         ' Both links are intact when the lists are filled.
+                         Assert.Equal({"301|1|300", "302|1|200", "303|2|0"}, _sql.Rows(ledgerLinks))
                          ' The user works the History dialog that the button shows, then closes it.
                          Dim failure As Exception = Nothing
                          frm.BeginInvoke(New MethodInvoker(Sub()
@@ -126,6 +150,9 @@ Public Class ImportTests
                          ' Once History is closed both lists are filled again, and no other window stays open.
                          Assert.Equal({"D0901", "0977"}, Cells(frm.DragAndDropListViewBank, "TrxDocNumber"))
                          Assert.Equal({frm}, Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible))
+                         ' The Reload removed line 3, so link 1's ledger lines are reset; the one-sided link stays.
+                         Assert.Equal({"301|0|0", "302|0|0", "303|2|0"}, _sql.Rows(ledgerLinks))
+                         Assert.Equal({"2"}, _sql.Rows("SELECT LinkID FROM TWO_BankTrxMatching_TEMP"))
                      End Sub)
     End Sub
 
@@ -139,7 +166,8 @@ Public Class ImportTests
         Assert.Equal(2, importNodes(0).Nodes.Count)
         Assert.StartsWith("FIRSTBANK    DEP    D0901    October deposit", importNodes(0).Nodes(0).Text)
 
-        Answer("OK")
+        ' The current lines are removed.
+        Answer("Yes", "OK")
         ClickButton(history, "btnReloadImport")
         Assert.Equal({"1|D0901", "2|0977"}, _sql.Rows("SELECT SEQNUMBR, DOCNUMBR FROM TWO_BankTrxImports_WORK ORDER BY SEQNUMBR"))
 
@@ -169,11 +197,11 @@ Public Class ImportTests
         CType(form.Controls.Find(name, True)(0), Button).PerformClick()
     End Sub
 
-    ''' <summary>The button the user presses on the next question or message box the program shows.</summary>
-    Private _answer As String
+    ''' <summary>The buttons the user presses, in turn, on the next questions or message boxes the program shows.</summary>
+    Private ReadOnly _answers As New Queue(Of String)
 
-    Private Sub Answer(button As String)
-        _answer = button
+    Private Sub Answer(ParamArray buttons As String())
+        Array.ForEach(buttons, AddressOf _answers.Enqueue)
     End Sub
 
     ''' <summary>The main window with checkbook FIRSTBANK and its open reconciliation picked; the user answers the program's questions.</summary>
@@ -188,11 +216,11 @@ Public Class ImportTests
     End Sub
 
     Private Sub PlayAnswer()
-        If _answer Is Nothing Then Return
+        If _answers.Count = 0 Then Return
         For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible AndAlso x.Modal).ToList()
-            Dim b = AllControls(f).OfType(Of Button)().FirstOrDefault(Function(x) x.Text.Replace("&", "") = _answer)
+            Dim b = AllControls(f).OfType(Of Button)().FirstOrDefault(Function(x) x.Text.Replace("&", "") = _answers.Peek())
             If b IsNot Nothing Then
-                _answer = Nothing
+                _answers.Dequeue()
                 b.PerformClick()
                 Return
             End If
