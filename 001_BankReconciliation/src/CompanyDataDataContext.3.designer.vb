@@ -134,18 +134,13 @@ Partial Public Class CompanyDataDataContext
 
     End Function
     '==================================================================================================
-    ' True when the record's link is broken: the TWO_BankTrxMatching_TEMP rows of its reconciliation
-    ' that carry its LinkID, if any, name only bank lines no longer among its checkbook's bank lines;
-    ' a row with bank sequence number 0 (a one-sided link) keeps it. CheckLinkRecords resets such
-    ' records; the broken link's rows are marked for deletion, which the reset's SubmitChanges carries
-    ' out, so a later link of the same lines does not meet them.
+    ' True when the record's link is broken: no TWO_BankTrxMatching_TEMP row of its reconciliation
+    ' carries its LinkID (CheckLinkRecords resets such records).
     '==================================================================================================
     Public Function existsBankTrxRecords(ByVal nRecord As TWO_BankTrxRec_WORK) As Boolean
-        Dim rows = (From l In Me.TWO_BankTrxMatching_TEMPs
-                    Where l.RECONUM = nRecord.RECONUM And l.LinkID = nRecord.LinkID).ToList()
-        If rows.Any(Function(l) l.BankSequenceNumber = 0 OrElse existsBankTrxImportsWork(nRecord.CHEKBKID, CInt(l.BankSequenceNumber))) Then Return False
-        Me.TWO_BankTrxMatching_TEMPs.DeleteAllOnSubmit(rows)
-        Return True
+        Return (From l In Me.TWO_BankTrxMatching_TEMPs
+                Where l.RECONUM = nRecord.RECONUM And l.LinkID = nRecord.LinkID
+                Select l.LinkID).Take(1).Count() = 0
     End Function
     '==================================================================================================
     ' A concurrency check with the record number, CheckbookId and the TrxType.

@@ -21,8 +21,9 @@ Partial Friend Class MainWindow
     Inherits RibbonForm
 
     ''' <summary>
-    ''' For one checkbook and reconciliation number, drops temporary match rows whose bank line and
-    ''' ledger record carry different link IDs, then zeroes the link fields of the linked bank lines
+    ''' For one checkbook and reconciliation number, drops temporary match rows that name a bank line the
+    ''' checkbook no longer has (one-sided ledger rows, bank sequence number 0, stay) and rows whose bank
+    ''' line and ledger record carry different link IDs, then zeroes the link fields of the linked bank lines
     ''' and ledger records whose link no temporary match row of the reconciliation carries any more;
     ''' lines of intact links keep theirs. Returns True on success; any failure is rethrown.
     ''' </summary>
@@ -38,6 +39,13 @@ Partial Friend Class MainWindow
 
                         _db.CommandTimeout = conn.TimeOut
                         conn.dbConnect(_db)
+
+                        ' A Reload or an import that replaced the bank lines leaves rows naming lines that
+                        ' are gone; their sequence numbers are handed out again, so the rows go now.
+                        _db.TWO_BankTrxMatching_TEMPs.DeleteAllOnSubmit(
+                            _db.TWO_BankTrxMatching_TEMPs.Where(Function(l) l.RECONUM = nReconNum AndAlso l.BankSequenceNumber <> 0).ToList() _
+                               .Where(Function(l) Not _db.existsBankTrxImportsWork(nCheckbookID, CInt(l.BankSequenceNumber))))
+                        _db.SubmitChanges()
 
                         If _db.existsBankTrxImportsWork(nCheckbookID.Trim) AndAlso
                            _db.existsBankTrxRecords(nCheckbookID.Trim, nReconNum) Then

@@ -19,8 +19,9 @@ Partial Public Class frmBankRec
 
     ''' <summary>
     ''' Imports the file into the selected checkbook's bank lines as the dialog's filter (1 tab,
-    ''' 2 comma, 3 OFX) says, then shows them and the reconciliation panel whatever the outcome (a failed
-    ''' import may have deleted the lines first); a failure shows on the bank status bar.
+    ''' 2 comma, 3 OFX) says, then fills both lists (the GP list's refill resets links to deleted lines)
+    ''' and the reconciliation panel whatever the outcome (a failed import may have deleted the lines
+    ''' first); a failure shows on the bank status bar.
     ''' </summary>
     Friend Sub ImportFile(ByVal fileName As String, ByVal filterIndex As Integer)
         Attempt(Sub()
@@ -35,6 +36,7 @@ Partial Public Class frmBankRec
                     StatusBarBank.Text = String.Format("Imported {0}.", Path.GetFileName(fileName))
                 End Sub, StatusBarBank)
         If _listsLoaded Then Attempt(Sub()
+                                        FillGPList()
                                         FillBankList()
                                         PopulateReconciliation()
                                     End Sub, StatusBarBank)

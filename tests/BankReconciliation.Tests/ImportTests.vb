@@ -79,6 +79,8 @@ Public Class ImportTests
         Dim tab = NewFile(".txt", Header.Replace(","c, vbTab),
                           String.Join(vbTab, "CHK", "1003", "31/11/2026", "0", "n/a", "Bad date and amount"),
                           String.Join(vbTab, "WDL", "ATM7", "11/20/2026 10:15", "", "40.00", "Cash"))
+        _sql.RunSql("DELETE FROM CM20200; DELETE FROM TWO_BankTrxRec_WORK; DELETE FROM TWO_BankTrxMatching_TEMP;
+            INSERT INTO CM20200 (CMRECNUM, CHEKBKID, CMTrxNum, CMTrxType, TRXDATE, TRXAMNT, paidtorcvdfrom, DSCRIPTN) VALUES (301, 'FIRSTBANK', '0991', 3, '2026-11-20', 40, 'Supplier', 'Check')")
         OnMainWindow(Sub(frm)
                          frm.ImportFile(tab, 1)
                          Assert.Equal({"1|CHK|1900-01-01|0|0", "2|WDL|2026-11-20|0|40"},
@@ -99,12 +101,20 @@ Public Class ImportTests
                          frm.ImportFile(tab, 1)
                          Assert.Equal({"1", "2"}, _sql.Rows("SELECT SEQNUMBR FROM TWO_BankTrxImports_WORK ORDER BY SEQNUMBR"))
 
-                         ' A comma file read as tab-delimited fails after the lines are deleted: the bank list shows none.
+                         ' Ledger check 301 is linked and cleared to bank line 2 (link 1); Load shows it checked.
+                         _sql.RunSql("UPDATE TWO_BankTrxRec_WORK SET LinkID = 1, ClrdAmt = 40, RANKINGVALUE = 1; UPDATE TWO_BankTrxImports_WORK SET LinkID = 1, ReconStat = 1 WHERE SEQNUMBR = 2;
+                             INSERT INTO TWO_BankTrxMatching_TEMP (LinkID, RECONUM, RCRDTYPE, GPSequenceNumber, BankSequenceNumber) VALUES (1, 7, 0, 301, 2)")
+                         frm.btnLoadReconciliation.PerformClick()
+                         Assert.True(frm.DragNDropListViewGP.Items(0).Checked)
+                         ' A comma file read as tab-delimited fails after the lines are deleted: the bank list shows none,
+                         ' and the GP list shows the check's link reset at once.
                          Answer("Delete")
                          frm.ImportFile(NewFile(".csv", Header, "DEP,D1001,11/05/2026,1500.00,0,Customer deposit"), 1)
                          Assert.Equal("Index was outside the bounds of the array.", frm.StatusBarBank.Text)
                          Assert.Empty(_sql.Rows("SELECT SEQNUMBR FROM TWO_BankTrxImports_WORK"))
                          Assert.Equal(0, frm.DragAndDropListViewBank.Items.Count)
+                         Assert.False(frm.DragNDropListViewGP.Items(0).Checked)
+                         Assert.Equal({"301|0|0"}, _sql.Rows("SELECT CMRECNUM, LinkID, ClrdAmt FROM TWO_BankTrxRec_WORK"))
                      End Sub)
     End Sub
 
@@ -114,7 +124,8 @@ Public Class ImportTests
               ('1001202610000', 'FIRSTBANK', 1, 0, 'DEP', 'D0901', '2026-10-02', 800, 0, 'October deposit', 0, 0),
               ('1001202610000', 'FIRSTBANK', 2, 0, 'CHK', '0977', '2026-10-20', 0, 95, 'October check', 0, 0),
               ('1101202610000', 'FIRSTBANK', 1, 0, 'CHK', '0990', '2026-11-03', 0, 120, 'November check', 0, 0)")
-        ' The current bank lines: line 3 is linked to two ledger deposits (link 1, cleared); ledger check 303 has a one-sided link 2.
+        ' The current bank lines: line 3 is linked to two ledger deposits (link 1, cleared), line 4 has a bank-only link 3;
+        ' ledger check 303 has a one-sided link 2.
         _sql.RunSql("DELETE FROM CM20200; DELETE FROM TWO_BankTrxRec_WORK; DELETE FROM TWO_BankTrxMatching_TEMP;
             INSERT INTO CM20200 (CMRECNUM, CHEKBKID, CMTrxNum, CMTrxType, TRXDATE, TRXAMNT, paidtorcvdfrom, DSCRIPTN) VALUES
               (301, 'FIRSTBANK', 'D1101', 1, '2026-11-02', 300, 'Customer', 'Deposit'), (302, 'FIRSTBANK', 'D1102', 1, '2026-11-02', 200, 'Customer', 'Deposit'),
@@ -125,13 +136,14 @@ Public Class ImportTests
               ('', 7, 303, 303, 'FIRSTBANK', 3, '0991', '2026-11-04', 0, 40, 'Check', 0, '1900-01-01', 0, 2, 0);
             INSERT INTO TWO_BankTrxImports_WORK (Import_ID, CHEKBKID, SEQNUMBR, TRXTYPESTRING, DOCNUMBR, TRXDATE, DepAmt, TRXAMNT, DSCRIPTN, LinkID, ReconStat, RANKINGVALUE) VALUES
               ('CUR', 'FIRSTBANK', 1, 'CHK', '0990', '2026-11-03', 0, 120, 'Check', 0, 0, 0), ('CUR', 'FIRSTBANK', 2, 'CHK', '0977', '2026-11-03', 0, 95, 'Check', 0, 0, 0),
-              ('CUR', 'FIRSTBANK', 3, 'DEP', 'D1101', '2026-11-02', 500, 0, 'Deposit', 1, 1, 1);
+              ('CUR', 'FIRSTBANK', 3, 'DEP', 'D1101', '2026-11-02', 500, 0, 'Deposit', 1, 1, 1), ('CUR', 'FIRSTBANK', 4, 'DEC', 'FEE', '2026-11-30', 0, 9, 'Fee', 3, 0, 0);
             INSERT INTO TWO_BankTrxMatching_TEMP (LinkID, RECONUM, RCRDTYPE, GPSequenceNumber, BankSequenceNumber) VALUES
-              (1, 7, 0, 301, 3), (1, 7, 0, 302, 3), (2, 7, 1, 303, 0)")
+              (1, 7, 0, 301, 3), (1, 7, 0, 302, 3), (2, 7, 1, 303, 0), (3, 7, 2, 0, 4)")
         Const ledgerLinks As String = "SELECT CMRECNUM, LinkID, ClrdAmt FROM TWO_BankTrxRec_WORK ORDER BY CMRECNUM"
         OnMainWindow(Sub(frm)
-                         ' Both links are intact when the lists are filled.
+                         ' The links are intact when the lists are filled.
                          Assert.Equal({"301|1|300", "302|1|200", "303|2|0"}, _sql.Rows(ledgerLinks))
+                         Assert.Equal({"1", "1", "2", "3"}, _sql.Rows("SELECT LinkID FROM TWO_BankTrxMatching_TEMP ORDER BY LinkID"))
                          ' The user works the History dialog that the button shows, then closes it.
                          Dim failure As Exception = Nothing
                          frm.BeginInvoke(New MethodInvoker(Sub()
@@ -150,7 +162,7 @@ Public Class ImportTests
                          ' Once History is closed both lists are filled again, and no other window stays open.
                          Assert.Equal({"D0901", "0977"}, Cells(frm.DragAndDropListViewBank, "TrxDocNumber"))
                          Assert.Equal({frm}, Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible))
-                         ' The Reload removed line 3, so link 1's ledger lines are reset; the one-sided link stays.
+                         ' The Reload removed lines 3 and 4: their match rows go, link 1's ledger lines are reset; the one-sided link stays.
                          Assert.Equal({"301|0|0", "302|0|0", "303|2|0"}, _sql.Rows(ledgerLinks))
                          Assert.Equal({"2"}, _sql.Rows("SELECT LinkID FROM TWO_BankTrxMatching_TEMP"))
                      End Sub)
