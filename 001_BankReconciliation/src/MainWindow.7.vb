@@ -40,8 +40,8 @@ Partial Friend Class MainWindow
                         _db.CommandTimeout = conn.TimeOut
                         conn.dbConnect(_db)
 
-                        ' A Reload or an import that replaced the bank lines leaves rows naming lines that
-                        ' are gone; their sequence numbers are handed out again, so the rows go now.
+                        ' Rows naming a bank line the checkbook no longer has (a Reload or an import replaced
+                        ' the lines) are dropped; one-sided ledger rows (bank sequence number 0) stay.
                         _db.TWO_BankTrxMatching_TEMPs.DeleteAllOnSubmit(
                             _db.TWO_BankTrxMatching_TEMPs.Where(Function(l) l.RECONUM = nReconNum AndAlso l.BankSequenceNumber <> 0).ToList() _
                                .Where(Function(l) Not _db.existsBankTrxImportsWork(nCheckbookID, CInt(l.BankSequenceNumber))))
