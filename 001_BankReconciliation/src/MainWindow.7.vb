@@ -22,7 +22,8 @@ Partial Friend Class MainWindow
 
     ''' <summary>
     ''' For one checkbook and reconciliation number, drops temporary match rows that name a bank line the
-    ''' checkbook no longer has (one-sided ledger rows, bank sequence number 0, stay) and rows whose bank
+    ''' checkbook no longer has, bank-only rows whose bank line does not carry their link ID (one-sided
+    ''' ledger rows, bank sequence number 0, stay) and rows whose bank
     ''' line and ledger record carry different link IDs, then zeroes the link fields of the linked bank lines
     ''' and ledger records whose link no temporary match row of the reconciliation carries any more;
     ''' lines of intact links keep theirs. Returns True on success; any failure is rethrown.
@@ -40,11 +41,13 @@ Partial Friend Class MainWindow
                         _db.CommandTimeout = conn.TimeOut
                         conn.dbConnect(_db)
 
-                        ' Rows naming a bank line the checkbook no longer has (a Reload or an import replaced
-                        ' the lines) are dropped; one-sided ledger rows (bank sequence number 0) stay.
+                        ' Rows naming a bank line the checkbook no longer has, and bank-only rows (ledger sequence
+                        ' number 0) whose bank line does not carry their link ID (a Reload or an import replaced
+                        ' the lines), are dropped; one-sided ledger rows (bank sequence number 0) stay.
                         _db.TWO_BankTrxMatching_TEMPs.DeleteAllOnSubmit(
                             _db.TWO_BankTrxMatching_TEMPs.Where(Function(l) l.RECONUM = nReconNum AndAlso l.BankSequenceNumber <> 0).ToList() _
-                               .Where(Function(l) Not _db.existsBankTrxImportsWork(nCheckbookID, CInt(l.BankSequenceNumber))))
+                               .Where(Function(l) Not If(_db.getBankTrxImportsWork(nCheckbookID, CInt(l.BankSequenceNumber)), New TWO_BankTrxImports_WORK() {}) _
+                                                      .Any(Function(b) l.GPSequenceNumber <> 0 OrElse b.LinkID = l.LinkID)))
                         _db.SubmitChanges()
 
                         If _db.existsBankTrxImportsWork(nCheckbookID.Trim) AndAlso

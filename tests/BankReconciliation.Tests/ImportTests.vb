@@ -124,7 +124,7 @@ Public Class ImportTests
               ('1001202610000', 'FIRSTBANK', 1, 0, 'DEP', 'D0901', '2026-10-02', 800, 0, 'October deposit', 0, 0),
               ('1001202610000', 'FIRSTBANK', 2, 0, 'CHK', '0977', '2026-10-20', 0, 95, 'October check', 0, 0),
               ('1101202610000', 'FIRSTBANK', 1, 0, 'CHK', '0990', '2026-11-03', 0, 120, 'November check', 0, 0)")
-        ' The current bank lines: line 3 is linked to two ledger deposits (link 1, cleared), line 4 has a bank-only link 3;
+        ' The current bank lines: line 3 is linked to two ledger deposits (link 1, cleared), line 2 has a bank-only link 3;
         ' ledger check 303 has a one-sided link 2.
         _sql.RunSql("DELETE FROM CM20200; DELETE FROM TWO_BankTrxRec_WORK; DELETE FROM TWO_BankTrxMatching_TEMP;
             INSERT INTO CM20200 (CMRECNUM, CHEKBKID, CMTrxNum, CMTrxType, TRXDATE, TRXAMNT, paidtorcvdfrom, DSCRIPTN) VALUES
@@ -135,10 +135,10 @@ Public Class ImportTests
               ('', 7, 302, 302, 'FIRSTBANK', 1, 'D1102', '2026-11-02', 200, 0, 'Deposit', 200, '1900-01-01', 1, 1, 0),
               ('', 7, 303, 303, 'FIRSTBANK', 3, '0991', '2026-11-04', 0, 40, 'Check', 0, '1900-01-01', 0, 2, 0);
             INSERT INTO TWO_BankTrxImports_WORK (Import_ID, CHEKBKID, SEQNUMBR, TRXTYPESTRING, DOCNUMBR, TRXDATE, DepAmt, TRXAMNT, DSCRIPTN, LinkID, ReconStat, RANKINGVALUE) VALUES
-              ('CUR', 'FIRSTBANK', 1, 'CHK', '0990', '2026-11-03', 0, 120, 'Check', 0, 0, 0), ('CUR', 'FIRSTBANK', 2, 'CHK', '0977', '2026-11-03', 0, 95, 'Check', 0, 0, 0),
-              ('CUR', 'FIRSTBANK', 3, 'DEP', 'D1101', '2026-11-02', 500, 0, 'Deposit', 1, 1, 1), ('CUR', 'FIRSTBANK', 4, 'DEC', 'FEE', '2026-11-30', 0, 9, 'Fee', 3, 0, 0);
+              ('CUR', 'FIRSTBANK', 1, 'CHK', '0990', '2026-11-03', 0, 120, 'Check', 0, 0, 0), ('CUR', 'FIRSTBANK', 2, 'CHK', '0977', '2026-11-03', 0, 95, 'Check', 3, 0, 0),
+              ('CUR', 'FIRSTBANK', 3, 'DEP', 'D1101', '2026-11-02', 500, 0, 'Deposit', 1, 1, 1), ('CUR', 'FIRSTBANK', 4, 'DEC', 'FEE', '2026-11-30', 0, 9, 'Fee', 0, 0, 0);
             INSERT INTO TWO_BankTrxMatching_TEMP (LinkID, RECONUM, RCRDTYPE, GPSequenceNumber, BankSequenceNumber) VALUES
-              (1, 7, 0, 301, 3), (1, 7, 0, 302, 3), (2, 7, 1, 303, 0), (3, 7, 2, 0, 4)")
+              (1, 7, 0, 301, 3), (1, 7, 0, 302, 3), (2, 7, 1, 303, 0), (3, 7, 2, 0, 2)")
         Const ledgerLinks As String = "SELECT CMRECNUM, LinkID, ClrdAmt FROM TWO_BankTrxRec_WORK ORDER BY CMRECNUM"
         OnMainWindow(Sub(frm)
                          ' The links are intact when the lists are filled.
@@ -162,7 +162,7 @@ Public Class ImportTests
                          ' Once History is closed both lists are filled again, and no other window stays open.
                          Assert.Equal({"D0901", "0977"}, Cells(frm.DragAndDropListViewBank, "TrxDocNumber"))
                          Assert.Equal({frm}, Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible))
-                         ' The Reload removed lines 3 and 4: their match rows go, link 1's ledger lines are reset; the one-sided link stays.
+                         ' The Reload removed lines 3 and 4 and replaced line 2: their match rows go, link 1's ledger lines are reset; the one-sided link stays.
                          Assert.Equal({"301|0|0", "302|0|0", "303|2|0"}, _sql.Rows(ledgerLinks))
                          Assert.Equal({"2"}, _sql.Rows("SELECT LinkID FROM TWO_BankTrxMatching_TEMP"))
                      End Sub)
