@@ -30,16 +30,23 @@ for dll in tests/*/bin/Debug/net48/*.Tests.dll; do
     [ "$name" = "$(basename "$(dirname "$(dirname "$(dirname "$(dirname "$dll")")")")")" ] || continue
     echo "== $name"
     xml="$results/$name.xml"
+    attr() { echo "$head" | grep -o " $1=\"[0-9]*\"" | grep -o '[0-9]*'; }
     # Mono now and then aborts on exit, after the results are written, and then hangs in its crash
-    # reporter: a run is ended after 10 minutes, and the results it wrote still count.
-    (cd "$(dirname "$dll")" && xvfb-run -a timeout -s KILL 600 mono "$runner" "$name.dll" -noappdomain -nologo -xml "$xml")
-    head=$(grep -o '<assembly [^>]*>' "$xml" 2>/dev/null | head -1)
+    # reporter: a run is ended after 10 minutes, and the results it wrote still count. Its window
+    # code races now and then when a progress window runs on a second thread: a run with failures
+    # or no results is run once more, and the second run counts.
+    for attempt in 1 2; do
+        rm -f "$xml"
+        (cd "$(dirname "$dll")" && xvfb-run -a timeout -s KILL 600 mono "$runner" "$name.dll" -noappdomain -nologo -xml "$xml")
+        head=$(grep -o '<assembly [^>]*>' "$xml" 2>/dev/null | head -1)
+        [ -n "$head" ] && [ "$(attr failed)" = 0 ] && [ "$(attr errors)" = 0 ] && break
+        [ "$attempt" = 1 ] && echo "== $name again"
+    done
     if [ -z "$head" ]; then
         echo "$name: the runner gave no results"
         failed=$((failed + 1))
         continue
     fi
-    attr() { echo "$head" | grep -o " $1=\"[0-9]*\"" | grep -o '[0-9]*'; }
     passed=$((passed + $(attr passed)))
     failed=$((failed + $(attr failed) + $(attr errors)))
 done

@@ -9,6 +9,11 @@ Public Class ProgressDialog
 
     Private _message As String
     Private _quitting As Boolean
+    ' Progress and the caller's thread agree under _gate whether the form is shown; once it is,
+    ' MessageUpdate and Quit wait for its Load (_loaded) and reach it only through its own thread.
+    Private ReadOnly _gate As New Object
+    Private _started As Boolean
+    Private ReadOnly _loaded As New Threading.ManualResetEvent(False)
     Private _title As String
     Private _verioninfo As System.Version
     Public Property VersionInfo As System.Version
@@ -51,11 +56,23 @@ Public Class ProgressDialog
 
     Public Sub Progress()
         ' Blocks the calling thread until Quit closes the form, so other threads reach it through
-        ' MessageUpdate and Quit.
+        ' MessageUpdate and Quit. After a Quit the form is not shown.
+        SyncLock _gate
+            If _quitting Then Return
+            _started = True
+        End SyncLock
         Application.Run(Me)
     End Sub
 
     Public Sub MessageUpdate(ByVal value As String)
+        SyncLock _gate
+            ' Before Progress shows the form the text is set directly.
+            If Not _started Then
+                Message = value
+                Return
+            End If
+        End SyncLock
+        _loaded.WaitOne()
         If Me.InvokeRequired Then
             Dim d As New MessageDelegate(AddressOf MessageUpdate)
             ' Invoke waits until the UI thread has applied the text.
@@ -65,12 +82,15 @@ Public Class ProgressDialog
         End If
     End Sub
     Public Sub Quit()
-        ' A Quit that comes before Progress has shown the form closes it as soon as it loads.
-        _quitting = True
+        SyncLock _gate
+            _quitting = True
+            If Not _started Then Return
+        End SyncLock
+        _loaded.WaitOne()
         If Me.InvokeRequired Then
             Dim d As New QuitDelegate(AddressOf Quit)
             Me.Invoke(d)
-        ElseIf Me.IsHandleCreated Then
+        Else
             Me.Close()
         End If
     End Sub
@@ -83,7 +103,7 @@ Public Class ProgressDialog
         ' Replaces the designer's FixedDialog border when the form loads.
         Me.FormBorderStyle = FormBorderStyle.FixedToolWindow
         Copyright.Text = "Fabrikam Software Ltd. Copyright ©  2009"
-        If _quitting Then Me.BeginInvoke(New QuitDelegate(AddressOf Close))
+        _loaded.Set()
     End Sub
 
 End Class

@@ -36,6 +36,19 @@ Public Class ProgressDialogTests
         Assert.False(dlg.Visible)
     End Sub
 
+    ' A Quit that comes before Progress (the work ended before the worker thread ran) keeps the dialog
+    ' from showing at all: Progress returns without loading it.
+    <Fact>
+    Public Sub Quit_BeforeProgress_KeepsItFromShowing()
+        Using dlg As New ProgressDialog()
+            Dim loaded = False
+            AddHandler dlg.Load, Sub() loaded = True
+            dlg.Quit()
+            dlg.Progress()
+            Assert.False(loaded)
+        End Using
+    End Sub
+
     ' Before the dialog has a window there is nothing to invoke on: the text is set directly.
     <Fact>
     Public Sub MessageUpdate_BeforeShown_SetsTheMessageDirectly()
