@@ -146,6 +146,8 @@ Public Class frmBankRec
     ''' </summary>
     Private Sub UpdateCleared(sender As Object, e As ItemCheckedEventArgs)
         Dim checkbookID = CStr(ddlCheckbookID.SelectedItem)
+        ' The clicked line is its list's focused line, as MarkListviewStatus expects (a click on the box does not focus it).
+        e.Item.Focused = True
         DragNDropListViewGP.RemoveLVCheckHandler(Me) : DragNDropListViewGP.RemoveLVCheckedHandler(Me)
         DragAndDropListViewBank.RemoveLVCheckHandler(Me) : DragAndDropListViewBank.RemoveLVCheckedHandler(Me)
         Try

@@ -69,6 +69,14 @@ Public Class LinkTests
                          frm.DDLGPFilter.SelectedItem = "None"
                          Assert.Equal("1", Line(frm.DragNDropListViewGP, "DEP0001").SubItems("TrxLinkID").Text)
                          Assert.True(Line(frm.DragNDropListViewGP, "DEP0001").Checked)
+                         ' Straight after the refill (no line focused) the user clicks the line's box off, then on: its whole link follows.
+                         Line(frm.DragNDropListViewGP, "DEP0001").Checked = False
+                         Assert.False(Line(frm.DragAndDropListViewBank, "DEP0001").Checked)
+                         Assert.Equal({"0", "0"}, _sql.Rows("SELECT ISNULL(ClrdAmt, 0) FROM TWO_BankTrxRec_WORK WHERE CMRECNUM = 1").Concat(_sql.Rows("SELECT ReconStat FROM TWO_BankTrxImports_WORK WHERE SEQNUMBR = 1")))
+                         Line(frm.DragNDropListViewGP, "DEP0001").Checked = True
+                         Assert.True(Line(frm.DragNDropListViewGP, "DEP0001").Checked)
+                         Assert.True(Line(frm.DragAndDropListViewBank, "DEP0001").Checked)
+                         Assert.Equal({"1000", "1"}, _sql.Rows("SELECT ClrdAmt FROM TWO_BankTrxRec_WORK WHERE CMRECNUM = 1").Concat(_sql.Rows("SELECT ReconStat FROM TWO_BankTrxImports_WORK WHERE SEQNUMBR = 1")))
                          ' Selecting a linked line colours the others of its link.
                          SelectLines(frm, {"DEP0001"}, {})
                          Assert.Equal(frmBankRec.LinkColor, Line(frm.DragAndDropListViewBank, "DEP0001").BackColor)
@@ -169,7 +177,6 @@ Public Class LinkTests
                          Assert.False(gp.Checked)
 
                          ' The user clicks the line's box.
-                         gp.Focused = True
                          gp.Checked = True
 
                          Assert.False(gp.Checked)
