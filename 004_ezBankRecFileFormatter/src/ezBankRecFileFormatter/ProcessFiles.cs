@@ -235,7 +235,7 @@ namespace ezBankRecFileFormatter
                 else
                 {
                     decimal dectemp = Common.ToNumeric(record[imp.SimpleModel.SimpleType.SourceColumn - 1]);
-                    if ((dectemp < 0) && (imp.SimpleModel.SimpleType.Negatives == Messages.PaymentsTag))
+                    if ((dectemp < 0) == (imp.SimpleModel.SimpleType.Negatives == Messages.PaymentsTag))
                     {
 
                         tempMap.PaymentAmount = Math.Abs(dectemp).ToString();
