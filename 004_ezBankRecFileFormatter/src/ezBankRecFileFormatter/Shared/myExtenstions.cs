@@ -91,7 +91,7 @@ namespace ezBankRecFileFormatter.Shared
                 return parm;
             }
 
-            return parm.Substring(start, Math.Min(parm.Length, end));
+            return parm.Substring(start, Math.Min(parm.Length - start, end));
 
         }
 
@@ -125,7 +125,10 @@ namespace ezBankRecFileFormatter.Shared
             if (!incommingDateFormat.Contains("-") && !incommingDateFormat.Contains("/") && !incommingDateFormat.Contains("."))
             {
                 dt = new DateTime(1900, 1, 1);
-                DateTime.TryParseExact(incommingDate, incommingDateFormat, CultureInfo.InvariantCulture, DateTimeStyles.None, out dt);
+                if (!DateTime.TryParseExact(incommingDate, incommingDateFormat, CultureInfo.InvariantCulture, DateTimeStyles.None, out dt))
+                {
+                    dt = new DateTime(1900, 1, 1);
+                }
                 return dt;
             }
             return Common.ToDate(incommingDate, incommingDateFormat);
