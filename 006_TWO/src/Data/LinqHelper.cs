@@ -25,7 +25,7 @@ namespace TWO.Data {
                     try {
                         foreach (PropertyInfo propTarget in T.GetType().GetProperties()) {
                             if (propTarget.Name == propSource.Name) {
-                                if (propTarget.GetValue(T, null).ToString().Trim() != propSource.GetValue(S, null).ToString().Trim()) {
+                                if (Convert.ToString(propTarget.GetValue(T, null)).Trim() != Convert.ToString(propSource.GetValue(S, null)).Trim()) {
                                     return false;
                                 }
                             }
@@ -59,7 +59,8 @@ namespace TWO.Data {
                             CurTerr = propTarget.Name;
                             if (propTarget.Name == propSource.Name) {
                                 Type nullable = (Common.IsNullableType(propTarget.PropertyType)) ? Nullable.GetUnderlyingType(propTarget.PropertyType) : propTarget.PropertyType;
-                                propTarget.SetValue(T, Convert.ChangeType(propSource.GetValue(S, null), nullable));
+                                object sourceValue = propSource.GetValue(S, null);
+                                propTarget.SetValue(T, (sourceValue == null && nullable != propTarget.PropertyType) ? null : Convert.ChangeType(sourceValue, nullable));
                             }
                         }
                     }
