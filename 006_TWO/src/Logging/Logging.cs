@@ -46,7 +46,7 @@ namespace TWO.Logging
 
         public static void LogMessage(string debugFile, string message)
         {
-            if (!Directory.Exists(Path.GetDirectoryName(debugFile)))
+            if (!string.IsNullOrEmpty(Path.GetDirectoryName(debugFile)) && !Directory.Exists(Path.GetDirectoryName(debugFile)))
             {
                 Directory.CreateDirectory(Path.GetDirectoryName(debugFile));
             }
