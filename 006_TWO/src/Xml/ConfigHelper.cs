@@ -956,7 +956,7 @@ namespace TWO.Xml
             }
             else
             {
-                return Security.ReturnDecryptedPassword(xml.Descendants(parent).Descendants(attribute).SingleOrDefault().Value).ConvertToUnsecureString();
+                return Security.ReturnDecryptedPassword(xml.Elements(parent).Attributes(attribute).SingleOrDefault().Value).ConvertToUnsecureString();
             }
         }
 
