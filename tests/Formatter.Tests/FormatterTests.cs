@@ -74,7 +74,7 @@ namespace Formatter.Tests
         }
 
         [Fact]
-        public void SimpleModel_SignedAmountColumn_NegativesArePayments()
+        public void SimpleModel_SignedAmountColumn_NegativesAreWhatTheSettingSays()
         {
             var pi = Processor("Type,Date,Doc,Amount,Unused,Memo\nDEPOSIT,20240115,1,250.00,,in\nCHK,20240116,2,-40.25,,out\n",
                                "<TrxAmountColumn Enabled=\"1\"><DeterminationModel Model=\"Simple\"/>" +
@@ -83,6 +83,15 @@ namespace Formatter.Tests
             pi.FileProcessor();
 
             Assert.Equal(new[] { Header, "DEP\t1\t01/15/2024\t250.00\t0\tin", "CHK\t2\t01/16/2024\t0\t40.25\tout" }, Output());
+
+            // Negatives meaning deposits makes the positive amounts payments; a blank date reads as 1900-01-01.
+            pi = Processor("Type,Date,Doc,Amount,Unused,Memo\nDEPOSIT,20240115,1,-250.00,,in\nCHK,,2,40.25,,out\n",
+                           "<TrxAmountColumn Enabled=\"1\"><DeterminationModel Model=\"Simple\"/>" +
+                           "<SimpleModel><SourceColumnNumber>4</SourceColumnNumber><Negatives>Deposits</Negatives></SimpleModel></TrxAmountColumn>",
+                           "yyyyMMdd");
+            pi.FileProcessor();
+
+            Assert.Equal(new[] { Header, "DEP\t1\t01/15/2024\t250.00\t0\tin", "CHK\t2\t01/01/1900\t0\t40.25\tout" }, Output());
         }
 
         private const string Complex =
