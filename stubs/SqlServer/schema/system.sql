@@ -4,7 +4,7 @@
 -- default ('', 0, 1900-01-01) so that seed rows name only what they need; only the tables the code reads), and the ERP
 -- procedure smGetNextNoteIndex. Loaded by scripts/sqlserver.sh into the system database.
 
--- SY01500 (002 SY01500.vb; 001 CompanyDataDataContext.4.vb raw SQL)
+-- SY01500 (002 SY01500.vb; 001 CompanyDataDataContext.NextNumbers.vb raw SQL)
 CREATE TABLE dbo.SY01500 (
   LSTUSRED Char(15) NOT NULL DEFAULT '',
   CREATDDT DateTime NOT NULL DEFAULT '1900-01-01',
@@ -123,7 +123,7 @@ CREATE TABLE dbo.SY04907 (
 )
 GO
 
--- smGetNextNoteIndex (the ERP's procedure; 001 CompanyDataDataContext.4.vb getNextNoteIndex calls it in the
+-- smGetNextNoteIndex (the ERP's procedure; 001 CompanyDataDataContext.NextNumbers.vb getNextNoteIndex calls it in the
 -- system database with the company's CMPANYID and its session ID). It hands out the company's next note
 -- index from SY01500.NOTEINDX and leaves the stored value one higher, as the product's own
 -- two_sp_getNextNoteIDX does. An unknown company gives index 0 and error state 1.
