@@ -36,13 +36,13 @@ Partial Public Class CompanyDataDataContext
                 ' virtual-table name.
                 Dim results_mstr = From m In TWO_Import_MSTRs Where m.Import_ID = nImportID.Trim And m.RCRDTYPE = nRecordType And m.Field_Number <> 0 Select New With {.FieldName = m.FieldName, .Field_Number = m.Field_Number}
                 Dim fieldName As String = String.Empty
-                For Each foo In results_mstr
+                For Each mstrField In results_mstr
                     ' Each field number must match at most one virtual-table field under the
                     ' header's alias. SingleOrDefault throws if two match.
-                    fieldName = (From v In TWO_Virtual_Tables_Fields Where v.SEQNUMBR = CInt(foo.Field_Number) And v.ALIASNAME = hdr.DTAPTHNM Select v.FIELDNAM).SingleOrDefault
+                    fieldName = (From v In TWO_Virtual_Tables_Fields Where v.SEQNUMBR = CInt(mstrField.Field_Number) And v.ALIASNAME = hdr.DTAPTHNM Select v.FIELDNAM).SingleOrDefault
                     ' Keys are trimmed, so two names that differ only by trailing spaces make Add
                     ' throw.
-                    retValue.Add(foo.FieldName.Trim, fieldName.Trim)
+                    retValue.Add(mstrField.FieldName.Trim, fieldName.Trim)
                 Next
                 Return retValue
             Else

@@ -154,31 +154,31 @@ Friend Class GPListView
         ' colSizes is read 1-based (colSizes(1) is the first column), so it needs an entry at
         ' index Columns.Count.
         Dim colSizes = columnSettings.GPColumnSizes
-        Dim CurrentHeaderLenghth As Integer = 0, CurrentItemLength As Integer = 0
+        Dim dataWidth As Integer = 0, headerWidth As Integer = 0
 
         For i = 0 To sender.Columns.Count - 1
             Dim idx = i + 1
-            CurrentHeaderLenghth = 0
-            CurrentItemLength = 0
+            dataWidth = 0
+            headerWidth = 0
 
             ' Setting Width to -1 sizes the column to its longest item. Reading it back gives
-            ' that width in pixels, despite the variable name.
+            ' that width in pixels.
             sender.Columns(idx - 1).Width = -1
 
-            CurrentHeaderLenghth = sender.Columns(idx - 1).Width
+            dataWidth = sender.Columns(idx - 1).Width
 
             ' Setting Width to -2 sizes the column to fit its header. The value read back is
             ' kept for comparison.
             sender.Columns(idx - 1).Width = -2
 
-            CurrentItemLength = sender.Columns(idx - 1).Width
+            headerWidth = sender.Columns(idx - 1).Width
             ' A setting of -1 means auto-size to the wider of the two measurements, 0 hides
             ' the column, and any other value is a fixed pixel width.
             If colSizes(idx) = -1 Then
-                If CurrentHeaderLenghth > CurrentItemLength Then
-                    sender.Columns(idx - 1).Width = CurrentHeaderLenghth
+                If dataWidth > headerWidth Then
+                    sender.Columns(idx - 1).Width = dataWidth
                 Else
-                    sender.Columns(idx - 1).Width = CurrentItemLength
+                    sender.Columns(idx - 1).Width = headerWidth
                 End If
             ElseIf colSizes(idx) = 0 Then
                 sender.Columns(idx - 1).Width = 0

@@ -25,7 +25,7 @@ Partial Class MainWindow
         Try
 
             Dim matchingTempList As ILookup(Of Decimal, Decimal)
-            Dim LinkIDList As Integer
+            Dim gpLinkID As Integer
             Dim clonedKeys As Dictionary(Of Integer, Integer)
 
             Dim useColor As Color = nColor
@@ -74,8 +74,8 @@ Partial Class MainWindow
                             matchingTempList = dbConn.getGPLinkRecordsByRecon(currentRecon, recNum).Select(Function(ls) ls).ToLookup(Function(k) k.GPSequenceNumber, Function(k) k.BankSequenceNumber)
                             ' All link rows for this record must share one LinkID; two distinct
                             ' values make SingleOrDefault throw, and no rows give 0.
-                            LinkIDList = dbConn.getGPLinkRecordsByRecon(currentRecon, recNum).Select(Function(ls) ls.LinkID).Distinct.SingleOrDefault
-                            Dim RecordTypeList As Short = dbConn.getGPLinkRecordsByRecon(currentRecon, recNum).Select(Function(ls) ls.RCRDTYPE).Distinct.SingleOrDefault
+                            gpLinkID = dbConn.getGPLinkRecordsByRecon(currentRecon, recNum).Select(Function(ls) ls.LinkID).Distinct.SingleOrDefault
+                            Dim gpRecordType As Short = dbConn.getGPLinkRecordsByRecon(currentRecon, recNum).Select(Function(ls) ls.RCRDTYPE).Distinct.SingleOrDefault
 
                             ' Starts empty so that if building the keys raises myException, the
                             ' coloring calls below still run with no keys and the message goes to
@@ -84,7 +84,7 @@ Partial Class MainWindow
 
                             'To tell whether it is a manual match or a gp matching
                             'record, we have to check if the RecordType is 0 or not. 
-                            If RecordTypeList = 0 Then
+                            If gpRecordType = 0 Then
                                 'Get the KeyPair values of the Header Items so they can
                                 'be linked later. 
                                 Try
@@ -95,7 +95,7 @@ Partial Class MainWindow
                                     Throw ex
                                 End Try
 
-                                ColorListSubItems(clonedKeys, nBankListView, nColoredListBank, LinkIDList, useColor)
+                                ColorListSubItems(clonedKeys, nBankListView, nColoredListBank, gpLinkID, useColor)
                                 ColorFocusedSelections(nBankListView, clonedKeys, useColor)
                             End If
 
@@ -103,7 +103,7 @@ Partial Class MainWindow
                             ' LinkID in this reconciliation, so sibling GP rows light up, not only
                             ' the picked one. Distinct drops repeated numbers before each key is
                             ' mapped to itself.
-                            matchingTempList = dbConn.getLinkRecords(LinkIDList).Where(Function(w) w.RECONUM = currentRecon).Select(Function(ls) New With {Key ls.GPSequenceNumber, Key .repeat = ls.GPSequenceNumber}).Distinct.ToLookup(Function(k) k.GPSequenceNumber, Function(k) k.GPSequenceNumber)
+                            matchingTempList = dbConn.getLinkRecords(gpLinkID).Where(Function(w) w.RECONUM = currentRecon).Select(Function(ls) New With {Key ls.GPSequenceNumber, Key .repeat = ls.GPSequenceNumber}).Distinct.ToLookup(Function(k) k.GPSequenceNumber, Function(k) k.GPSequenceNumber)
 
                             Try
                                 clonedKeys = CreateListOfLinkedItems(matchingTempList, nGPListView)
@@ -113,7 +113,7 @@ Partial Class MainWindow
                                 Throw ex
                             End Try
 
-                            ColorListSubItems(clonedKeys, nGPListView, nColoredListGP, LinkIDList, useColor)
+                            ColorListSubItems(clonedKeys, nGPListView, nColoredListGP, gpLinkID, useColor)
                             ColorFocusedSelections(nGPListView, clonedKeys, useColor)
 
                             'need to update the reconciled lvItem as 
@@ -125,7 +125,7 @@ Partial Class MainWindow
                                 ' shared LinkID, shown with group separators, e.g. 12345 becomes
                                 ' "12,345".
                                 If ToInt(gpLvItem.SubItems(ColumnHeaderNames.TrxLinkID.ToString).Text) = 0 Then
-                                    gpLvItem.SubItems(ColumnHeaderNames.TrxLinkID.ToString).Text = LinkIDList.ToString("#,##0")
+                                    gpLvItem.SubItems(ColumnHeaderNames.TrxLinkID.ToString).Text = gpLinkID.ToString("#,##0")
                                 End If
                             Next
                         End If

@@ -125,20 +125,18 @@ Partial Class MainWindow
 
             ' The date check needs a selection in both lists, so a one-sided link never warns.
             If LvBk.Count > 0 AndAlso LvGp.Count > 0 Then
-                ' LatestGPMember holds the latest date among the selected bank-list items, and
-                ' LatestBankMember below holds the latest date among the selected GP-list items.
-                LatestGPMember = (From BK As ListViewItem In (From o As ListViewItem In LvBk
+                LatestBankMember = (From BK As ListViewItem In (From o As ListViewItem In LvBk
                                                               Select o)
                                   Select CDate(BK.SubItems(ColumnHeaderNames.TrxDate.ToString).Text)).Max
 
-                LatestBankMember = (From GP As ListViewItem In (From O As ListViewItem In LvGp
+                LatestGPMember = (From GP As ListViewItem In (From O As ListViewItem In LvGp
                                                                 Select O)
                                     Select CDate(GP.SubItems(ColumnHeaderNames.TrxDate.ToString).Text)).Max
 
                 ' A warning is shown when the latest GP-list date is NumberOfDays or more after
                 ' the latest bank-list date. For example, with 5 days and a bank date of 1 March,
                 ' a GP date of 6 March warns and 5 March does not.
-                If LatestBankMember >= DateAdd(DateInterval.Day, NumberOfDays, LatestGPMember) Then
+                If LatestGPMember >= DateAdd(DateInterval.Day, NumberOfDays, LatestBankMember) Then
                     ' All three branches differ only in wording. Answering No throws, so the link
                     ' is abandoned before anything is written.
                     If LvGp.Count > 1 And LvBk.Count > 1 Then

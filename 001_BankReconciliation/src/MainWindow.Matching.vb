@@ -49,14 +49,14 @@ Partial Friend Class MainWindow
             ' Net is deposits minus payments on each side. For example, ledger 500 deposit and 200
             ' payment give 300, and a bank 300 deposit gives 300, so they match even though the
             ' per-column sums differ.
-            Dim checkem_dep As Decimal = Decimal.Subtract(gpList.Sum(Function(f) f.DepAmount), gpList.Sum(Function(f) f.PmtAmount))
-            Dim checkem_pmt As Decimal = Decimal.Subtract(bkList.Sum(Function(f) f.DepAmount), bkList.Sum(Function(f) f.PmtAmount))
+            Dim gpNet As Decimal = Decimal.Subtract(gpList.Sum(Function(f) f.DepAmount), gpList.Sum(Function(f) f.PmtAmount))
+            Dim bankNet As Decimal = Decimal.Subtract(bkList.Sum(Function(f) f.DepAmount), bkList.Sum(Function(f) f.PmtAmount))
 
 
             ' A nonzero decimal converts to True, so any net difference is a mismatch. This
             ' overrides the per-column comparisons above. With no rows on either side, both nets
             ' are zero and the check passes.
-            If Convert.ToBoolean(checkem_dep - checkem_pmt) Then
+            If Convert.ToBoolean(gpNet - bankNet) Then
                 results1 = False : results2 = False
             Else
                 results1 = True : results2 = True

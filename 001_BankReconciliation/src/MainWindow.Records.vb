@@ -195,7 +195,7 @@ Partial Friend Class MainWindow
                         CM20500WindowBuffer.CUTOFFBAL = 0
                         CM20500WindowBuffer.OUTDEPTOT = 0
                         CM20500WindowBuffer.OUTPAYTOT = 0
-                        Dim nXferSinceLast As Integer
+                        Dim nextReconNumber As Integer
 
 
                         Select Case myAccess.ReadRecord()
@@ -222,10 +222,10 @@ Partial Friend Class MainWindow
                                 ' correctly.
                                 '
 
-                                myAccess.getNextReconID(nXferSinceLast)
+                                myAccess.getNextReconID(nextReconNumber)
                                 cloneBuffers(CM20500WindowBuffer, myAccess.CM20500FieldBuffer)
 
-                                myAccess.CM20500FieldBuffer.RECONUM = nXferSinceLast
+                                myAccess.CM20500FieldBuffer.RECONUM = nextReconNumber
 
                                 ' Create a new note
                                 ' note number.
