@@ -79,8 +79,8 @@ Partial Public Class CompanyDataDataContext
 	Public Function existsMarkedCM20200Records(ByVal nCheckbookID As String, ByVal nReconNum As Decimal) As Boolean
 		Try 
 			Dim k = From c In CM20200s _
-					Where c.CHEKBKID = CStr(nCheckbookID).Trim() And _
-						c.RECONUM = CDec(nReconNum) And _
+					Where c.CHEKBKID = nCheckbookID.Trim() And _
+						c.RECONUM = nReconNum And _
 						c.ClrdAmt <> CDec(0) _
 					Take 1
 			If k.Count > 0 Then Return True
@@ -94,9 +94,9 @@ Partial Public Class CompanyDataDataContext
 	Public Function existsWindowSetting(ByVal nFormName As String, ByVal nWindowName As String, ByVal nFieldName As String, Optional ByVal nUserID As String = "") As Object
 		Try 
 			Dim k = From w In TWO_Window_Settings_MSTRs _
-					Where w.FORMNAME = CStr(nFormName).Trim() And _
-						w.WINNAME = CStr(nWindowName).Trim() And _
-						w.FIELDNAM = CStr(nFieldName).Trim() _
+					Where w.FORMNAME = nFormName.Trim() And _
+						w.WINNAME = nWindowName.Trim() And _
+						w.FIELDNAM = nFieldName.Trim() _
 					Select w _
 					Take 1
 			If k.Count > 0 Then Return True
@@ -109,13 +109,13 @@ Partial Public Class CompanyDataDataContext
 	Public Function getWindowSetting(ByVal nFormName As String, ByVal nWindowName As String, ByVal nFieldName As String, Optional ByVal nUserID As String = "") As System.Collections.Generic.IEnumerable(Of TWO_Window_Settings_MSTR)
 		Try 
 			' existsWindowSetting returns a boxed Boolean, so CBool unwraps it.
-			If Not CBool(existsWindowSetting(CStr(nFormName).Trim(), CStr(nWindowName).Trim(), CStr(nFieldName).Trim(), "")) Then _
+			If Not CBool(existsWindowSetting(nFormName.Trim(), nWindowName.Trim(), nFieldName.Trim(), "")) Then _
 				Throw New System.ApplicationException("Option setting not found.")
 			
 			Dim k = From w In TWO_Window_Settings_MSTRs _
-					Where w.FORMNAME = CStr(nFormName).Trim() And _
-						w.WINNAME = CStr(nWindowName).Trim() And _
-						w.FIELDNAM = CStr(nFieldName).Trim() _
+					Where w.FORMNAME = nFormName.Trim() And _
+						w.WINNAME = nWindowName.Trim() And _
+						w.FIELDNAM = nFieldName.Trim() _
 					Select w
 			
 			Return k
@@ -125,10 +125,10 @@ Partial Public Class CompanyDataDataContext
 	End Function
 	
 	Public Function getCompanyID(ByVal nDB As DynamicsDataContext, ByVal nDatabaseName As String) As Short
-		Dim k = From csr In nDB.SY01500s Where csr.INTERID = CStr(nDatabaseName)
+		Dim k = From csr In nDB.SY01500s Where csr.INTERID = nDatabaseName
 		
 		If k.Count > 0 Then
-			k = From csr In nDB.SY01500s Where csr.INTERID = CStr(nDatabaseName)
+			k = From csr In nDB.SY01500s Where csr.INTERID = nDatabaseName
 			' SingleOrDefault raises an error if more than one company row has this INTERID, so
 			' each database name must map to one company.
 			Return k.SingleOrDefault.CMPANYID

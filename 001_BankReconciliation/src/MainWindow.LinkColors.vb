@@ -114,7 +114,7 @@ Partial Friend Class MainWindow
 
         For Each itms As KeyValuePair(Of Integer, Integer) In nItemList
 
-            Dim itm As ListViewItem = CType((nListview.Items(itms.Key)), ListViewItem)
+            Dim itm As ListViewItem = nListview.Items(itms.Key)
             Dim _subitm As ListViewItem.ListViewSubItemCollection = itm.SubItems()
             ' For example, 12345 is shown as "12,345".
             _subitm.Item(ColumnHeaderNames.TrxLinkID.ToString).Text = String.Format("{0:#,##0}", nLinkID)

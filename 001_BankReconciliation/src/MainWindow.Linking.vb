@@ -322,7 +322,7 @@ Partial Class MainWindow
                         .RECONUM = _reconum
                         ' The GP side is keyed by its CM record number, not by its sequence
                         ' number.
-                        .GPSequenceNumber = CDec(_gpCMRecNumber)
+                        .GPSequenceNumber = _gpCMRecNumber
                         .BankSequenceNumber = CDec(_bkSeqNumber)
 
                         ' The insert is only queued here. It is saved by the SubmitChanges call at
@@ -335,8 +335,8 @@ Partial Class MainWindow
                             Throw New DataException("The Bank record could not be located for sequence #: " & _bkSeqNumber)
                         End If
 
-                        If db.existsBankTrxRecords(nCheckbookID, CDec(_gpCMRecNumber), True) Then
-                            db.getBankTrxRecords(nCheckbookID, CDec(_gpCMRecNumber), True).Select(Function(gpr) gpr).SingleOrDefault.LinkID = _linkid
+                        If db.existsBankTrxRecords(nCheckbookID, _gpCMRecNumber, True) Then
+                            db.getBankTrxRecords(nCheckbookID, _gpCMRecNumber, True).Select(Function(gpr) gpr).SingleOrDefault.LinkID = _linkid
                         Else
                             Throw New DataException("The GP record could not be located for sequence #: " & _gpCMRecNumber)
                         End If

@@ -330,14 +330,14 @@ Partial Friend Class MainWindow
                     ' current sort.
                     ClearGPSorts(nListView, columnSortState, sortmanager, statusbar)
                     If Not GPListview.addAdjustment(nListView, nCheckbookID _
-                            , CType(nAdjustmentForm.txtCmrecnum, GPStyleNumericField).Value) Then
+                            , nAdjustmentForm.txtCmrecnum.Value) Then
                         Throw New Exception("There was an error when attempting to draw the adjustment listview item.  Redrawing the entire list view.")
                     End If
                 End Using
             Else
                 Using GPListview As New GPListView With {.ConnCls = CType(ConnCls.Clone, Connection)}
                     If Not GPListview.updateAdjustment(nListView, nCheckbookID _
-                           , CType(nAdjustmentForm.txtCmrecnum, GPStyleNumericField).Value) Then
+                           , nAdjustmentForm.txtCmrecnum.Value) Then
                         Throw New Exception("There was an error when attempting to draw the adjustment listview item.  Redrawing the entire list view.")
                     End If
                 End Using
@@ -359,14 +359,14 @@ Partial Friend Class MainWindow
                 Using GPListview As New GPListView With {.ConnCls = CType(ConnCls.Clone, Connection)}
                     ClearGPSorts(nListView, columnSortState, sortmanager, statusbar)
                     If Not GPListview.addAdjustment(nListView, nCheckbookID _
-                            , CType(nAdjustmentForm.txtCmrecnum, GPStyleNumericField).Value) Then
+                            , nAdjustmentForm.txtCmrecnum.Value) Then
                         Throw New Exception("There was an error when attempting to draw the adjustment listview item.  Redrawing the entire list view.")
                     End If
                 End Using
             Else
                 Using GPListview As New GPListView With {.ConnCls = CType(ConnCls.Clone, Connection)}
                     If Not GPListview.updateAdjustment(nListView, nCheckbookID _
-                           , CType(nAdjustmentForm.txtCmrecnum, GPStyleNumericField).Value) Then
+                           , nAdjustmentForm.txtCmrecnum.Value) Then
                         Throw New Exception("There was an error when attempting to draw the adjustment listview item.  Redrawing the entire list view.")
                     End If
                 End Using

@@ -84,7 +84,7 @@ Partial Friend Class MainWindow
 
                     Using db As New CompanyDataDataContext(EvtaNex.Authentication.Security.ConvertToUnsecureString(CurrentConnection.SecuredConnectionString))
 
-                        CurrentConnection.dbConnect(CType(db, Data.Linq.DataContext))
+                        CurrentConnection.dbConnect(db)
 
                         Dim GPReconNUM As Decimal = 0
 
@@ -109,7 +109,7 @@ Partial Friend Class MainWindow
                                                   Select New With {.ItemIndex = LIVI.Index,
                                                                    .LinkID = CInt(LIVI.SubItems(ColumnHeaderNames.TrxLinkID.ToString).Text),
                                                                    .SequenceNumber = CDec(LIVI.SubItems(ColumnHeaderNames.TrxCMRecNum.ToString).Text),
-                                                                   .TrxType = CStr(LIVI.SubItems(ColumnHeaderNames.TrxType.ToString).Text)}).ToList
+                                                                   .TrxType = LIVI.SubItems(ColumnHeaderNames.TrxType.ToString).Text}).ToList
 
                                 ' These names are matched against the type text shown in each GP
                                 ' row.

@@ -136,7 +136,7 @@ Friend Class VaultTreeView
 					Using DbContext As New CompanyDataDataContext(
 											Security.ConvertToUnsecureString _
 											(cl.SecuredConnectionString))
-						cl.dbConnect(CType(DbContext, DataContext))
+						cl.dbConnect(DbContext)
 
 						Dim trxes As IQueryable(Of TWO_BankTrxImports_HIST) =
 									From h As TWO_BankTrxImports_HIST In DbContext.TWO_BankTrxImports_HISTs
@@ -184,7 +184,7 @@ Friend Class VaultTreeView
 	Public Sub New(connClass As Connection)
 		Me.ConnCls = connClass
 		Me.DB = New CompanyDataDataContext(Authentication.Security.ConvertToUnsecureString(Me.ConnCls.SecuredConnectionString))
-		Me.ConnCls.dbConnect(CType(Me.DB, DataContext))
+		Me.ConnCls.dbConnect(Me.DB)
 	End Sub
 
 End Class

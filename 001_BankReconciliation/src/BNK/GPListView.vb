@@ -64,7 +64,6 @@ Namespace BNK
                     lvi.Checked = False
 
                     lvi.ImageIndex = 1
-                    lvi.ImageIndex = CInt(CStr(1))
 
                 End If
             End If
