@@ -280,10 +280,10 @@ Friend Class BankListView
                             ' Marked rows always show 5. The check in validateBKBankTrxRecords
                             ' turns ranking 5 back to 1 on unmarked records, which keeps 5 for
                             ' marked rows.
-                            If bTrx.ReconStat = 1 Then
+                            If bTrx.ReconStat = RowState.Cleared Then
                                 listItems.Checked = True
-                                listItems.Text = "5"
-                                listItems.ImageIndex = 5
+                                listItems.Text = CStr(EvtaNex.eImageIndex.Reconed)
+                                listItems.ImageIndex = EvtaNex.eImageIndex.Reconed
                             Else
                                 ' On unmarked rows the ranking is both the flag text and the image
                                 ' index, so a ranking must be a valid image index.

@@ -279,8 +279,7 @@ Friend Class CM20500Handler
 
     Private Function copyFromTableBufferToTableRecord() As Results
         Try
-            ' 0 is Actions.None.
-            If Action = 0 Then Throw New ApplicationException("The Action state is set to none")
+            If Action = Actions.None Then Throw New ApplicationException("The Action state is set to none")
             If Action = Actions.ReadRecord Then Throw New ApplicationException("That doesn't make sense, why would you be copying to the table record from the buffer if your action is set to read.")
             Select Case Action
                 Case Actions.UpdateRecord
@@ -313,7 +312,7 @@ Friend Class CM20500Handler
     ''' </summary>
     Private Function copyFromTableBufferToTableRecord(ByVal directTableRecord As CM20500) As Results
         Try
-            If Action = 0 Then Throw New ApplicationException("The Action state is set to none")
+            If Action = Actions.None Then Throw New ApplicationException("The Action state is set to none")
             If Action = Actions.ReadRecord Then Throw New ApplicationException("That doesn't make sense, why would you be copying to the table record from the buffer if your action is set to read.")
             Record = directTableRecord
 

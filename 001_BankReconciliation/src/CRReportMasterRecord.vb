@@ -150,7 +150,7 @@ Public Class CRReportMasterRecord
     ''' Loads the default report of the given type for a card and product. The card ID is trimmed
     ''' for the query but stored in ControlID as passed.
     ''' </summary>
-    Public Sub getCRReportMasterInfo(ByVal nReportType As ReportTypes, ByVal nCardID As String, Optional ByVal nProductID As Integer = 7096)
+    Public Sub getCRReportMasterInfo(ByVal nReportType As ReportTypes, ByVal nCardID As String, Optional ByVal nProductID As Integer = ProductID.BankReconcile)
         Try
             With CompanyDataContext
                 Using nConn As Connection = Me.ConnCls.Clone ' it worksbecause the User and SecuredConnectionString are the same for both entities
@@ -187,7 +187,7 @@ Public Class CRReportMasterRecord
     ''' Loads a report by name instead of by type, without the default-report filter. This overload
     ''' switches to the company database before querying, and ReportType keeps its current value.
     ''' </summary>
-    Public Sub getCRReportMasterInfo(ByVal nReportName As String, ByVal nCardID As String, Optional ByVal nProductID As Integer = 7096)
+    Public Sub getCRReportMasterInfo(ByVal nReportName As String, ByVal nCardID As String, Optional ByVal nProductID As Integer = ProductID.BankReconcile)
         Try
             With CompanyDataContext
                 Using nConn As Connection = Me.ConnCls.Clone

@@ -111,8 +111,8 @@ Partial Public Class CompanyDataDataContext
                             ' If a lookup fails, TryGetValue leaves Nothing or 0. A 0 bank field
                             ' number then makes createToleranceMasterField throw, which rolls back
                             ' the whole scope.
-                            getMappingFields(nImportID, 22200).TryGetValue(nEntry.Trim, nGPFieldName)
-                            getImportIDVirtualFieldsDic(nImportID, 22200).TryGetValue(nGPFieldName, nBankFieldNumber_Virtual)
+                            getMappingFields(nImportID, ddlImportTypes.BNKREC_IMPORTS_WORK).TryGetValue(nEntry.Trim, nGPFieldName)
+                            getImportIDVirtualFieldsDic(nImportID, ddlImportTypes.BNKREC_IMPORTS_WORK).TryGetValue(nGPFieldName, nBankFieldNumber_Virtual)
                         End If
 
                         If Me.createToleranceMasterField(nImportID, nTrxType, nToleranceType, nSequence, nEntry.Trim, nBankFieldNumber_Virtual) <> 0 Then

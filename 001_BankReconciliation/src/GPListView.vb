@@ -341,8 +341,8 @@ Friend Class GPListView
                             ' nonzero RANKINGVALUE becomes both the image index and the text.
                             If dr.ClrdAmt <> 0 Then
                                 itm.Checked = True
-                                itm.ImageIndex = 5
-                                itm.Text = CStr(5)
+                                itm.ImageIndex = EvtaNex.eImageIndex.Reconed
+                                itm.Text = CStr(EvtaNex.eImageIndex.Reconed)
                             ElseIf dr.RANKINGVALUE <> 0 Then
                                 itm.ImageIndex = CInt(dr.RANKINGVALUE)
                                 itm.Text = CInt(dr.RANKINGVALUE).ToString
@@ -679,8 +679,8 @@ Friend Class GPListView
                             Dim itm As New ListViewItem(CStr(1), 1)
                             itm.UseItemStyleForSubItems = False
                             itm.Checked = True
-                            itm.ImageIndex = 5
-                            itm.Text = CStr(5)
+                            itm.ImageIndex = EvtaNex.eImageIndex.Reconed
+                            itm.Text = CStr(EvtaNex.eImageIndex.Reconed)
 
                             itm.SubItems.Add(New ListViewItem.ListViewSubItem With {.Name = ColumnHeaderNames.TrxType.ToString, .Text = [Enum].GetName(GetType(TrxTypesGPLV), adj.TRXTYPE)})
                             itm.SubItems.Add(New ListViewItem.ListViewSubItem With {.Name = ColumnHeaderNames.TrxDate.ToString, .Text = adj.TRXDATE.ToString(_customFmts(CInt(CustomFormats.Date)))})
@@ -820,8 +820,8 @@ Friend Class GPListView
                             Dim itmAdj As New ListViewItem(CStr(1), 1)
                             itmAdj.UseItemStyleForSubItems = False
                             itmAdj.Checked = True
-                            itmAdj.ImageIndex = 5
-                            itmAdj.Text = CStr(5)
+                            itmAdj.ImageIndex = EvtaNex.eImageIndex.Reconed
+                            itmAdj.Text = CStr(EvtaNex.eImageIndex.Reconed)
 
                             itmAdj.SubItems.Add(New ListViewItem.ListViewSubItem With {.Name = ColumnHeaderNames.TrxType.ToString, .Text = [Enum].GetName(GetType(TrxTypesGPLV), adj.TRXTYPE)})
                             itmAdj.SubItems.Add(New ListViewItem.ListViewSubItem With {.Name = ColumnHeaderNames.TrxDate.ToString, .Text = adj.TRXDATE.ToString(_customFmts(CInt(CustomFormats.Date)))})

@@ -130,7 +130,7 @@ Friend Class ImportWindow
                                 ' unreconciled, with LinkID, RANKINGVALUE and ReconStat all 0.
                                 .LinkID = 0
                                 .RANKINGVALUE = 0
-                                .ReconStat = 0
+                                .ReconStat = CByte(RowState.Unknown)
                                 .SEQNUMBR = nSeqnumbr
                                 .TRXAMNT = h.TRXAMNT
                                 .TRXDATE = h.TRXDATE
@@ -450,7 +450,7 @@ Friend Class ImportWindow
                                         w.SEQNUMBR = nSeqnumbr
                                         w.LinkID = 0
                                         w.RANKINGVALUE = 0
-                                        w.ReconStat = 0
+                                        w.ReconStat = CByte(RowState.Unknown)
 
                                         myDB.TWO_BankTrxImports_WORKs.InsertOnSubmit(w)
                                         myDB.SubmitChanges()

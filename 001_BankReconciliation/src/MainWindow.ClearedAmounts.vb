@@ -307,10 +307,10 @@ Partial Friend Class MainWindow
 					bkrec = db.getBankTrxImportsWork(checkbookid, sequencenumber).SingleOrDefault
 					If isChecked Then
 						' ReconStat is 1 when the record is marked and 0 when it is unmarked.
-						bkrec.ReconStat = 1
+						bkrec.ReconStat = CByte(RowState.Cleared)
 						bkrec.RANKINGVALUE = CInt(EvtaNex.eImageIndex.Reconed)
 					Else
-						bkrec.ReconStat = 0
+						bkrec.ReconStat = CByte(RowState.Unknown)
 						bkrec.RANKINGVALUE = 0
 					End If
 					db.SubmitChanges()

@@ -118,7 +118,7 @@ Partial Friend Class MainWindow
                                 For Each i In _db.getBankTrxImportsWork(nCheckbookID.Trim, bk.SEQNUMBR)
                                     i.LinkID = 0
                                     i.RANKINGVALUE = 0
-                                    i.ReconStat = 0
+                                    i.ReconStat = CByte(RowState.Unknown)
                                     ' Every row is saved as soon as it changes, not once at the
                                     ' end.
                                     _db.SubmitChanges()

@@ -157,7 +157,7 @@ Partial Class MainWindow
                                 Throw ex
                             End Try
 
-                            If recordType = 0 Then
+                            If recordType = ListViewSelection.Both Then
                                 ColorListSubItems(bankClonedKeys, nGPListView, nColoredListGP, linkID, useColor)
                                 ColorFocusedSelections(nGPListView, bankClonedKeys, useColor)
                             End If

@@ -134,7 +134,7 @@ Partial Friend Class MainWindow
                                     ' unmatched.
                                     If Not AdjustmentTypes.Contains(nGPListView.Items(value.ItemIndex).SubItems(ColumnHeaderNames.TrxType.ToString).Text) Then
                                         nGPListView.Items(value.ItemIndex).Checked = False
-                                        nGPListView.Items(value.ItemIndex).ImageIndex = 1
+                                        nGPListView.Items(value.ItemIndex).ImageIndex = EvtaNex.eImageIndex.UnReconed
                                     End If
 
                                     If db.existsBankTrxRecords(nCheckbookID, value.SequenceNumber, _
@@ -183,7 +183,7 @@ Partial Friend Class MainWindow
                                     nBankListView.Items(value.ItemIndex).SubItems(ColumnHeaderNames.TrxLinkID.ToString).Text = "0"
 
                                     nBankListView.Items(value.ItemIndex).Checked = False
-                                    nBankListView.Items(value.ItemIndex).ImageIndex = 1
+                                    nBankListView.Items(value.ItemIndex).ImageIndex = EvtaNex.eImageIndex.UnReconed
 
                                     If db.existsBankTrxImportsWork(nCheckbookID, value.SequenceNumber) Then
 
@@ -192,7 +192,7 @@ Partial Friend Class MainWindow
                                         ' If LinkID is a non-nullable field, Nothing stores 0
                                         ' here, matching the GP side.
                                         BankLinkRec.LinkID = Nothing
-                                        BankLinkRec.ReconStat = 0
+                                        BankLinkRec.ReconStat = CByte(RowState.Unknown)
                                         BankLinkRec.RANKINGVALUE = 0
                                         db.SubmitChanges()
 

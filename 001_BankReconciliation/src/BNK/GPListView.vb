@@ -47,9 +47,9 @@ Namespace BNK
 
                     lvi.Checked = True
 
-                    lvi.ImageIndex = 5
+                    lvi.ImageIndex = EvtaNex.eImageIndex.Reconed
                     ' The item text is set to the same value as the image index.
-                    lvi.Text = CStr(5)
+                    lvi.Text = CStr(EvtaNex.eImageIndex.Reconed)
 
                 End If
             End If
@@ -63,7 +63,7 @@ Namespace BNK
 
                     lvi.Checked = False
 
-                    lvi.ImageIndex = 1
+                    lvi.ImageIndex = EvtaNex.eImageIndex.UnReconed
 
                 End If
             End If
@@ -451,10 +451,10 @@ Namespace BNK
                         ' The reconciliation status follows the check state: 1 when checked, 0
                         ' when unchecked.
                         If co.Marked Then
-                            bkt.ReconStat = 1
+                            bkt.ReconStat = CByte(RowState.Cleared)
                             bkt.RANKINGVALUE = 5
                         Else
-                            bkt.ReconStat = 0
+                            bkt.ReconStat = CByte(RowState.Unknown)
                             bkt.RANKINGVALUE = Nothing
                         End If
 

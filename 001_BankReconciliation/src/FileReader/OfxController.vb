@@ -93,7 +93,7 @@ Namespace Global.TWO.EzBankRec.FileReader.BAL
                     db.TWO_BankTrxImports_WORKs.InsertOnSubmit(New TWO_BankTrxImports_WORK With {
                         .Import_ID = importID, .CHEKBKID = checkbookID, .SEQNUMBR = seqnumbr, .TRXTYPESTRING = t.Type,
                         .DOCNUMBR = docnumbr, .TRXDATE = t.DatePosted, .DepAmt = depAmt, .TRXAMNT = trxAmnt, .DSCRIPTN = dscriptn,
-                        .LinkID = 0, .ReconStat = 0, .RANKINGVALUE = 0})
+                        .LinkID = 0, .ReconStat = CByte(RowState.Unknown), .RANKINGVALUE = 0})
                     db.TWO_BankTrxImports_HISTs.InsertOnSubmit(New TWO_BankTrxImports_HIST With {
                         .Import_ID = importID, .CHEKBKID = checkbookID, .SEQNUMBR = seqnumbr, .RECONUM = reconum, .TRXTYPESTRING = t.Type,
                         .DOCNUMBR = docnumbr, .TRXDATE = t.DatePosted, .DepAmt = depAmt, .TRXAMNT = trxAmnt, .DSCRIPTN = dscriptn,
