@@ -235,9 +235,9 @@ Imports Microsoft.Win32
 
         Dim i As Integer = 0
         For i = 0 To myReportDocument.Subreports.Count - 1
-            Dim mySections As CrystalDecisions.CrystalReports.Engine.Database = myReportDocument.Subreports.Item(i).Database
-            Dim myTSections As CrystalDecisions.CrystalReports.Engine.Tables = mySections.Tables
-            For Each myItem In myTSections
+            Dim subDatabase As CrystalDecisions.CrystalReports.Engine.Database = myReportDocument.Subreports.Item(i).Database
+            Dim subTables As CrystalDecisions.CrystalReports.Engine.Tables = subDatabase.Tables
+            For Each myItem In subTables
                 Dim myTableLogonInfo As CrystalDecisions.Shared.TableLogOnInfo = myItem.LogOnInfo
                 ' Each subreport table gets its own clone, so its logon object is not shared with
                 ' the main report's tables.
@@ -371,9 +371,9 @@ Imports Microsoft.Win32
                 Next
 
                 Dim repds As Subreports = .Subreports
-                For Each spath As ReportDocument In repds
+                For Each subreport As ReportDocument In repds
 
-                    For Each sFrmuFld As FormulaFieldDefinition In spath.DataDefinition.FormulaFields
+                    For Each sFrmuFld As FormulaFieldDefinition In subreport.DataDefinition.FormulaFields
                         Dim tmpInt As Integer = Nothing
                         If compVals.TryGetValue(sFrmuFld.Name.Trim, tmpInt) Then
                             Dim valProp As Reflection.PropertyInfo = Me.CompanyData.GetType().GetProperty(sFrmuFld.Name.Replace("Company", "").Trim)

@@ -60,12 +60,12 @@ Imports CrystalDecisions.Shared
     End Property
     Public Property BlindCarbonCopy As String
         Get
-            Dim sCtrlCode As String = String.Empty
-            For Each sectionCode As Object In _blindcarboncopy
-                sCtrlCode &= sectionCode.ToString.Trim + ";"
+            Dim addresses As String = String.Empty
+            For Each address As Object In _blindcarboncopy
+                addresses &= address.ToString.Trim + ";"
             Next
-            If Not String.IsNullOrEmpty(sCtrlCode) Then
-                Return sCtrlCode.Trim.Substring(0, Len(sCtrlCode.Trim) - 1)
+            If Not String.IsNullOrEmpty(addresses) Then
+                Return addresses.Trim.Substring(0, Len(addresses.Trim) - 1)
             Else
                 Return String.Empty
             End If
@@ -120,12 +120,12 @@ Imports CrystalDecisions.Shared
     End Property
     Public Property CarbonCopy As String
         Get
-            Dim sCtrlCode As String = String.Empty
-            For Each sectionCode As Object In _carboncopylist
-                sCtrlCode &= sectionCode.ToString.Trim + ";"
+            Dim addresses As String = String.Empty
+            For Each address As Object In _carboncopylist
+                addresses &= address.ToString.Trim + ";"
             Next
-            If Not String.IsNullOrEmpty(sCtrlCode) Then
-                Return sCtrlCode.Trim.Substring(0, Len(sCtrlCode.Trim) - 1)
+            If Not String.IsNullOrEmpty(addresses) Then
+                Return addresses.Trim.Substring(0, Len(addresses.Trim) - 1)
             Else
                 Return String.Empty
             End If
@@ -178,14 +178,14 @@ Imports CrystalDecisions.Shared
     End Property
     Public Property Recipients As String
         Get
-            Dim sCtrlCode As String = String.Empty
-            For Each sectionCode As Object In _recipientList
-                sCtrlCode &= sectionCode.ToString.Trim + ";"
+            Dim addresses As String = String.Empty
+            For Each address As Object In _recipientList
+                addresses &= address.ToString.Trim + ";"
             Next
             ' Every entry adds a trailing ";", so the last character is cut off. A single blank
             ' entry gives ";" and therefore an empty result.
-            If Not String.IsNullOrEmpty(sCtrlCode) Then
-                Return sCtrlCode.Trim.Substring(0, Len(sCtrlCode.Trim) - 1)
+            If Not String.IsNullOrEmpty(addresses) Then
+                Return addresses.Trim.Substring(0, Len(addresses.Trim) - 1)
             Else
                 Return String.Empty
             End If

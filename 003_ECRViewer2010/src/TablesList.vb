@@ -64,9 +64,9 @@ Partial Public Class CRViewer
                         Next
 
                         For i As Integer = 0 To ._reportDocument.Subreports.Count - 1
-                            Dim mySections As CrystalDecisions.CrystalReports.Engine.Database = ._reportDocument.Subreports.Item(i).Database
-                            Dim myTsections As CrystalDecisions.CrystalReports.Engine.Tables = mySections.Tables
-                            For Each myItem As Object In myTsections
+                            Dim subDatabase As CrystalDecisions.CrystalReports.Engine.Database = ._reportDocument.Subreports.Item(i).Database
+                            Dim subTables As CrystalDecisions.CrystalReports.Engine.Tables = subDatabase.Tables
+                            For Each myItem As Object In subTables
                                 ' Late-bound read of the name, because the items are enumerated as
                                 ' Object.
                                 Dim mytblname = myItem.name
