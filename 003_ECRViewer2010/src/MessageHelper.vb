@@ -252,7 +252,7 @@ Imports System.Runtime.InteropServices
         End If
         Dim dID As New Dictionary(Of String, String) 'list of all variable names and values
         Dim retStr As String 'string containing {%%} given back to the class
-        retStr = CType(nString, String)
+        retStr = nString
         Dim x, y As Integer
         Dim nCount As Integer = 1
         Dim rCount As Integer = 1
@@ -314,14 +314,14 @@ Imports System.Runtime.InteropServices
                                 ' with HistOpenColumn. Otherwise the history table is read, also
                                 ' with HistOpenColumn.
                                 If nOpenDoc And String.IsNullOrEmpty(.OpenTable) Then
-                                    varTable = CType(.WorkTable, String).Trim
-                                    varColumn = CType(.WorkColumn, String).Trim
+                                    varTable = .WorkTable.Trim
+                                    varColumn = .WorkColumn.Trim
                                 ElseIf nOpenDoc And Not String.IsNullOrEmpty(.OpenTable) Then
-                                    varTable = CType(.OpenTable, String).Trim
-                                    varColumn = CType(.HistOpenColumn, String).Trim
+                                    varTable = .OpenTable.Trim
+                                    varColumn = .HistOpenColumn.Trim
                                 Else
-                                    varTable = CType(.HistoryTable, String).Trim
-                                    varColumn = CType(.HistOpenColumn, String).Trim
+                                    varTable = .HistoryTable.Trim
+                                    varColumn = .HistOpenColumn.Trim
                                 End If
                                 Dim dr As SqlClient.SqlDataReader = Nothing
                                 ' The Condition text is appended as stored, followed by the
@@ -418,7 +418,7 @@ Imports System.Runtime.InteropServices
         'This list should contain variables that are Work or Open Columns for which History Columns exist.
         'If history and open data exist, get open or work data.
         Dim retStr As String 'string containing [%%] given back to the class
-        retStr = CType(nString, String)
+        retStr = nString
         Dim x, y As Integer
         Dim nCount As Integer = 1
         Dim rCount As Integer = 1
@@ -471,14 +471,14 @@ Imports System.Runtime.InteropServices
                             For Each item In sysdc.getFieldNameVars(nSeriesID, nDocumentID, nDictID, workList(0))
                                 With item
                                     If nOpenDoc And String.IsNullOrEmpty(.OpenTable) Then
-                                        varTable = CType(.WorkTable, String).Trim
-                                        varColumn = CType(.WorkColumn, String).Trim
+                                        varTable = .WorkTable.Trim
+                                        varColumn = .WorkColumn.Trim
                                     ElseIf nOpenDoc And Not String.IsNullOrEmpty(.OpenTable) Then
-                                        varTable = CType(.OpenTable, String).Trim
-                                        varColumn = CType(.HistOpenColumn, String).Trim
+                                        varTable = .OpenTable.Trim
+                                        varColumn = .HistOpenColumn.Trim
                                     Else
-                                        varTable = CType(.HistoryTable, String).Trim
-                                        varColumn = CType(.HistOpenColumn, String).Trim
+                                        varTable = .HistoryTable.Trim
+                                        varColumn = .HistOpenColumn.Trim
                                     End If
                                     nString2 = "select " & varColumn & " from " & ConnCls.Database & ".dbo." & varTable & " " & .Condition.Trim & " @ControlID"
                                     comm.CommandText = nString2

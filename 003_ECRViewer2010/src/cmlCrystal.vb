@@ -429,15 +429,15 @@ Public Sub Init()
 			Throw New ArgumentException("Output Type cannot be null or empty")
 		End If
 		If Not IsNumeric(OutputType) Then
-			Throw New ArgumentException("Output Type must be a number between " & CStr(1) & " and " & CStr(10))
+			Throw New ArgumentException("Output Type must be a number between " & CStr(TypeOutput.Crystal) & " and " & CStr(TypeOutput.Comma))
 		End If
 		If CInt(OutputType) < 1 And CInt(OutputType) > 10 Then
-			Throw New ArgumentException("Output Type must be a number between " & CStr(1) & " and " & CStr(10))
+			Throw New ArgumentException("Output Type must be a number between " & CStr(TypeOutput.Crystal) & " and " & CStr(TypeOutput.Comma))
 		End If
-		If DestinationType < 1 Or DestinationType > 2 Then
-			Throw New ArgumentException("Destination type must be a number between " & CStr(1) & " and " & CStr(2))
+		If DestinationType < TypeDestination.eMail Or DestinationType > TypeDestination.File Then
+			Throw New ArgumentException("Destination type must be a number between " & CStr(TypeDestination.eMail) & " and " & CStr(TypeDestination.File))
 		End If
-		If DestinationType = 2 AndAlso String.IsNullOrEmpty(Filename) Then
+		If DestinationType = TypeDestination.File AndAlso String.IsNullOrEmpty(Filename) Then
 			Throw New ArgumentException("Filename cannot be null or empty if destination type is file.")
 		End If
 		EmailMessage = EmailMessage
@@ -816,7 +816,7 @@ Public Sub Init()
 
 		'An email destination without recipients is not exported
 		If String.IsNullOrEmpty(mySendMailOptions.Recipients) Then
-			If DestinationType = 1 Then
+			If DestinationType = TypeDestination.eMail Then
 				Exit Sub
 			End If
 		End If
@@ -874,7 +874,7 @@ Public Sub Init()
 
 		'An email destination without recipients is not exported
 		If String.IsNullOrEmpty(mySendMailOptions.Recipients) Then
-			If DestinationType = 1 Then
+			If DestinationType = TypeDestination.eMail Then
 				Exit Sub
 			End If
 		End If
@@ -922,7 +922,7 @@ Public Sub Init()
 		'sets the RTF format options.
 		Dim myEditableRTFExportFormatOptions As EditableRTFExportFormatOptions = CrystalDecisions.Shared.ExportOptions.CreateEditableRTFExportFormatOptions
 		Dim myDiskOptions As New DiskFileDestinationOptions
-		Dim myFFExcel As EditableRTFExportFormatOptions = CrystalDecisions.Shared.ExportOptions.CreateEditableRTFExportFormatOptions
+		Dim myFFRtf As EditableRTFExportFormatOptions = CrystalDecisions.Shared.ExportOptions.CreateEditableRTFExportFormatOptions
 		updateSendmailOptions(mySendMailOptions)
 		myDiskOptions.DiskFileName = Filename
 		'Do we need to set the selection formula?
@@ -932,7 +932,7 @@ Public Sub Init()
 
 		'An email destination without recipients is not exported
 		If String.IsNullOrEmpty(mySendMailOptions.Recipients) Then
-			If DestinationType = 1 Then
+			If DestinationType = TypeDestination.eMail Then
 				Exit Sub
 			End If
 		End If
@@ -954,7 +954,7 @@ Public Sub Init()
 				mySendMailOptions.DiskOptions = myDiskOptions
 				_exportOptions = myReportDoc.ExportOptions
 				_exportOptions.ExportDestinationOptions = myDiskOptions
-				_exportOptions.ExportFormatOptions = myFFExcel
+				_exportOptions.ExportFormatOptions = myFFRtf
 				_exportOptions.ExportFormatType = CrystalDecisions.Shared.ExportFormatType.EditableRTF
 				_exportOptions.ExportDestinationType = CrystalDecisions.Shared.ExportDestinationType.DiskFile
 				myReportDoc.Export(_exportOptions)
@@ -1039,7 +1039,7 @@ Public Sub Init()
 		'sets the XML format options.
 		Dim myXMLExportFormatOptions As XmlExportFormatOptions = CrystalDecisions.Shared.ExportOptions.CreateXmlExportFormatOptions
 		Dim myDiskOptions As New DiskFileDestinationOptions
-		Dim myFFExcel As XmlExportFormatOptions = CrystalDecisions.Shared.ExportOptions.CreateXmlExportFormatOptions
+		Dim myFFXml As XmlExportFormatOptions = CrystalDecisions.Shared.ExportOptions.CreateXmlExportFormatOptions
 		updateSendmailOptions(mySendMailOptions)
 		myDiskOptions.DiskFileName = Filename
 
@@ -1051,7 +1051,7 @@ Public Sub Init()
 
 		'An email destination without recipients is not exported
 		If String.IsNullOrEmpty(mySendMailOptions.Recipients) Then
-			If DestinationType = 1 Then
+			If DestinationType = TypeDestination.eMail Then
 				Exit Sub
 			End If
 		End If
@@ -1074,7 +1074,7 @@ Public Sub Init()
 				mySendMailOptions.DiskOptions = myDiskOptions
 				_exportOptions = myReportDoc.ExportOptions
 				_exportOptions.ExportDestinationOptions = myDiskOptions
-				_exportOptions.ExportFormatOptions = myFFExcel
+				_exportOptions.ExportFormatOptions = myFFXml
 				_exportOptions.ExportFormatType = CrystalDecisions.Shared.ExportFormatType.Xml
 				_exportOptions.ExportDestinationType = CrystalDecisions.Shared.ExportDestinationType.DiskFile
 				myReportDoc.Export(_exportOptions)
@@ -1106,7 +1106,7 @@ Public Sub Init()
 
 		'An email destination without recipients is not exported
 		If String.IsNullOrEmpty(mySendMailOptions.Recipients) Then
-			If DestinationType = 1 Then
+			If DestinationType = TypeDestination.eMail Then
 				Exit Sub
 			End If
 		End If
@@ -1160,7 +1160,7 @@ Public Sub Init()
 
 		'An email destination without recipients is not exported
 		If String.IsNullOrEmpty(mySendMailOptions.Recipients) Then
-			If DestinationType = 1 Then
+			If DestinationType = TypeDestination.eMail Then
 				Exit Sub
 			End If
 		End If
@@ -1227,7 +1227,7 @@ Public Sub Init()
 
 		'An email destination without recipients is not exported
 		If String.IsNullOrEmpty(mySendMailOptions.Recipients) Then
-			If DestinationType = 1 Then
+			If DestinationType = TypeDestination.eMail Then
 				Exit Sub
 			End If
 		End If
@@ -1285,7 +1285,7 @@ Public Sub Init()
 
 		'An email destination without recipients is not exported
 		If String.IsNullOrEmpty(mySendMailOptions.Recipients) Then
-			If DestinationType = 1 Then
+			If DestinationType = TypeDestination.eMail Then
 				Exit Sub
 			End If
 		End If
@@ -1373,8 +1373,8 @@ Public Sub Init()
 			' This replaces the value openFile took from DeleteDestinationFileOnExit. The viewer
 			' is told to delete the file whenever ExportToFile is off.
 			myViewer.DeleteDestinationFile = Not nSendmailOptions.SaveToFile
-			If DestinationType = 1 Then
-				If EmailClient = 0 Then
+			If DestinationType = TypeDestination.eMail Then
+				If EmailClient = TypeEmailClient.SMTP Then
 					If nSendmailOptions.AutoSend Then
 						' nSilentMode is False here, so a confirmation box follows the send.
 						SendMailOutSMTP(nSendmailOptions, nSmtp, False)
@@ -1386,7 +1386,7 @@ Public Sub Init()
 				Else
 					SendMailOutOutlook(nSendmailOptions)
 				End If
-			ElseIf DestinationType = 2 Then
+			ElseIf DestinationType = TypeDestination.File Then
 				If ExportToFile Then
 				Else
 					Me.ShowViewer(nSendmailOptions, nSmtp)
