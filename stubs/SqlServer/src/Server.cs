@@ -170,7 +170,6 @@ namespace SqlServerStandIn
 
         bool Login(TdsWriter w, Session s, byte[] d)
         {
-            var r = new TdsReader(d);
             string Field(int at, bool password = false)
             {
                 int off = BitConverter.ToUInt16(d, at), len = BitConverter.ToUInt16(d, at + 2);

@@ -196,7 +196,7 @@ namespace SqlServerStandIn
             }
             if (Kind == TypeKind.UniqueIdentifier) return v.ToString();
             if (IsString) return v is DateTime d2 ? d2.ToString("MMM d yyyy h:mmtt", CultureInfo.InvariantCulture) : v is bool bo ? (bo ? "1" : "0") : Convert.ToString(v, CultureInfo.InvariantCulture);
-            if (IsBinary) return v is byte[] ? v : v;
+            if (IsBinary) return v;
             switch (v)
             {
                 case bool b: return b ? 1L : 0L;

@@ -299,7 +299,7 @@ namespace SqlServerStandIn
         {
             switch (tds)
             {
-                case 0x30: return (byte)Byte();
+                case 0x30: return Byte();
                 case 0x34: return (short)UShort();
                 case 0x38: return Int();
                 case 0x7F: return Long();

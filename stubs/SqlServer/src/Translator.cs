@@ -385,11 +385,10 @@ namespace SqlServerStandIn
         public string Insert(InsertStmt s)
         {
             var ti = Table(s.Target);
-            var tab = ti;
             List<ColumnInfo> cols;
             if (s.Cols != null)
             {
-                cols = s.Cols.Select(c => tab.Col(c) ?? throw new SqlError(207, $"Invalid column name '{c}'.")).ToList();
+                cols = s.Cols.Select(c => ti.Col(c) ?? throw new SqlError(207, $"Invalid column name '{c}'.")).ToList();
                 var idc = cols.FirstOrDefault(c => c.Identity);
                 if (idc != null) throw new SqlError(544, $"Cannot insert explicit value for identity column in table '{ti.Name}' when IDENTITY_INSERT is set to OFF.");
             }
@@ -482,7 +481,7 @@ namespace SqlServerStandIn
                 }
                 parts.Add(sb.ToString());
             }
-            if (pk.Count > 0) parts.Add((ident != null && !pk.Contains(ident.Name, StringComparer.OrdinalIgnoreCase) ? "UNIQUE (" : ident != null ? "UNIQUE (" : "PRIMARY KEY (") + string.Join(", ", pk.Select(Q)) + ")");
+            if (pk.Count > 0) parts.Add((ident != null ? "UNIQUE (" : "PRIMARY KEY (") + string.Join(", ", pk.Select(Q)) + ")");
             return "CREATE TABLE " + Q(d.Name) + "." + Q(ct.Name.Name) + " (" + string.Join(", ", parts) + ")";
         }
     }
