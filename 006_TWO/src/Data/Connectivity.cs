@@ -35,7 +35,6 @@ namespace TWO.Data {
             ConnClass connClass = new ConnClass();
             
             try {
-                var tempObj = dbObj;
                 SqlConnectionStringBuilder MyConnectionStringBuilder = new SqlConnectionStringBuilder();
                 MyConnectionStringBuilder.ConnectionString = GetConnectStrFromDsn(dsn, usrID, password);
 
@@ -58,13 +57,13 @@ namespace TWO.Data {
 
                 if (dbObj != null) {
                     try {
-                        tempObj.Connection.ConnectionString = Security.ConvertToUnsecureString(connClass.SecuredConnectionString);
-                        tempObj.Connection.Open();
-                        tempObj.Connection.ChangeDatabase(database.Trim());
+                        dbObj.Connection.ConnectionString = Security.ConvertToUnsecureString(connClass.SecuredConnectionString);
+                        dbObj.Connection.Open();
+                        dbObj.Connection.ChangeDatabase(database.Trim());
                         connClass.Database = database.Trim();
                         connClass.ErrMessage = "Success";
                         connClass.ErrNumber = 0;
-                        tempObj.Connection.Close();
+                        dbObj.Connection.Close();
 
                         connClass.ConnStr = CreateUnsecureConnectionString(connClass.SecuredConnectionString);
                         return connClass;

@@ -34,32 +34,31 @@ namespace TWO.Shared
                 }
             }
 
-            var xxx = ezBankRecFileFormatter.BankRecTypes.DEP;
-            if (!codeLookup.TryGetValue(parm, out xxx))
+            var result = ezBankRecFileFormatter.BankRecTypes.DEP;
+            if (!codeLookup.TryGetValue(parm, out result))
             {
                 return parm;
             }
 
-            return xxx.ToString();
+            return result.ToString();
         }
 
         public static List<string> ToList(this IEnumerable<XElement> eles, string parm)
         {
-            var qqq = new List<string>();
+            var values = new List<string>();
             foreach (var element in eles.Elements(parm))
             {
-                qqq.Add(element.Value.Trim());
+                values.Add(element.Value.Trim());
             }
 
-            return qqq;
+            return values;
         }
 
         public static string TryParse(this List<string> list, string parm)
         {
             if (list.Contains(parm))
             {
-                var qqq = list.Where(p => p == parm).SingleOrDefault();
-                return qqq;
+                return list.Where(p => p == parm).SingleOrDefault();
             }
             return null;
         }
