@@ -6,9 +6,9 @@ Imports TWO.Authentication
 
 ''' <summary>
 ''' Does what the ERP does as ECRViewer2010's COM caller, with the settings in ECRViewerHost.exe.config:
-''' finds the document's report (E5), loads, logs on, saves, prints and previews it (E1), lists its
-''' parameters and tables (E2), exports it to every format (E3), and mails it with the message of
-''' its e-mail template by SMTP and by Outlook, then opens the e-mail viewer window (E4).
+''' finds the document's report, loads, logs on, saves, prints and previews it, lists its
+''' parameters and tables, exports it to every format, and mails it with the message of
+''' its e-mail template by SMTP and by Outlook, then opens the e-mail viewer window.
 ''' </summary>
 Module Program
     Private ReadOnly S As Specialized.NameValueCollection = ConfigurationManager.AppSettings
@@ -32,7 +32,7 @@ Module Program
             .Password = Security.ConvertToSecureString(S("Password")), .Database = S("CompanyDatabase")}
         conn.Init()
 
-        ' E5: the report file for the customer's document.
+        ' The report file for the customer's document.
         Dim finder As New CrystalInvoiceHelper With {.ConnCls = conn, .ControlID = S("CustomerID"), .ReportName = S("ReportName"),
             .ReportType = CInt(S("ReportType")), .DictID = CInt(S("DictID")), .UseDefaultReport = 1}
         Dim source = finder.getReportSource()
@@ -40,7 +40,7 @@ Module Program
         If source Is Nothing Then Throw New ApplicationException("No report set up in TWO04905 for " & S("CustomerID"))
         source = Path.GetFullPath(source)
 
-        ' E1: load, log on, save and print; E2: what the report asks for.
+        ' Load, log on, save and print, then what the report asks for.
         Dim viewer As New CRViewer With {.ReportSource = source, .DSN = S("Dsn"), .UserID = S("User"), .Password = S("Password"),
             .GPDatabase = S("CompanyDatabase"), .ReportTitle = "Invoice " & S("DocumentNumber"),
             .SelectionFormula = "{SOP10100.SOPNUMBE} = '" & S("DocumentNumber") & "'"}
@@ -63,7 +63,7 @@ Module Program
         viewer.PrintToScreen = True
         viewer.Show()
 
-        ' E3: every export format, the file named from tokens.
+        ' Every export format, the file named from tokens.
         Dim smtp = ReadSmtpSetup(conn)
         For Each fmt As cmlCrystal.TypeOutput In [Enum].GetValues(GetType(cmlCrystal.TypeOutput))
             Dim export = NewExport(source, fmt)
@@ -76,7 +76,7 @@ Module Program
             Console.WriteLine("E3 exported {0}", export.Filename)
         Next
 
-        ' E4: the message of the report's e-mail template, mailed by SMTP and by Outlook.
+        ' The message of the report's e-mail template, mailed by SMTP and by Outlook.
         Dim message As New MessageHelper With {.ConnCls = conn}
         If message.getMessage(finder.MessageID) <> 0 Then Throw New ApplicationException("No e-mail template " & finder.MessageID)
         message.DicID = CInt(S("DictID"))
@@ -100,7 +100,7 @@ Module Program
             Console.WriteLine("E4 mailed {0} by {1}", mail.Filename, client)
         Next
 
-        ' E4: the e-mail viewer window (Email menu, Send Now, Message).
+        ' The e-mail viewer window (Email menu, Send Now, Message).
         Dim window = NewExport(source, cmlCrystal.TypeOutput.PDF)
         window.DestinationType = cmlCrystal.TypeDestination.File
         window.ExportToFile = False

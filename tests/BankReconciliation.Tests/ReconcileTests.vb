@@ -4,7 +4,7 @@ Imports TestSupport
 Imports TWO.EzBankRec.DataModel.Models
 
 ''' <summary>
-''' Reconcile (J8) and delete a reconciliation (J9) against the SQL Server stand-in, with the data of
+''' Reconcile and delete a reconciliation against the SQL Server stand-in, with the data of
 ''' reconcile.sql: checkbook FIRST balances (its report exports), SECOND is another checkbook.
 ''' </summary>
 Public Class ReconcileTests

@@ -1,7 +1,7 @@
 Imports TestSupport
 
 ''' <summary>
-''' E4 and E5 through the stand-in database, seeded as the example host's database is
+''' Mail and report lookup through the stand-in database, seeded as the example host's database is
 ''' (examples/ECRViewerHost/seed-*.sql).
 ''' </summary>
 Public Class DatabaseJobTests
@@ -36,7 +36,7 @@ Public Class DatabaseJobTests
     End Function
 
     <Fact>
-    Public Sub E5_ReportSourceFoundForTheDocument()
+    Public Sub ReportSourceFoundForTheDocument()
         Dim finder As New CrystalInvoiceHelper With {.ConnCls = db.Connect(), .ControlID = "AARONFIT0001", .ReportName = "SOPINVOICE",
             .ReportType = 1, .DictID = 1, .UseDefaultReport = 1}
         Assert.Equal("reports/SOPInvoice.rpt", finder.getReportSource())
@@ -50,7 +50,7 @@ Public Class DatabaseJobTests
     End Sub
 
     <Fact>
-    Public Sub E4_SmtpSendOfTheFilledTemplate()
+    Public Sub SmtpSendOfTheFilledTemplate()
         Dim message = Template("STDINV2001")
         Dim subject = message.Subject.TrimEnd(), body = message.Body
         Assert.Equal("Invoice STDINV2001 for Aaron Fitz Electrical", subject)
@@ -60,8 +60,8 @@ Public Class DatabaseJobTests
         Dim sink As New SmtpSink(0, Path.Combine(dir, "sink"))
         sink.Start()
         Try
-            Dim mail As New cmlCrystal With {.CrystalReportSource = Path.Combine(here, "reports", "SOPInvoice.rpt"), .OutputType = "4",
-                .DocumentID = "3", .ControlID = "STDINV2001", .DestinationType = 1, .EmailClient = 0, .AutoSendEmail = True,
+            Dim mail As New cmlCrystal With {.CrystalReportSource = Path.Combine(here, "reports", "SOPInvoice.rpt"), .OutputType = CStr(CInt(cmlCrystal.TypeOutput.PDF)),
+                .DocumentID = "3", .ControlID = "STDINV2001", .DestinationType = cmlCrystal.TypeDestination.eMail, .EmailClient = cmlCrystal.TypeEmailClient.SMTP, .AutoSendEmail = True,
                 .ExportToFile = True, .EmailRecipientString = "customer@example.com", .EmailSubject = subject, .EmailMessage = body,
                 .EmailLogLocation = Path.Combine(dir, "email.log")}
             mail.Filename = Path.Combine(dir, "[@ID].pdf")
@@ -78,7 +78,7 @@ Public Class DatabaseJobTests
     End Sub
 
     <Fact>
-    Public Sub E4_PlaceholdersWithoutDataStay()
+    Public Sub PlaceholdersWithoutDataStay()
         Dim message = Template("STDINV9999")
         Assert.Equal("Invoice {%Document Number%} for {%Customer Name%}", message.Subject.TrimEnd())
         Assert.Contains("[%Salesperson Name%], phone [%Salesperson Phone%]", message.Body)

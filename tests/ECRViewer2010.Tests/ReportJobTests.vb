@@ -1,7 +1,7 @@
 ' The tests show windows and close each other's dialogs: one at a time.
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
-''' <summary>E1–E3 and the mail paths of E4, through the library as its COM caller drives it.</summary>
+''' <summary>Load, print, parameters, export and the mail paths, through the library as its COM caller drives it.</summary>
 Public Class ReportJobTests
     Implements IDisposable
 
@@ -43,7 +43,7 @@ Public Class ReportJobTests
     End Sub
 
     <Fact>
-    Public Sub E1_LoadLogOnAndPrint()
+    Public Sub LoadLogOnAndPrint()
         Environment.SetEnvironmentVariable("CRYSTAL_PRINT_DIR", dir)
         Dim viewer As New CRViewer With {.ReportSource = report, .DSN = "ECRDSN", .UserID = "sa", .Password = "pw", .GPDatabase = "TWO",
             .ReportTitle = "Invoice STDINV2001", .SelectionFormula = "{SOP10100.SOPNUMBE} = 'STDINV2001'"}
@@ -59,7 +59,7 @@ Public Class ReportJobTests
     End Sub
 
     <Fact>
-    Public Sub E2_ParametersAndTablesForTheCaller()
+    Public Sub ParametersAndTablesForTheCaller()
         Dim viewer As New CRViewer With {.ReportSource = report, .DSN = "ECRDSN", .UserID = "sa", .Password = "pw", .GPDatabase = "TWO"}
         viewer.LoadReport()
         Dim prompts As New CRViewer.ParameterPrompts, types As New CRViewer.ParameterTypes, tables As New CRViewer.TablesList
@@ -72,7 +72,7 @@ Public Class ReportJobTests
     End Sub
 
     <Fact>
-    Public Sub E3_ExportNamesTheFileFromItsTokens()
+    Public Sub ExportNamesTheFileFromItsTokens()
         Dim export = NewExport(cmlCrystal.TypeOutput.PDF)
         export.DestinationType = cmlCrystal.TypeDestination.File
         export.ExportToFile = True
@@ -88,7 +88,7 @@ Public Class ReportJobTests
     End Sub
 
     <Fact>
-    Public Sub E3_EachFormatAndItsRules()
+    Public Sub EachFormatAndItsRules()
         Dim written = New Dictionary(Of cmlCrystal.TypeOutput, String)
         For Each fmt As cmlCrystal.TypeOutput In [Enum].GetValues(GetType(cmlCrystal.TypeOutput))
             Dim export = NewExport(fmt)
@@ -123,7 +123,7 @@ Public Class ReportJobTests
     End Sub
 
     <Fact>
-    Public Sub E4_OutlookSendIsWrittenToItsFolder()
+    Public Sub OutlookSendIsWrittenToItsFolder()
         Environment.SetEnvironmentVariable("OUTLOOK_MAIL_DIR", Path.Combine(dir, "outlook"))
         Dim mail = NewExport(cmlCrystal.TypeOutput.RTF)
         mail.DestinationType = cmlCrystal.TypeDestination.eMail
@@ -146,7 +146,7 @@ Public Class ReportJobTests
     End Sub
 
     <Fact>
-    Public Sub E4_ViewerOpenedForSmtp_EmailMenuPdfGoesBySmtp()
+    Public Sub ViewerOpenedForSmtp_EmailMenuPdfGoesBySmtp()
         Environment.SetEnvironmentVariable("OUTLOOK_MAIL_DIR", Path.Combine(dir, "outlook"))
         Dim sink As New SmtpSink(0, Path.Combine(dir, "sink"))
         sink.Start()
