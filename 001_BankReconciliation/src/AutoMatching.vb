@@ -159,7 +159,7 @@ Friend Class AutoMatching : Implements IDisposable
                                     Where r.TRXDATE <= activeRecon.StatmentDate
 
                     Dim dict = (From a In matching
-                               Select a.r.SEQNUMBR, a.r.TRXAMNT).ToDictionary(Function(k) k.SEQNUMBR, Function(k) k.TRXAMNT)
+                               Select a.r.SEQNUMBR, a.r.DepAmt).ToDictionary(Function(k) k.SEQNUMBR, Function(k) k.DepAmt)
 
                     If Not IsNothing(dict) Then
                         rtnList.Add(dict)
@@ -210,11 +210,11 @@ Friend Class AutoMatching : Implements IDisposable
         If nTestMode Then
             Dim sb As New StringBuilder("IF EXISTS(")
             sb.Append("SELECT TOP 1 * FROM " & bankTable & " WITH (NOLOCK), " & gpTable & " WITH (NOLOCK), " & reconTable & " WITH (NOLOCK) WHERE " & bankTable & ".[CHEKBKID] = " & gpTable & ".[CHEKBKID]")
-            ' CStr of a Date uses the current culture's short date pattern and omits the time at
-            ' midnight, while SQL Server parses the quoted literal under its own date settings.
+            ' Dates are written as unseparated yyyyMMdd literals, which SQL Server reads the same
+            ' under any date settings.
             ' Bank rows are bounded by the cutoff date and GP rows by the statement date.
-            sb.Append(" AND " & bankTable & ".[TRXDATE] <= '" & CStr(nReconInfo.CutoffDate.Date) & "'")
-            sb.Append(" AND " & gpTable & ".[TRXDATE] <= '" & CStr(nReconInfo.StatmentDate.Date) & "'")
+            sb.Append(" AND " & bankTable & ".[TRXDATE] <= '" & nReconInfo.CutoffDate.Date.ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture) & "'")
+            sb.Append(" AND " & gpTable & ".[TRXDATE] <= '" & nReconInfo.StatmentDate.Date.ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture) & "'")
             sb.Append(" AND " & gpTable & ".[CMRECNUM] = " & reconTable & ".[CMRECNUM]")
             sb.Append(" AND " & gpTable & ".[CHEKBKID] = " & reconTable & ".[CHEKBKID]")
             ' nQuery is appended verbatim as an extra condition, so it must already use the fully
@@ -237,8 +237,8 @@ Friend Class AutoMatching : Implements IDisposable
                 selectPart = selectPart.Replace("[TRXAMNT]", "[DepAmt]")
             End If
             Dim sb As New StringBuilder(selectPart & bankTable & ", " & gpTable & ", " & reconTable & " WHERE " & bankTable & ".[CHEKBKID] = " & gpTable & ".[CHEKBKID]")
-            sb.Append(" AND " & bankTable & ".[TRXDATE] <= '" & CStr(nReconInfo.CutoffDate.Date) & "'")
-            sb.Append(" AND " & gpTable & ".[TRXDATE] <= '" & CStr(nReconInfo.StatmentDate.Date) & "'")
+            sb.Append(" AND " & bankTable & ".[TRXDATE] <= '" & nReconInfo.CutoffDate.Date.ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture) & "'")
+            sb.Append(" AND " & gpTable & ".[TRXDATE] <= '" & nReconInfo.StatmentDate.Date.ToString("yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture) & "'")
             sb.Append(" AND " & gpTable & ".[CMRECNUM] = " & reconTable & ".[CMRECNUM]")
             sb.Append(" AND " & gpTable & ".[CHEKBKID] = " & reconTable & ".[CHEKBKID]")
             If Not String.IsNullOrEmpty(nQuery) Then
@@ -459,7 +459,7 @@ Friend Class AutoMatching : Implements IDisposable
                     Dim fieldValue As String = String.Empty
                     ' A separate data context is built from the clone, so DB and its connection
                     ' are left untouched.
-                    Dim NewDb As New CompanyDataDataContext(EvtaNex.Authentication.Security.ConvertToUnsecureString(NewConnection.SecuredConnectionString))
+                    Using NewDb As New CompanyDataDataContext(EvtaNex.Authentication.Security.ConvertToUnsecureString(NewConnection.SecuredConnectionString))
 
                     NewConnection.dbConnect(NewDb)
 
@@ -492,6 +492,7 @@ Friend Class AutoMatching : Implements IDisposable
                     ' When no mapping matches, fieldValue is Nothing and Trim throws
                     ' NullReferenceException.
                     rtnName = fieldValue.Trim
+                    End Using
                 End Using
             End If
         Catch ex As Exception
