@@ -95,6 +95,8 @@ Friend Class BankListView
         'Set Listview properties
         SetBankListviewProperties(sender)
 
+        sender.ResumeLayout()
+
     End Sub
     Friend Sub CreateBankListviewColumns(sender As DragAndDropListView)
 
@@ -323,6 +325,8 @@ Friend Class BankListView
             End Using
 
         Catch ex As Exception
+            sender.ResumeLayout()
+            sender.Show()
             Throw ex
         Finally
             If ProgressSleep Then
