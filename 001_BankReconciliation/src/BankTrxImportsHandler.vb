@@ -154,7 +154,9 @@ Friend Class BankTrxImportsHandler
                         BankTrxImportsWorkFieldBuffer.Import_ID = nImportID.Trim
                         BankTrxImportsWorkFieldBuffer.SEQNUMBR = nSequenceNumber
 
-                        Record = CType(db.getBankTrxImportsWork(BankTrxImportsWorkFieldBuffer.Import_ID.Trim, BankTrxImportsWorkFieldBuffer.SEQNUMBR), TWO_BankTrxImports_WORK)
+                        Record = (From ele In db.TWO_BankTrxImports_WORKs _
+                                  Where ele.Import_ID = BankTrxImportsWorkFieldBuffer.Import_ID.Trim AndAlso ele.SEQNUMBR = BankTrxImportsWorkFieldBuffer.SEQNUMBR _
+                                  Select ele).FirstOrDefault()
                         If copyToTableBuffer(Record) = Results.ErrorOccured Then
                             Throw New myException(ErrorMessage)
                         End If
