@@ -178,7 +178,7 @@ Friend Class BankTrxImportsHistHandler
                     If _db.existsBankTrxImportsHistByImportID(nImportID.Trim,nSequenceNumber) Then
                         Me.BankTrxImportsHistFieldBuffer.Import_ID = nImportID.Trim
                         Me.BankTrxImportsHistFieldBuffer.SEQNUMBR = nSequenceNumber
-                        Record = _db.getBankTrxImportsHist(BankTrxImportsHistFieldBuffer.Import_ID.Trim,BankTrxImportsHistFieldBuffer.SEQNUMBR).FirstOrDefault
+                        Record = _db.getBankTrxImportHistByImportID(BankTrxImportsHistFieldBuffer.Import_ID.Trim,BankTrxImportsHistFieldBuffer.SEQNUMBR).FirstOrDefault
                         'copy the record from the table buffer to the field buffer.
                         If copyToTableBuffer(Record) = Results.ErrorOccured Then
                             Throw New myException(Me.ErrorMessage)
