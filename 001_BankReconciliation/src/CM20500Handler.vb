@@ -168,12 +168,12 @@ Friend Class CM20500Handler
                 Using cn As New SqlConnection With {.ConnectionString = c.ConnStr}
                     cn.Open()
                     cn.ChangeDatabase(c.Database)
-                    Dim cm As String = "Delete [" & If(ConnCls.Database, "").Replace("]", "]]") & "].dbo.[" & 4 & "]"
+                    Dim cm As String = "Delete [" & If(ConnCls.Database, "").Replace("]", "]]") & "].dbo.[" & TableTechnicleNames.CM20500.ToString & "]"
                     MsgBox(CStr(New SqlCommand With {.CommandText = cm, .Connection = cn}.ExecuteScalar))
                     cn.Close()
                 End Using
             End Using
-            Return -1
+            Return Results.Success
         Catch ex As Exception
             Throw ex
         End Try
@@ -228,6 +228,7 @@ Friend Class CM20500Handler
                 Using dbCmpny As New CompanyDataDataContext(EvtaNex.Authentication.Security.ConvertToUnsecureString(cn.SecuredConnectionString))
                     cn.dbConnect(dbCmpny)
                     If String.IsNullOrEmpty(CM20500FieldBuffer.CURNCYID) AndAlso dbCmpny.existsCompanyFunctionalCurr Then CM20500FieldBuffer.CURNCYID = dbCmpny.getCompanyFunctionalCurr
+                    Record.CURNCYID = CM20500FieldBuffer.CURNCYID
                     ' Record was filled from the buffer at the top of this method in insert mode,
                     ' so the key fields come from the buffer.
                     dbCmpny.CM20500s.InsertOnSubmit(Record)
