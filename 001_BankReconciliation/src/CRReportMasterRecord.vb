@@ -244,17 +244,29 @@ Public Class CRReportMasterRecord
                 vStr = vStr.ToUpper.Replace("YY", nDate.Year.ToString.Substring(2, 2).PadLeft(2, "0"))
             Else
                 If vStr.ToUpper.Contains("@DOCID") Then
-                    vStr = vStr.Replace("@DOCID", nDocumentID.Trim)
+                    vStr = vStr.ToUpper.Replace("@DOCID", nDocumentID.Trim)
                 End If
                 If vStr.ToUpper.Contains("@ID") Then
                     ' Slashes and dots are removed from the control ID so it can sit in a file
                     ' name.
-                    vStr = vStr.ToUpper.Replace("@ID", Me.ControlID.Replace("/", "").Replace(".", ""))
+                    vStr = vStr.ToUpper.Replace("@ID", nControlID.Replace("/", "").Replace(".", ""))
                 End If
                 If vStr.ToUpper.Contains("@DATE") Then
                     ' The date text follows the current culture's format, with slashes, dots,
                     ' spaces and colons stripped.
                     vStr = vStr.ToUpper.Replace("@DATE", nDate.ToString.Replace("/", "").Replace(".", "").Replace(" ", "").Replace(":", ""))
+                End If
+                If vStr.ToUpper.Contains("@MMDDYYYY") Then
+                    vStr = vStr.ToUpper.Replace("@MMDDYYYY", nDate.ToString("MMddyyyy"))
+                End If
+                If vStr.ToUpper.Contains("@DDMMYYYY") Then
+                    vStr = vStr.ToUpper.Replace("@DDMMYYYY", nDate.ToString("ddMMyyyy"))
+                End If
+                If vStr.ToUpper.Contains("@YYYYDDMM") Then
+                    vStr = vStr.ToUpper.Replace("@YYYYDDMM", nDate.ToString("yyyyddMM"))
+                End If
+                If vStr.ToUpper.Contains("@YYYYMMDD") Then
+                    vStr = vStr.ToUpper.Replace("@YYYYMMDD", nDate.ToString("yyyyMMdd"))
                 End If
                 ' Checked before @YY because @YY is a prefix of @YYYY.
                 If vStr.ToUpper.Contains("@YYYY") Then
@@ -268,18 +280,6 @@ Public Class CRReportMasterRecord
                 End If
                 If vStr.ToUpper.Contains("@DD") Then
                     vStr = vStr.ToUpper.Replace("@DD", nDate.Day.ToString.PadLeft(2, "0"))
-                End If
-                If vStr.ToUpper.Contains("@MMDDYYYY") Then
-                    vStr = vStr.ToUpper.Replace("@MMDDYYYY", nDate.Day.ToString.Substring(0, 2)).PadLeft(2, "0")
-                End If
-                If vStr.ToUpper.Contains("@DDMMYYYY") Then
-                    vStr = vStr.ToUpper.Replace("@DDMMYYYY", nDate.Day.ToString.Substring(0, 2)).PadLeft(2, "0")
-                End If
-                If vStr.ToUpper.Contains("@YYYYDDMM") Then
-                    vStr = vStr.ToUpper.Replace("@YYYYDDMM", nDate.Day.ToString.Substring(0, 2)).PadLeft(2, "0")
-                End If
-                If vStr.ToUpper.Contains("@YYYYMMDD") Then
-                    vStr = vStr.ToUpper.Replace("@YYYYMMDD", nDate.Day.ToString.Substring(0, 2)).PadLeft(2, "0")
                 End If
             End If
             ' The replacements upper-case the string, so ProperCase turns, for example, STATEMENT
