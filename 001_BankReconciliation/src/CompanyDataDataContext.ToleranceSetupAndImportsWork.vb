@@ -52,7 +52,7 @@ Partial Public Class CompanyDataDataContext
                                     ' createToleranceMasterField writes it along with the first
                                     ' field row.
                                     Me.TWO_Tolerances_MSTRs.InsertOnSubmit(_nTolMSTR)
-                                    If Not Me.existsToleranceMasterFields(importid, _Trx.TRXTYPESTRING.Trim, BankToleranceRecordTypes.MasterRecord) Then
+                                    If Not Me.existsToleranceMasterFields(nImportID.Trim, _Trx.TRXTYPESTRING.Trim, BankToleranceRecordTypes.MasterRecord) Then
                                         Try
                                             Me.createToleranceMasterFields(nImportID.Trim, _Trx.TRXTYPESTRING.Trim, 0)
                                         Catch ex As Exception
@@ -69,7 +69,7 @@ Partial Public Class CompanyDataDataContext
 
                             ' This also covers masters that existed before but have no field links
                             ' yet. It runs outside any transaction scope.
-                            If Not Me.existsToleranceMasterFields(importid, _Trx.TRXTYPESTRING.Trim, BankToleranceRecordTypes.MasterRecord) Then
+                            If Not Me.existsToleranceMasterFields(nImportID.Trim, _Trx.TRXTYPESTRING.Trim, BankToleranceRecordTypes.MasterRecord) Then
                                 createToleranceMasterFields(nImportID, _Trx.TRXTYPESTRING.Trim, 0)
                             End If
                         Next
