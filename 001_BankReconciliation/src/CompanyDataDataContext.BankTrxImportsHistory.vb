@@ -72,6 +72,8 @@ Partial Public Class CompanyDataDataContext
              Where b.CHEKBKID = nCheckbookID.Trim _
              And b.SEQNUMBR = nSequenceNumber _
              Select b)
+        Else
+            Return System.Linq.Enumerable.Empty(Of TWO_BankTrxImports_HIST)()
         End If
 
     End Function
