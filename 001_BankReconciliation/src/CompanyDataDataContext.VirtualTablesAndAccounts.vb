@@ -91,7 +91,7 @@ Partial Public Class CompanyDataDataContext
         Catch ex As ApplicationException
             Return New List(Of String)
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
 
     End Function
