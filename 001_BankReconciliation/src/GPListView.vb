@@ -229,7 +229,7 @@ Friend Class GPListView
         Try
 
             ' The list is hidden and layout suspended while rows are added one by one. Both
-            ' are restored only on the success path below.
+            ' are restored below, and also in the Catch block when populating fails.
             sender.Hide()
             sender.SuspendLayout()
 
@@ -397,6 +397,8 @@ Friend Class GPListView
             End Using
 
         Catch ex As Exception
+            sender.ResumeLayout()
+            sender.Show()
             Throw ex
         End Try
 
