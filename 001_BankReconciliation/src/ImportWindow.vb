@@ -85,6 +85,7 @@ Friend Class ImportWindow
                 ' DB is given a new context built from the cloned connection string. The checks
                 ' and inserts below run on the previous context held in myDB.
                 DB = New CompanyDataDataContext(TWO.Authentication.Security.ConvertToUnsecureString(myConnectionClass.SecuredConnectionString))
+                Try
                 myConnectionClass.dbConnect(myDB)
                 ConnCls.ConnStr = myConnectionClass.ConnStr
 
@@ -145,7 +146,9 @@ Friend Class ImportWindow
 
                     Next
                 End If
-                myDB.Connection.Close()
+                Finally
+                    myDB.Connection.Close()
+                End Try
             End Using
             MessageBox.Show("Historical data has been imported", "Import message", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Catch ex As Exception
@@ -404,6 +407,7 @@ Friend Class ImportWindow
                                         If Not headerSkipped Then
                                             currentRow = myMSfileReader.ReadFields()
                                             headerSkipped = True
+                                            If myMSfileReader.EndOfData Then Exit Do
                                         End If
 
                                         currentRow = myMSfileReader.ReadFields()

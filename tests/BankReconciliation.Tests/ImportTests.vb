@@ -82,6 +82,11 @@ Public Class ImportTests
         _sql.RunSql("DELETE FROM CM20200; DELETE FROM TWO_BankTrxRec_WORK; DELETE FROM TWO_BankTrxMatching_TEMP;
             INSERT INTO CM20200 (CMRECNUM, CHEKBKID, CMTrxNum, CMTrxType, TRXDATE, TRXAMNT, paidtorcvdfrom, DSCRIPTN) VALUES (301, 'FIRSTBANK', '0991', 3, '2026-11-20', 40, 'Supplier', 'Check')")
         OnMainWindow(Sub(frm)
+                         ' A file of its header alone imports nothing, without an error.
+                         Dim headerOnly = NewFile(".txt", Header.Replace(","c, vbTab))
+                         frm.ImportFile(headerOnly, 1)
+                         Assert.Equal("Imported " & Path.GetFileName(headerOnly) & ".", frm.StatusBarBank.Text)
+
                          frm.ImportFile(tab, 1)
                          Assert.Equal({"1|CHK|1900-01-01|0|0", "2|WDL|2026-11-20|0|40"},
                                       _sql.Rows("SELECT SEQNUMBR, TRXTYPESTRING, TRXDATE, DepAmt, TRXAMNT FROM TWO_BankTrxImports_WORK ORDER BY SEQNUMBR"))
