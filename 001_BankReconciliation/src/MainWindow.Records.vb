@@ -108,6 +108,7 @@ Partial Friend Class MainWindow
                 BankListview.RemoveLVCheckedHandler(frm)
                 BankListview.RemoveLVCheckHandler(frm)
 
+                Try
                 ' update parent GP item to None
                 For Each lvitem In
                     GPListView.Items.Cast(Of ListViewItem)().Where(Function(l) {l}.GetLinkIDs() IsNot Nothing AndAlso {l}.GetLinkIDs().LinkIDsMatch(LinkIDsGP))
@@ -124,10 +125,12 @@ Partial Friend Class MainWindow
                     DataAccessHelper.UpdateBKClearedAmounts(CType(ConnCls.Clone(), Connection), lvitem, LinkIDsGP.Take(1).SingleOrDefault(), checkbookid)
                 Next
 
+                Finally
                 GPListView.AddLVCheckedHandler(frm)
                 GPListView.AddLVCheckHandler(frm)
                 BankListview.AddLVCheckedHandler(frm)
                 BankListview.AddLVCheckHandler(frm)
+                End Try
 
             Else
                 Throw New MatchingException(Messages.MatchError)
@@ -328,7 +331,7 @@ Partial Friend Class MainWindow
             ' update below writes what is on screen.
             copyFromWindowToWindowBuffer(CM20500WindowBuffer, CType(sender, frmBankRec), WindowNames.MainWindow)
 
-            Dim db = New CM20500Handler() With {.ConnCls = CType(Me.ConnCls.Clone(), Connection)}
+            Using db As New CM20500Handler() With {.ConnCls = CType(Me.ConnCls.Clone(), Connection)}
 
             db.Action = CM20500Handler.Actions.ReadRecord
             db.CM20500FieldBuffer.CHEKBKID = CM20500WindowBuffer.CHEKBKID
@@ -339,7 +342,7 @@ Partial Friend Class MainWindow
             Select Case db.ReadRecord()
                 Case CM20500Handler.Results.Success
                     ' On Success the read record is overwritten from the window buffer before
-                    ' the update. The Missing branch inserts without this copy.
+                    ' the update. The Missing branch makes the same copy before the insert.
                     db.copyToTableBuffer(CM20500WindowBuffer)
                     db.Action = CM20500Handler.Actions.UpdateRecord
                     If db.UpdateRecord() <> CM20500Handler.Results.Success Then
@@ -347,6 +350,7 @@ Partial Friend Class MainWindow
                     End If
                 Case CM20500Handler.Results.Missing
                     ' Insert Record
+                    db.copyToTableBuffer(CM20500WindowBuffer)
                     db.Action = CM20500Handler.Actions.InsertRecord
 
                     If db.InsertRecord() <> CM20500Handler.Results.Success Then
@@ -355,6 +359,7 @@ Partial Friend Class MainWindow
                 Case Else
                     Throw (New myException(db.ErrorMessage))
             End Select
+            End Using
 
             Return (True)
         Catch ex As Exception
