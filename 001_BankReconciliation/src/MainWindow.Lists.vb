@@ -298,7 +298,13 @@ Partial Friend Class MainWindow
                             ByVal statusbar As StatusBar)
         Try
             ' Every column returns to None, and the listview is re-sorted with those states.
-            columnSortState = ClearSortStates(columnSortState, ListView)
+            Dim cleared As ColumnSort() = ClearSortStates(columnSortState, ListView)
+            If columnSortState IsNot Nothing Then
+                For i = 0 To Math.Min(columnSortState.Length, cleared.Length) - 1
+                    columnSortState(i) = cleared(i)
+                Next
+            End If
+            columnSortState = cleared
 
             Using glist As New GPListView With {.ConnCls = CType(ConnCls.Clone, Connection)}
                 glist.SortListView(sortmanager, columnSortState, ListView)
@@ -378,8 +384,9 @@ Partial Friend Class MainWindow
 
     Friend Function populateGPFilterBy() As Dictionary(Of Short, String)
         Try
-            Dim GPData As New GPListView With {.ConnCls = CType(ConnCls.Clone, Connection)}
-            Return GPData.createListOfTrxTypes()
+            Using GPData As New GPListView With {.ConnCls = CType(ConnCls.Clone, Connection)}
+                Return GPData.createListOfTrxTypes()
+            End Using
         Catch ex As Exception
             Throw ex
         End Try
