@@ -164,7 +164,7 @@ Partial Class MainWindow
                 ' Each operation works on its own clone of the form connection, which is disposed
                 ' when the Using block ends.
                 Using BLConnection As Connection = DirectCast(Me.ConnCls.Clone(), Connection)
-                    Dim reconInfo As New Models.Reconciliation With {.CheckBookID = CStr(nReconciliation.Reconum),
+                    Dim reconInfo As New Models.Reconciliation With {.CheckBookID = nCheckbookID,
                                      .CutOffDate = nReconciliation.CutoffDateGP,
                                      .StatementDate = nReconciliation.CutoffDateBank,
                                      .ReconNumber = CInt(nReconciliation.Reconum),
