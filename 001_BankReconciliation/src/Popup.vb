@@ -16,9 +16,9 @@ Public Class PopUp
 
 #Region "Private Variables"
     ''' <summary>
-    ''' Holds Link, the enum's zero value, until a button handler assigns it.
+    ''' Holds Cancel until a button handler assigns it.
     ''' </summary>
-    Private _options As Options
+    Private _options As Options = Options.Cancel
 #End Region
 #Region "Properties"
     Public Property SelectedOption() As Options
