@@ -217,9 +217,9 @@ Friend Class ReconcileWindow
                                                                    Join _p As CMTrxType In _recTypes On t.TRXTYPE Equals _p _
                                                                    Where t.ClrdAmt = 0 _
                                                                    And t.DepAmt <> 0 _
-                                                                   And t.TRXTYPE <> 202 _
-                                                                   And t.TRXTYPE <> 103 _
-                                                                   And t.TRXTYPE <> 104 _
+                                                                   And t.TRXTYPE <> 201 _
+                                                                   And t.TRXTYPE <> 102 _
+                                                                   And t.TRXTYPE <> 101 _
                                                                    Select t.DepAmt).ToList
                         ' Deposit-side rows count only when DepAmt is non-zero, so a Transfer
                         ' is counted on one side by its amount field.
@@ -317,7 +317,7 @@ Friend Class ReconcileWindow
                         Join tstr As String In _pmtTypeStrings _
                         On t.TRXTYPESTRING.Trim Equals tstr _
                         Let a = New With {.t = t, .p = tstr} _
-                        Where a.t.ReconStat <> 0 And a.t.TRXAMNT > 0 _
+                        Where a.t.ReconStat <> 0 And a.t.TRXAMNT > 0 And a.t.TRXDATE <= nCuttOffDate _
                         Select a.t.TRXAMNT).ToList
 
                         If clearedPayments.Count > 0 Then
@@ -325,7 +325,7 @@ Friend Class ReconcileWindow
                                                           Join tstr As String In _pmtTypeStrings _
                                                           On b.TRXTYPESTRING.Trim Equals tstr _
                                                           Let c = New With {.t = b, .p = tstr} _
-                                                          Where c.t.ReconStat <> 0 And c.t.TRXAMNT > 0 _
+                                                          Where c.t.ReconStat <> 0 And c.t.TRXAMNT > 0 And c.t.TRXDATE <= nCuttOffDate _
                                                           Select c.t.TRXAMNT).Sum
                         End If
                     End If
@@ -522,7 +522,7 @@ Friend Class ReconcileWindow
                     Dim cbkInfoGP As CheckbookInfo = getGPLastBankRecInfo(nCheckBookID)
 
                     ' get the Bank Adjusted Bank Balance
-                    Dim bnkT As BankTotals = getBankTotals(nCheckBookID, recInfo.CutoffDate)
+                    Dim bnkT As BankTotals = getBankTotals(nCheckBookID, recInfo.StatmentDate)
 
                     'Assign The Bank Reconciled Balance to a Variable
                     Dim reconBankBalance As Decimal = (From r As CM20500 In DB.getActiveReconciliation(nCheckBookID.Trim, ReconciledState.Unposted) _
@@ -556,7 +556,7 @@ Friend Class ReconcileWindow
                     End If
 
                     Dim reconInfoModel As New EzBankRec.DataModel.Models.Reconciliation()
-                    reconInfoModel.AccountNumber = recInfo.CheckbookAccountNumber
+                    reconInfoModel.AccountNumber = nReconInfo.CheckbookAccountNumber
                     reconInfoModel.CheckBookID = recInfo.CheckbookID
                     reconInfoModel.CutOffDate = recInfo.CutoffDate
                     reconInfoModel.ReconNumber = CInt(recInfo.Reconum)
@@ -1096,7 +1096,7 @@ Friend Class ReconcileWindow
                 connectionClone.dbConnect(crm.CompanyDataContext)
                 Dim reports As List(Of String) = crm.createReportList("*")
 
-                Dim sysCon As Connection = connectionClone.Clone()
+                Using crmCon As Connection = crm.ConnCls, sysCon As Connection = connectionClone.Clone()
                 sysCon.Init()
 
                 'Get the Active Reconciliation
@@ -1129,6 +1129,7 @@ Friend Class ReconcileWindow
                         End If
                     End If
                 Next
+                End Using
             End Using
             Return True
         Catch ex As Exception

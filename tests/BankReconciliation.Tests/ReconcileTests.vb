@@ -55,7 +55,9 @@ Public Class ReconcileTests
 
     <Fact>
     Public Sub Reconcile_EndingBalanceCorrectedInItsField_PostsWithoutLoad()
-        _sql.RunSql("UPDATE CM20500 SET StmntBal = 1200 WHERE CHEKBKID = 'FIRST'")
+        ' The ledger's service charge is before a cutoff that is before the statement date, and the
+        ' bank's is on the statement date: the bank side counts up to the statement date.
+        _sql.RunSql("UPDATE CM20500 SET StmntBal = 1200, CUTOFDAT = '2024-01-25' WHERE CHEKBKID = 'FIRST'; UPDATE TWO_BankTrxRec_WORK SET TRXDATE = '2024-01-24' WHERE TRXTYPE = 104")
         ' A refusal's message box is closed, so the test fails on the status bar.
         MainWindowDriver.OnMainWindow(_sql, "FIRST", Sub() Application.OpenForms.OfType(Of Form)().FirstOrDefault(Function(f) f.Modal AndAlso f.Text.StartsWith("ezBank Rec -"))?.Close(),
                      Sub(frm)
