@@ -135,6 +135,7 @@ Friend Class CM20200Handler
                     ' SingleOrDefault throws when more than one row matches, which ends as
                     ' ErrorOccured. Convert.ToInt32 throws for a value outside the Int32 range.
                     Record = (From r In DB.getCheckBookTransactions(CM20200FieldBuffer.CHEKBKID.Trim, Convert.ToInt32(CM20200FieldBuffer.CMRECNUM), CM20200FieldBuffer.Recond) Select r).SingleOrDefault
+                    If Record Is Nothing Then Return Results.Missing
                     ' The message box was already shown inside copyToTableBuffer. Rethrowing as
                     ' myException lets the handler below record the message without showing it
                     ' again.
