@@ -289,7 +289,7 @@ Friend Class ToleranceFieldsTableHandler
     End Function
     ''' <summary>
     ''' Same copy, but Record is first replaced by the given row, usually one tracked by the current
-    ''' data context.
+    ''' data context. Here Delete also skips the Keys names.
     ''' </summary>
     Private Function copyFromTableBufferToTableRecord(ByVal directTableRecord As TWO_Tolerance_Field) As Results
         Try
@@ -297,7 +297,7 @@ Friend Class ToleranceFieldsTableHandler
             If Action = Actions.ReadRecord Then Throw New ApplicationException("That doesn't make sense, why would you be copying to the table record from the buffer if your action is set to read.")
             Record = directTableRecord
             Select Case Action
-                Case Actions.UpdateRecord
+                Case Actions.UpdateRecord, Actions.DeleteRecord
                     For Each _key In ToleranceFieldBuffer.GetType.GetProperties
                         If _key.Name.Trim = "ConnCls" Then Continue For
                         If _key.Name.Trim = "CompanyDataContext" Then Continue For
