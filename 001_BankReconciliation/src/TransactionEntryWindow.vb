@@ -41,9 +41,11 @@ Friend Class TransactionEntryWindow
             Using cn As Connection = CType(ConnCls.Clone, Connection)
                 Dim db1 As CompanyDataDataContext = DB
                 db1 = New CompanyDataDataContext(Authentication.Security.ConvertToUnsecureString(cn.SecuredConnectionString))
+                Using db1
                 cn.dbConnect(db1)
                 ' The handler gets its own clone of the connection, separate from cn.
-                Dim BTRWh As New TransactionEntryHandler(CType(ConnCls.Clone, Connection))
+                Using hCn As Connection = CType(ConnCls.Clone, Connection)
+                Dim BTRWh As New TransactionEntryHandler(hCn)
                 ' The buffer must be copied before Update or Insert, since both act on what the
                 ' handler holds.
                 If BTRWh.copyToTableBuffer(sender.WindowBuffer) <> BankTrxRecWorkHandler.Results.Success Then Throw New Exception(BTRWh.ErrorMessage)
@@ -59,6 +61,8 @@ Friend Class TransactionEntryWindow
                     If res <> BankTrxRecWorkHandler.Results.Success Then Throw New Exception(BTRWh.ErrorMessage)
                 End If
                 Return BankTrxRecWorkHandler.Results.Success
+                End Using
+                End Using
             End Using
 
         Catch ex As Exception
@@ -118,6 +122,7 @@ Friend Class TransactionEntryWindow
                         Else
                             ' Reached when either net total is zero, or when they have equal size
                             ' and opposite signs, e.g. ledger 100 and bank -100.
+                            If totBKAmt < totGPAmt Then Return CMTrxType.ReconOtherDecAdjustment
                             Return CMTrxType.ReconOtherIncAdjustment
                         End If
 
