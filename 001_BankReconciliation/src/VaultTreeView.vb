@@ -45,6 +45,7 @@ Friend Class VaultTreeView
 					Dim d As CompanyDataDataContext = Me.DB
 					cl.CheckConnection(d)
 					tree.BeginUpdate()
+					Try
 					' The root goes in at index 0 after the clear above, and every import node is
 					' added under it.
 					tree.Nodes.Add(New Node("Historical Imports"))
@@ -53,9 +54,9 @@ Friend Class VaultTreeView
 							d.getBankTrxImportsHist(nCheckbookID) _
 							.OrderBy(Function(h) h.Import_ID).Select(Function(h) h.Import_ID).Distinct
 							' Start and end dates span all rows for this import ID, looked up by
-							' import ID only, without the checkbook.
-							Dim startDate As Date = d.getBankTrxImportHistByImportID(irec.Trim).Select(Function(h) h.TRXDATE).Min
-							Dim endDate As Date = d.getBankTrxImportHistByImportID(irec.Trim).Select(Function(h) h.TRXDATE).Max
+							' import ID and this checkbook.
+							Dim startDate As Date = d.getBankTrxImportHistByImportID(irec.Trim, nCheckbookID).Select(Function(h) h.TRXDATE).Min
+							Dim endDate As Date = d.getBankTrxImportHistByImportID(irec.Trim, nCheckbookID).Select(Function(h) h.TRXDATE).Max
 							Dim thisNode As Node = New Node()
 							' DeleteNode reads this trimmed import ID from the Tag to choose the
 							' rows it removes.
@@ -68,7 +69,9 @@ Friend Class VaultTreeView
 
 						Next
 					End If
-					tree.EndUpdate()
+					Finally
+						tree.EndUpdate()
+					End Try
 				End Using
 			Catch ex As Exception
 				Throw ex
