@@ -52,7 +52,7 @@ Public Class AccountNumber
         If Char.IsControl(e.KeyChar) Then Return
 
         ''object has to be below this number
-        If (sender.text & e.KeyChar).length > Me.MaxNumberOfChars Then
+        If ((sender.text & e.KeyChar).length - sender.SelectionLength) > Me.MaxNumberOfChars Then
             Beep()
             e.Handled = True
         End If
