@@ -30,7 +30,7 @@ Public Class Connection
 	''' </summary>
 	Public Property ConnCls() As Connection
 		Get
-
+			If _connectionclass Is Nothing Then _connectionclass = New Connection()
 			_connectionclass.User = User
 			_connectionclass.Password = Password
 			_connectionclass.DSN = DSN
