@@ -278,6 +278,8 @@ Imports Microsoft.Win32
         driverRegKey = My.Computer.Registry.LocalMachine.OpenSubKey("SOFTWARE\ODBC\ODBCINST.INI\SQL Native Client")
         tempServer = mainRegKey.GetValue("Server")
         tempDriver = driverRegKey.GetValue("Driver")
+        mainRegKey.Close()
+        driverRegKey.Close()
         Dim connObj As New connClass
         Try
             If String.IsNullOrEmpty(nDatabase) Then Throw New ArgumentNullException(nDatabase, "Database cannot be null or empty")
@@ -407,6 +409,7 @@ Imports Microsoft.Win32
     Public Sub Show()
         Dim spl As New SplashScreen1
         spl.Show("Generating Crystal Report...")
+        Try
         With Me
             ' Empty and Nothing compare equal, so an empty formula keeps the report's own
             ' selection.
@@ -449,8 +452,10 @@ Imports Microsoft.Win32
                 ._reportDocument.PrintToPrinter(1, False, 0, 0)
             End If
         End With
+        Finally
         spl.Close()
         spl.Dispose()
+        End Try
     End Sub
     ''' <summary>
     ''' Same preparation as Show without the viewer. Errors propagate to the caller, and the splash
