@@ -112,6 +112,7 @@ Public Class CrystalInvoiceHelper
                 ConnectionString = connstr
 
                 Dim companyDB As New CompanyDataDataContext(connstr)
+                Try
                 companyDB.Connection.ConnectionString = ConnectionString
                 companyDB.Connection.Open()
 
@@ -141,9 +142,11 @@ Public Class CrystalInvoiceHelper
 
                 End If
 
+                Finally
                 companyDB.Connection.Close()
                 companyDB.Connection.Dispose()
                 companyDB.Dispose()
+                End Try
 
 
             End If
