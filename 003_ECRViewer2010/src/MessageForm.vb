@@ -115,7 +115,7 @@ Public Class MessageForm
                                     New System.Xml.Linq.XAttribute(eId, "editable"),
                                     Message)))
 
-            oHtml.Write(xRoot)
+            oHtml.Write(xRoot.ToString())
 
             ' Design mode makes the loaded body editable in place.
             txtMessageBody.ActiveXInstance.Document.DesignMode = "On"
