@@ -203,6 +203,9 @@ Imports System.Runtime.InteropServices
             Else
                 ' A value of 1 means no setup exists for the message ID, and none of the
                 ' properties are changed.
+                dc.Connection.Close()
+                dc.Connection.Dispose()
+                dc.Dispose()
                 Return 1
             End If
             dc.Connection.Close()
@@ -348,8 +351,7 @@ Imports System.Runtime.InteropServices
                                         Loop
                                     End If
                                 Catch ex As SqlException
-                                    replaceVariables = False
-                                    Exit Function
+                                    Throw
                                 Catch e As Exception
                                     Throw e
                                 Finally
@@ -361,8 +363,7 @@ Imports System.Runtime.InteropServices
                         Next
 
                     Else
-                        replaceVariables = 1
-                        Exit Function
+                        Continue Do
                     End If
                 Loop
 
@@ -494,8 +495,7 @@ Imports System.Runtime.InteropServices
                                             Loop
                                         End If
                                     Catch ex As SqlException
-                                        replaceCustomVariables = False
-                                        Exit Function
+                                        Throw
                                     Catch e As Exception
                                         Throw e
                                     Finally
@@ -526,17 +526,18 @@ Imports System.Runtime.InteropServices
                                         Dim workPhone As String = dr(13).ToString
                                         ' Columns are read by position from "select *", so the
                                         ' column order of RM00301 must not change. Characters 0–2,
-                                        ' 4–6 and 8–11 of column 13 are used. Because
+                                        ' 4–6 and 8–11 of column 13 are used, and 13–16 as the
+                                        ' extension when 12–15 are not blank. Because
                                         ' Substring(12, 4) always runs, the value must be at least
                                         ' 16 characters long.
                                         workPhone = "(" & dr(13).ToString.Substring(0, 3) & ") " & dr(13).ToString.Substring(4, 3) & "-" & dr(13).ToString.Substring(8, 4)
-                                        If String.IsNullOrEmpty(dr(13).ToString.Substring(12, 4).Trim) Then
+                                        If Not String.IsNullOrEmpty(dr(13).ToString.Substring(12, 4).Trim) Then
                                             workPhone = workPhone & "Ext: " & dr(13).ToString.Substring(13, 4)
                                         End If
 
                                         Dim faxPhone As String = dr(16).ToString
                                         faxPhone = "(" & dr(16).ToString.Substring(0, 3) & ") " & dr(16).ToString.Substring(4, 3) & "-" & dr(16).ToString.Substring(8, 4)
-                                        If String.IsNullOrEmpty(dr(16).ToString.Substring(12, 4).Trim) Then
+                                        If Not String.IsNullOrEmpty(dr(16).ToString.Substring(12, 4).Trim) Then
                                             faxPhone = faxPhone & "Ext: " & dr(16).ToString.Substring(13, 4)
                                         End If
 
@@ -549,8 +550,7 @@ Imports System.Runtime.InteropServices
                                     Loop
                                 End If
                             Catch ex As SqlException
-                                replaceCustomVariables = False
-                                Exit Function
+                                Throw
                             Catch e As Exception
                                 Throw e
                             Finally
@@ -573,8 +573,7 @@ Imports System.Runtime.InteropServices
                                     Loop
                                 End If
                             Catch ex As SqlException
-                                replaceCustomVariables = False
-                                Exit Function
+                                Throw
                             Catch e As Exception
                                 Throw e
                             Finally
