@@ -305,8 +305,8 @@ Public Class frmViewerEmail
     ''' </summary>
     ''' <param name="exportType"></param>
     Private Sub ExportReportData(ByVal exportType As cmlCrystal.TypeOutput)
+        Dim vExport As New cmlCrystal
         Try
-            Dim vExport As New cmlCrystal
             vExport.Filename = SendMailOpts.DiskOptions.DiskFileName
             ' The export works on a clone of the displayed report, so settings applied to
             ' vExport.ReportDocument do not alter the document shown in the viewer.
@@ -360,11 +360,12 @@ Public Class frmViewerEmail
             End If
 
 
-            vExport.Dispose()
-            vExport = Nothing
 
         Catch ex As Exception
             Throw ex
+        Finally
+            vExport.Dispose()
+            vExport = Nothing
         End Try
     End Sub
 
@@ -399,6 +400,7 @@ Public Class frmViewerEmail
                     ' VerifyEmailToSend rejects the send if recipients are still empty.
                     MessageBox.Show(ex.Message, "Error message", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Finally
+                    If vDetailForm IsNot Nothing Then vDetailForm.Dispose()
                 End Try
             End If
         Catch ex As Exception
@@ -535,12 +537,12 @@ Public Class frmViewerEmail
         ' field is a line break. Lines the parser cannot read are dropped by the inner catch. It
         ' always returns 0.
         Dim tFirstEntry As Boolean
+        Dim vTmpFileName As String = Nothing
         Try
             tFirstEntry = False ' set switch for detecting blank lines
-            Dim vTmpFileName As String = System.IO.Path.GetTempFileName
+            vTmpFileName = System.IO.Path.GetTempFileName
             Const vAppend As String = vbTab
-            Dim vStreamWriter As New System.IO.StreamWriter(vTmpFileName)
-            Using vTextFieldParser As New Microsoft.VisualBasic.FileIO.TextFieldParser(nFilename)
+            Using vStreamWriter As New System.IO.StreamWriter(vTmpFileName), vTextFieldParser As New Microsoft.VisualBasic.FileIO.TextFieldParser(nFilename)
 
                 With vTextFieldParser
                     .SetDelimiters(vbTab)
@@ -592,6 +594,7 @@ Public Class frmViewerEmail
             System.IO.File.Delete(vTmpFileName)
 
         Catch ex As Exception
+            If vTmpFileName IsNot Nothing AndAlso System.IO.File.Exists(vTmpFileName) Then System.IO.File.Delete(vTmpFileName)
             Throw ex
         End Try
         Return 0
