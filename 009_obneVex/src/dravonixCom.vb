@@ -589,9 +589,9 @@ Public Class dravonixCom
             Try
                 ' Takes the first day of the following month and steps back one day, so a date in
                 ' February of a leap year returns the 29th and a December date returns the 31st.
-                ' DateValue reads the "M/1/yyyy" text under the current culture, so this assumes
-                ' month-first date order.
-                eom = DateAdd(DateInterval.Day, -1, DateValue(ndate.AddMonths(1).Month.ToString & "/1/" & ndate.AddMonths(1).Year))
+                ' The first day is built from its year and month, so the culture's date order
+                ' does not matter.
+                eom = DateAdd(DateInterval.Day, -1, New Date(ndate.AddMonths(1).Year, ndate.AddMonths(1).Month, 1))
             Catch ex As Exception
                 Throw ex
             End Try
@@ -614,7 +614,7 @@ Public Class dravonixCom
         <ComVisible(False)> Public Shared Function getCompanyList(ByVal nnDB As Object, ByVal nConnStr As String) As Collections.Generic.List(Of String)
             Dim mConnclass As connClass = New connClass
             Dim thisList As Collections.Generic.List(Of String) = New Collections.Generic.List(Of String)
-            Dim myReader As SqlDataReader
+            Dim myReader As SqlDataReader = Nothing
             Dim nDB As Object
             Dim cmd As Object
             Try
@@ -654,7 +654,8 @@ Public Class dravonixCom
                 ' afterwards.
                 nDB.dispose()
             Catch ex As Exception
-
+                If myReader IsNot Nothing Then myReader.Close()
+                If nDB IsNot Nothing Then nDB.Connection.Close()
                 Throw ex
             End Try
             Return thisList
@@ -773,8 +774,8 @@ Public Class dravonixCom
             End If
 
             For i As Integer = 0 To nStrarray.Length - 1
-                ' CompareMethod.Text is always used here, so matching ignores case.
-                If InStr(nStr, nStrarray(i), CompareMethod.Text) Then
+                ' nIgnoreCase selects CompareMethod.Text; otherwise matching is case-sensitive.
+                If InStr(nStr, nStrarray(i), If(nIgnoreCase, CompareMethod.Text, CompareMethod.Binary)) Then
                     nStrarray = Nothing
                     Return True
                 End If
@@ -819,8 +820,10 @@ Public Class dravonixCom
                 Else
                     mOdbcConstr = My.Computer.Registry.LocalMachine.OpenSubKey("SOFTWARE\Wow6432Node\ODBC\ODBC.INI\" & Trim(nDSN), False)
                 End If
+                If mX32Key IsNot Nothing Then mX32Key.Close()
                 mServer = mOdbcConstr.GetValue("Server")
                 mDriver = mOdbcConstr.GetValue("Driver") : ' we need to verify this is eventually a sql server driver.
+                mOdbcConstr.Close()
                 ' An empty database or DSN throws here, but the outer Catch turns it into an
                 ' ErrMessage rather than letting it propagate.
                 If String.IsNullOrEmpty(nDatabase) Then
@@ -897,8 +900,10 @@ Public Class dravonixCom
                         nDB.Connection.Close()
                         Return mConnClass
                     Catch ex As Exception
-                        mConnClass.ErrMessage = ex.Message & " connStr=: " & mConnClass.ConnStr
+                        mMsSqlConnString.Remove("Password")
+                        mConnClass.ErrMessage = ex.Message & " connStr=: " & mMsSqlConnString.ConnectionString
                         mConnClass.ErrNumber = Err.Number
+                        nDB.Connection.Close()
                         mConnClass.ConnStr = Nothing
                         Return mConnClass
                     End Try
@@ -994,6 +999,7 @@ Public Class dravonixCom
                 For Each key In lDBS.GetValueNames
                     myDBSlist.Add(key)
                 Next
+                lDBS.Close()
                 Return myDBSlist
 
             Catch ex As NullReferenceException
@@ -1048,10 +1054,10 @@ Public Class dravonixCom
                 nPhoneNumber = nPhoneNumber.Trim()
                 If IsNumeric(nPhoneNumber) Then
                     ' Needs at least 10 characters, otherwise Substring throws and the Catch
-                    ' rethrows it as ArgumentException. The extension is always the last four
-                    ' characters, so "55512345671234" gives "(555)123-4567 Ext:1234". IsNumeric
+                    ' rethrows it as ArgumentException. Any characters after the tenth become the
+                    ' extension, so "55512345671234" gives "(555)123-4567 Ext:1234". IsNumeric
                     ' also accepts signs and decimal points.
-                    fmtPhone = "(" + nPhoneNumber.Substring(0, 3) + ")" + nPhoneNumber.Substring(3, 3) + "-" + nPhoneNumber.Substring(6, 4) + " Ext:" + Right(nPhoneNumber, 4)
+                    fmtPhone = "(" + nPhoneNumber.Substring(0, 3) + ")" + nPhoneNumber.Substring(3, 3) + "-" + nPhoneNumber.Substring(6, 4) + If(nPhoneNumber.Length > 10, " Ext:" + nPhoneNumber.Substring(10), "")
                     Exit Function
                 End If
             Catch ex As Exception
@@ -1063,10 +1069,10 @@ Public Class dravonixCom
             Try
                 nZipCode = nZipCode.Trim
                 If IsNumeric(nZipCode) Then
-                    ' Only numeric values of 10 or more characters get a hyphen after the fifth,
-                    ' so "1234567890" gives "12345-67890". A nine-digit value is returned
+                    ' Only numeric values of exactly 9 characters get a hyphen after the fifth,
+                    ' so "123456789" gives "12345-6789". Other lengths are returned
                     ' unchanged.
-                    If Len(nZipCode) >= 10 Then
+                    If Len(nZipCode) = 9 Then
                         Return nZipCode.Substring(0, 5) + "-" + nZipCode.Substring(5, Len(nZipCode) - 5)
                     End If
                 End If

@@ -44,7 +44,8 @@ Public Class SharedTests
     <Fact>
     Public Sub TextHelpers_FormatAndSearch()
         Assert.Equal("(555)123-4567 Ext:1234", dravonixShared.fmtPhone("55512345671234"))
-        Assert.Equal("12345-67890", dravonixShared.fmtZipCode("1234567890"))
+        Assert.Equal("(555)123-4567", dravonixShared.fmtPhone("5551234567"))
+        Assert.Equal("12345-6789", dravonixShared.fmtZipCode("123456789"))
         Assert.True(dravonixShared.StrIn("CHECK 1002", "DEP,CHECK"))
         Assert.False(dravonixShared.StrIn("check", "DEP,CHECK"))
         Assert.True(dravonixShared.StrIn("check", "DEP,CHECK", True))
