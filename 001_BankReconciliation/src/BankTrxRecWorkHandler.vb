@@ -236,7 +236,7 @@ Class BankTrxRecWorkHandler
                     sqlcn.ChangeDatabase(cn.Database)
 
                     Dim sqldelCMD As String
-                    sqldelCMD = "Delete [" + Me.ConnCls.Database + "].dbo.[" + CStr(3) + "]"
+                    sqldelCMD = "Delete [" + Me.ConnCls.Database + "].dbo.[" + TableTechnicleNames.TWO_BankTrxRec_WORK.ToString + "]"
                     MsgBox(CStr(New SqlCommand With {.CommandText = sqldelCMD, .Connection = sqlcn}.ExecuteScalar))
                     sqlcn.Close()
                 End Using
@@ -331,7 +331,7 @@ Class BankTrxRecWorkHandler
                     sqlcn.ChangeDatabase(cn.Database)
 
                     Dim sqldelCMD As String
-                    sqldelCMD = "Delete [" + Me.ConnCls.Database + "].dbo.[" + CStr(3) + "]"
+                    sqldelCMD = "Delete [" + Me.ConnCls.Database + "].dbo.[" + TableTechnicleNames.TWO_BankTrxRec_WORK.ToString + "]"
                     MsgBox(CStr(New SqlCommand With {.CommandText = sqldelCMD, .Connection = sqlcn}.ExecuteScalar))
                     sqlcn.Close()
                 End Using
