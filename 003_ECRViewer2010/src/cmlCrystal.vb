@@ -326,18 +326,30 @@ End Property
                 normString = normString.ToUpper.Replace("YY", nDate.Year.ToString.Substring(2, 2).PadLeft(2, "0"))
             Else
                 If normString.ToUpper.Contains("@DOCID") Then
-                    normString = normString.Replace("@DOCID", nDocumentID.Trim())
+                    normString = normString.ToUpper.Replace("@DOCID", nDocumentID.Trim())
                 End If
                 If normString.ToUpper.Contains("@ID") Then
-                    ' From here on, each replacement upper-cases the whole string, so the result
-                    ' is upper case once any of these tokens matched. The @ID value comes from the
-                    ' ControlID property with "/" and "." removed, so "12/3.4" becomes "1234".
-                    normString = normString.ToUpper.Replace("@ID", ControlID.Replace("/", "").Replace(".", ""))
+                    ' Like @DOCID, each replacement upper-cases the whole string, so the result
+                    ' is upper case once any of these tokens matched. The @ID value comes from
+                    ' nControlID with "/" and "." removed, so "12/3.4" becomes "1234".
+                    normString = normString.ToUpper.Replace("@ID", nControlID.Replace("/", "").Replace(".", ""))
                 End If
                 If normString.ToUpper.Contains("@DATE") Then
                     ' @DATE is the culture-formatted date and time with "/", ".", spaces and ":"
                     ' removed, so its digit order follows the current culture.
                     normString = normString.ToUpper.Replace("@DATE", nDate.ToString.Replace("/", "").Replace(".", "").Replace(" ", "").Replace(":", ""))
+                End If
+                If normString.ToUpper.Contains("@MMDDYYYY") Then
+                    normString = normString.ToUpper.Replace("@MMDDYYYY", nDate.ToString("MMddyyyy"))
+                End If
+                If normString.ToUpper.Contains("@DDMMYYYY") Then
+                    normString = normString.ToUpper.Replace("@DDMMYYYY", nDate.ToString("ddMMyyyy"))
+                End If
+                If normString.ToUpper.Contains("@YYYYDDMM") Then
+                    normString = normString.ToUpper.Replace("@YYYYDDMM", nDate.ToString("yyyyddMM"))
+                End If
+                If normString.ToUpper.Contains("@YYYYMMDD") Then
+                    normString = normString.ToUpper.Replace("@YYYYMMDD", nDate.ToString("yyyyMMdd"))
                 End If
                 ' @YYYY is tested before @YY because @YY is a prefix of it. In the other order,
                 ' "@YYYY" would be partly consumed by the @YY rule and leave "YY" behind.
@@ -352,18 +364,6 @@ End Property
                 End If
                 If normString.ToUpper.Contains("@DD") Then
                     normString = normString.ToUpper.Replace("@DD", nDate.Day.ToString.PadLeft(2, "0"c))
-                End If
-                If normString.ToUpper.Contains("@MMDDYYYY") Then
-                    normString = normString.ToUpper.Replace("@MMDDYYYY", nDate.Day.ToString.Substring(0, 2)).PadLeft(2, "0")
-                End If
-                If normString.ToUpper.Contains("@DDMMYYYY") Then
-                    normString = normString.ToUpper.Replace("@DDMMYYYY", nDate.Day.ToString.Substring(0, 2)).PadLeft(2, "0")
-                End If
-                If normString.ToUpper.Contains("@YYYYDDMM") Then
-                    normString = normString.ToUpper.Replace("@YYYYDDMM", nDate.Day.ToString.Substring(0, 2)).PadLeft(2, "0")
-                End If
-                If normString.ToUpper.Contains("@YYYYMMDD") Then
-                    normString = normString.ToUpper.Replace("@YYYYMMDD", nDate.Day.ToString.Substring(0, 2)).PadLeft(2, "0")
                 End If
             End If
             Return normString

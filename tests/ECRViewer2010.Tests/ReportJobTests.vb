@@ -76,10 +76,10 @@ Public Class ReportJobTests
         Dim export = NewExport(cmlCrystal.TypeOutput.PDF)
         export.DestinationType = cmlCrystal.TypeDestination.File
         export.ExportToFile = True
-        export.Filename = Path.Combine(dir, "out", "inv-[@DOCID]-[@ID]-[@YYYY]-[@YY].pdf")
+        export.Filename = Path.Combine(dir, "out", "inv-[@docid]-[@ID]-[@YYYY]-[@YY]-[@YYYYMMDD].pdf")
         export.Init()
         export.openFile(conn, New Smtp())
-        Dim expected = Path.Combine(dir, "out", "inv-3-STDINV2001-" & Now.Year & "-" & (Now.Year Mod 100).ToString("00") & ".pdf")
+        Dim expected = Path.Combine(dir, "out", "inv-3-STDINV2001-" & Now.Year & "-" & (Now.Year Mod 100).ToString("00") & "-" & Now.ToString("yyyyMMdd") & ".pdf")
         Assert.Equal(expected, export.Filename)
         Dim text = File.ReadAllText(expected)
         Assert.Contains("Format: PortableDocFormat", text)
