@@ -359,8 +359,6 @@ Public Class frmViewerEmail
                 cmlCrystal.SendMailOutOutlook(Me.SendMailOpts)
             End If
 
-
-
         Catch ex As Exception
             Throw ex
         Finally
