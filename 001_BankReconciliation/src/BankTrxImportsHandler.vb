@@ -112,7 +112,7 @@ Friend Class BankTrxImportsHandler
                     ' CHEKBKID is trimmed before the lookup. If it is Nothing, Trim throws, and
                     ' the general catch shows the error and returns ErrorOccured.
                     If db.existsBankTrxImportsWork(BankTrxImportsWorkFieldBuffer.CHEKBKID.Trim, BankTrxImportsWorkFieldBuffer.SEQNUMBR) Then
-                        Record = CType(db.getBankTrxImportsWork(BankTrxImportsWorkFieldBuffer.CHEKBKID.Trim, BankTrxImportsWorkFieldBuffer.SEQNUMBR), TWO_BankTrxImports_WORK)
+                        Record = db.getBankTrxImportsWork(BankTrxImportsWorkFieldBuffer.CHEKBKID.Trim, BankTrxImportsWorkFieldBuffer.SEQNUMBR).Single
                         ' A found row is copied into the buffer, and the buffer is what the caller
                         ' reads.
                         If copyToTableBuffer(Record) = Results.ErrorOccured Then

@@ -137,7 +137,7 @@ Class BankTrxRecWorkHandler
                     If db.existsBankTrxRecords(nCheckBookID.Trim, nCMRecnum, True) Then
                         Me.BankTrxRecsWorkFieldBuffer.CHEKBKID = nCheckBookID.Trim
                         Me.BankTrxRecsWorkFieldBuffer.SEQNUMBR = CInt(nCMRecnum)
-                        Me.Record = CType(db.getBankTrxRecords(Me.BankTrxRecsWorkFieldBuffer.Import_ID.Trim, Me.BankTrxRecsWorkFieldBuffer.CMRECNUM, True), TWO_BankTrxRec_WORK)
+                        Me.Record = db.getBankTrxRecords(nCheckBookID.Trim, nCMRecnum, True).Single
                         If Me.copyToTableBuffer(Me.Record) = Results.ErrorOccured Then Throw New BankTrxRecWorkHandler.myException(Me.ErrorMessage)
                     Else
                         db.Connection.Close()
