@@ -38,11 +38,12 @@ Partial Public Class CompanyDataDataContext
                 Dim fieldName As String = String.Empty
                 For Each mstrField In results_mstr
                     ' Each field number must match at most one virtual-table field under the
-                    ' header's alias. SingleOrDefault throws if two match.
+                    ' header's alias. SingleOrDefault throws if two match; a field that matches
+                    ' none is left out.
                     fieldName = (From v In TWO_Virtual_Tables_Fields Where v.SEQNUMBR = CInt(mstrField.Field_Number) And v.ALIASNAME = hdr.DTAPTHNM Select v.FIELDNAM).SingleOrDefault
                     ' Keys are trimmed, so two names that differ only by trailing spaces make Add
                     ' throw.
-                    retValue.Add(mstrField.FieldName.Trim, fieldName.Trim)
+                    If fieldName IsNot Nothing Then retValue.Add(mstrField.FieldName.Trim, fieldName.Trim)
                 Next
                 Return retValue
             Else
