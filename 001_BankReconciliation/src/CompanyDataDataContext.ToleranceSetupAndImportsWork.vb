@@ -115,7 +115,7 @@ Partial Public Class CompanyDataDataContext
                             getImportIDVirtualFieldsDic(nImportID, ddlImportTypes.BNKREC_IMPORTS_WORK).TryGetValue(nGPFieldName, nBankFieldNumber_Virtual)
                         End If
 
-                        If Me.createToleranceMasterField(nImportID, nTrxType, nToleranceType, nSequence, nEntry.Trim, nBankFieldNumber_Virtual) <> 0 Then
+                        If Me.createToleranceMasterField(nImportID, nTrxType, nToleranceType, nSequence, nGPFieldName, nBankFieldNumber_Virtual) <> 0 Then
                             lTransSCope.Dispose()
                             Throw New ApplicationException("Error saving Tolerance Field Record")
                         End If
