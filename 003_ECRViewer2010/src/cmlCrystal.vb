@@ -789,7 +789,7 @@ Public Sub Init()
 
 				Console.WriteLine("File saved to " & Filename & " for report: " & CrystalReportSource)
 				' Unlike the other formats, the PDF path does not close or dispose the document
-				' afterwards, so it is still open when handleReport shows the viewer.
+				' afterwards, even when handleReport does not show it in the viewer.
 				If handleReport(mySendMailOptions, myReportDoc, nSmtp) = False Then
 					Throw New Exception("Error determining where to output report.")
 				End If
@@ -851,9 +851,11 @@ Public Sub Init()
 			Throw ex
 		Finally
 			' myReportDoc refers to the same ReportDocument held by the property, so this closes
-			' and disposes that shared instance.
-			myReportDoc.Close()
-			myReportDoc.Dispose()
+			' and disposes that shared instance, unless the viewer shows it.
+			If myViewer.CrystalReportViewerEmail.ReportSource IsNot myReportDoc Then
+				myReportDoc.Close()
+				myReportDoc.Dispose()
+			End If
 		End Try
 	End Sub
 
@@ -911,8 +913,10 @@ Public Sub Init()
 		Catch ex As Exception
 			Throw ex
 		Finally
-			myReportDoc.Close()
-			myReportDoc.Dispose()
+			If myViewer.CrystalReportViewerEmail.ReportSource IsNot myReportDoc Then
+				myReportDoc.Close()
+				myReportDoc.Dispose()
+			End If
 		End Try
 	End Sub
 	Public Sub exportReportRTF(ByVal nSmtp As Smtp)
@@ -966,8 +970,10 @@ Public Sub Init()
 		Catch ex As Exception
 			Throw ex
 		Finally
-			myReportDoc.Close()
-			myReportDoc.Dispose()
+			If myViewer.CrystalReportViewerEmail.ReportSource IsNot myReportDoc Then
+				myReportDoc.Close()
+				myReportDoc.Dispose()
+			End If
 		End Try
 	End Sub
 	Public Sub exportReportWord(ByVal nSmtp As Smtp)
@@ -1028,8 +1034,10 @@ Public Sub Init()
 		Catch ex As Exception
 			Throw ex
 		Finally
-			myReportDoc.Close()
-			myReportDoc.Dispose()
+			If myViewer.CrystalReportViewerEmail.ReportSource IsNot myReportDoc Then
+				myReportDoc.Close()
+				myReportDoc.Dispose()
+			End If
 		End Try
 	End Sub
 	Public Sub exportReportXML(ByVal nSmtp As Smtp)
@@ -1086,8 +1094,10 @@ Public Sub Init()
 		Catch ex As Exception
 			Throw ex
 		Finally
-			myReportDoc.Close()
-			myReportDoc.Dispose()
+			If myViewer.CrystalReportViewerEmail.ReportSource IsNot myReportDoc Then
+				myReportDoc.Close()
+				myReportDoc.Dispose()
+			End If
 		End Try
 	End Sub
 	Public Sub exportReportCrystal(ByVal nSmtp As Smtp)
@@ -1138,8 +1148,10 @@ Public Sub Init()
 		Catch ex As Exception
 			Throw ex
 		Finally
-			myReportDoc.Close()
-			myReportDoc.Dispose()
+			If myViewer.CrystalReportViewerEmail.ReportSource IsNot myReportDoc Then
+				myReportDoc.Close()
+				myReportDoc.Dispose()
+			End If
 		End Try
 	End Sub
 	Public Sub exportReportTextTab(ByVal nSmtp As Smtp)
@@ -1205,8 +1217,10 @@ Public Sub Init()
 		Catch ex As Exception
 			Throw ex
 		Finally
-			myReportDoc.Close()
-			myReportDoc.Dispose()
+			If myViewer.CrystalReportViewerEmail.ReportSource IsNot myReportDoc Then
+				myReportDoc.Close()
+				myReportDoc.Dispose()
+			End If
 		End Try
 	End Sub
 	Public Sub exportReportTextComma(ByVal nSmtp As Smtp)
@@ -1264,8 +1278,10 @@ Public Sub Init()
 		Catch ex As Exception
 			Throw ex
 		Finally
-			myReportDoc.Close()
-			myReportDoc.Dispose()
+			If myViewer.CrystalReportViewerEmail.ReportSource IsNot myReportDoc Then
+				myReportDoc.Close()
+				myReportDoc.Dispose()
+			End If
 		End Try
 	End Sub
 	''' <summary>

@@ -106,6 +106,16 @@ Public Class ReportJobTests
         Assert.DoesNotContain("""Format""", written(cmlCrystal.TypeOutput.Tab))
         Assert.Contains("""Format"",""CharacterSeparatedValues""", written(cmlCrystal.TypeOutput.Comma))
 
+        ' Not kept as a file, the export is shown in the viewer, its report still open.
+        Dim shown = NewExport(cmlCrystal.TypeOutput.Excel)
+        shown.DestinationType = cmlCrystal.TypeDestination.File
+        shown.Filename = Path.Combine(dir, "shown.xls")
+        shown.Init()
+        shown.openFile(conn, New Smtp())
+        Dim viewer = Application.OpenForms.OfType(Of frmViewerEmail)().Single()
+        Assert.True(CType(viewer.Controls.OfType(Of CrystalDecisions.Windows.Forms.CrystalReportViewer)().Single().ReportSource, CrystalDecisions.CrystalReports.Engine.ReportDocument).IsLoaded)
+        viewer.Close()
+
         ' An e-mail destination without recipients exports nothing; output types outside 1-10 are refused.
         Dim noMail = NewExport(cmlCrystal.TypeOutput.Word)
         noMail.DestinationType = cmlCrystal.TypeDestination.eMail
