@@ -16,6 +16,7 @@ namespace TWO.Tests
 
             Assert.Equal("Data Source=127.0.0.1,14330;Initial Catalog=TWO05;Integrated Security=False;User ID=sa;Password=pw1", secured.ConvertToUnsecureString());
             Assert.DoesNotContain("pw1", secured.CreateUnsecureConnectionString());
+            Assert.Contains("Password=pw1", Connectivity.CreateConnectionString("127.0.0.1,14330", "sa", "pw1".ConvertToSecureString(), "TWO05", false));
         }
 
         [Fact]

@@ -39,6 +39,7 @@ namespace TWO.Data {
                 MyConnectionStringBuilder.ConnectionString = GetConnectStrFromDsn(dsn, usrID, password);
 
                 MyConnectionStringBuilder["Database"] = database.Trim();
+                MyConnectionStringBuilder.ConnectionString = CreateUnsecureConnectionString(Security.ConvertToSecureString(MyConnectionStringBuilder.ConnectionString));
                 if (!string.IsNullOrEmpty(Security.ConvertToUnsecureString(password)) && !string.IsNullOrEmpty(usrID)) {
                     MyConnectionStringBuilder["Integrated Security"] = false;
                     MyConnectionStringBuilder.Password = Security.ConvertToUnsecureString(password).Trim();
@@ -47,7 +48,6 @@ namespace TWO.Data {
                 MyConnectionStringBuilder["Persist Security Info"] = false;
                 MyConnectionStringBuilder["Application Name"] = Assembly.GetExecutingAssembly().GetName().Name;
 
-                MyConnectionStringBuilder.ConnectionString = CreateUnsecureConnectionString(Security.ConvertToSecureString(MyConnectionStringBuilder.ConnectionString));
                 if (string.IsNullOrEmpty(Security.ConvertToUnsecureString(password))) {
                     connClass.SecuredConnectionString = Security.ConvertToSecureString(MyConnectionStringBuilder.ConnectionString + ";Integrated Security=SSPI");
                 }
