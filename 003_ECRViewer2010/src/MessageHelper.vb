@@ -505,9 +505,8 @@ Imports System.Runtime.InteropServices
                             Next
                         Else
                             ' Without a Salesperson ID field definition for this series, document
-                            ' and dictionary, the caller gets an empty string in place of the
-                            ' whole text.
-                            replaceCustomVariables = String.Empty
+                            ' and dictionary, the caller gets the text back unchanged.
+                            replaceCustomVariables = retStr
                             Exit Function
                         End If
                         'Now find the salesperson id's email

@@ -82,5 +82,9 @@ Public Class DatabaseJobTests
         Dim message = Template("STDINV9999")
         Assert.Equal("Invoice {%Document Number%} for {%Customer Name%}", message.Subject.TrimEnd())
         Assert.Contains("[%Salesperson Name%], phone [%Salesperson Phone%]", message.Body)
+        ' No Salesperson ID field is defined for another dictionary: the text stays.
+        Dim other = Template("STDINV2001")
+        other.DicID = 2
+        Assert.Contains("[%Salesperson Name%], phone [%Salesperson Phone%]", other.Body)
     End Sub
 End Class
